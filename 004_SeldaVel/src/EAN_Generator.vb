@@ -180,7 +180,8 @@ Public Class EAN_Generator
             l_EAN = Me.m_EAN.Text
         Else
             Hide()
-            l_EAN = CreateEAN(Me.m_BaseNo.Text, Me.m_EAN.Text)
+            Me.m_EAN.Text = CreateEAN(Me.m_BaseNo.Text, Me.m_EAN.Text)
+            l_EAN = Me.m_EAN.Text
         End If
         SetProductRegKeyValue("MITETOR-EAN-Generator", "Optionen", "LastEAN", l_EAN)
         Return l_EAN
