@@ -100,7 +100,7 @@ Partial Class MainForm
 		Me.Name = "MainForm"
 		Me.Opacity = 0.3R
 		Me.ShowInTaskbar = false
-		Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+		Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
 		Me.Text = "AdvertiseAtSystray"
 		Me.TopMost = true
 		AddHandler Load, AddressOf Me.OnLoad

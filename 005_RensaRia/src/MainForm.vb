@@ -82,7 +82,7 @@ Public Partial Class MainForm
     End Sub
 
 	Sub OnShown(sender As Object, e As EventArgs)
-        m_Timer.Start()
+        If m_Timeout > 0 Then m_Timer.Start()
     End Sub
 
 	Sub OnSmoothTimer(sender As Object, e As EventArgs)
@@ -96,7 +96,7 @@ Public Partial Class MainForm
 				'Hält den Benutzer einmal auf, Start
 				m_Opacity = - 0.01
 				m_SmoothTimer.Stop()
-				If m_Timer.Interval > 0 Then
+				If m_Timeout > 0 Then
 					m_Timer.Start()
 				End If
 			End If
