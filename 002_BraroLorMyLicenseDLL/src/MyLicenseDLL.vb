@@ -20,6 +20,7 @@ Public Class MyLicenseDLL
     Private m_UpdateURL As String
     Private m_DatanormDownloadURL As String
     Private m_OnlineHelpURL As String
+    Private m_ServerURL As String
     Private m_Timeout As Integer
     Private m_IsOnline As Boolean
     Private m_IsAdvertised As Boolean
@@ -118,6 +119,9 @@ Public Class MyLicenseDLL
         strTimeout = GetRegKeyValue("System", "HttpTimeout", "10")
         m_Timeout = Convert.ToInt32(strTimeout) * 1000  'L'Umrechnung nach ms
 
+        '--- Basis-Adresse des Lizenz-Servers
+        m_ServerURL = GetRegKeyValue("System", "ServerURL", "http://www.mitetor.example")
+
         '--- Hole die anderen Parameter
         m_Owner = GetRegKeyValue(p_Product, "Owner", "")
         If m_Owner.Length = 0 Then SetRegKeyValue(p_Product, "Owner", "30-Tage Testlizenz")
@@ -156,38 +160,38 @@ Public Class MyLicenseDLL
     Private Sub InitSystemUrls()
         If IsOnline() Then
             '--- Konstante
-            m_LicenseURL = GetWebKeyValue("LicCheckURL", "http://www.mitetor.example/licmgr/check.php", "http://www.mitetor.example/licmgr/get_system_urls.php")
+            m_LicenseURL = GetWebKeyValue("LicCheckURL", m_ServerURL & "/licmgr/check.php", m_ServerURL & "/licmgr/get_system_urls.php")
             '--- Aktualisiere auch Registry-Eintrag
             SetRegKeyValue("System", "LicCheckURL", m_LicenseURL)
 
 
-            m_CreateLicenseURL = GetWebKeyValue("LicCreateURL", "http://www.mitetor.example/licmgr/createlicense.php", "")
+            m_CreateLicenseURL = GetWebKeyValue("LicCreateURL", m_ServerURL & "/licmgr/createlicense.php", "")
             '--- Aktualisiere auch Registry-Eintrag
             SetRegKeyValue("System", "LicCreateURL", m_CreateLicenseURL)
 
 
-            m_UpdateURL = GetWebKeyValue("UpdateURL", "http://www.mitetor.example/licmgr/update.php", "")
+            m_UpdateURL = GetWebKeyValue("UpdateURL", m_ServerURL & "/licmgr/update.php", "")
             '--- Aktualisiere auch Registry-Eintrag
             SetRegKeyValue("System", "UpdateURL", m_UpdateURL)
 
-            m_DatanormDownloadURL = GetWebKeyValue("DatanormDownloadURL", "http://www.mitetor.example/licmgr/DatanormDownload.php", "")
+            m_DatanormDownloadURL = GetWebKeyValue("DatanormDownloadURL", m_ServerURL & "/licmgr/DatanormDownload.php", "")
             '--- Aktualisiere auch Registry-Eintrag
             SetRegKeyValue("System", "DatanormDownloadURL", m_DatanormDownloadURL)
 
-            m_OnlineHelpURL = GetWebKeyValue("OnlineHelpURL", "http://www.mitetor.example/licmgr/onlinehelp.php", "")
+            m_OnlineHelpURL = GetWebKeyValue("OnlineHelpURL", m_ServerURL & "/licmgr/onlinehelp.php", "")
             '--- Aktualisiere auch Registry-Eintrag
             SetRegKeyValue("System", "OnlineHelpURL", m_OnlineHelpURL)
 
-            m_AdvertiseURL = GetWebKeyValue("AdvURL", "http://www.mitetor.example/licmgr/advertise.php", "")
+            m_AdvertiseURL = GetWebKeyValue("AdvURL", m_ServerURL & "/licmgr/advertise.php", "")
             '--- Aktualisiere auch Registry-Eintrag
             SetRegKeyValue("System", "AdvURL", m_AdvertiseURL)
 
         Else
-            m_LicenseURL = GetRegKeyValue("System", "LicCheckURL", "http://www.mitetor.example/licmgr/check.php")
-            m_CreateLicenseURL = GetRegKeyValue("System", "LicCreateURL", "http://www.mitetor.example/licmgr/createlicense.php")
-            m_UpdateURL = GetRegKeyValue("System", "UpdateURL", "http://www.mitetor.example/licmgr/update.php")
-            m_OnlineHelpURL = GetRegKeyValue("System", "OnlineHelpURL", "http://www.mitetor.example/licmgr/onlinehelp.php")
-            m_AdvertiseURL = GetRegKeyValue("System", "AdvURL", "http://www.mitetor.example/licmgr/advertise.php")
+            m_LicenseURL = GetRegKeyValue("System", "LicCheckURL", m_ServerURL & "/licmgr/check.php")
+            m_CreateLicenseURL = GetRegKeyValue("System", "LicCreateURL", m_ServerURL & "/licmgr/createlicense.php")
+            m_UpdateURL = GetRegKeyValue("System", "UpdateURL", m_ServerURL & "/licmgr/update.php")
+            m_OnlineHelpURL = GetRegKeyValue("System", "OnlineHelpURL", m_ServerURL & "/licmgr/onlinehelp.php")
+            m_AdvertiseURL = GetRegKeyValue("System", "AdvURL", m_ServerURL & "/licmgr/advertise.php")
 
         End If
 
@@ -284,7 +288,7 @@ Public Class MyLicenseDLL
     Public Function IsOnlineConnectionAvailable() As Boolean
         Try
             Dim objResponse As WebResponse
-            Dim objHttpRequest As HttpWebRequest = WebRequest.Create("http://www.mitetor.example")
+            Dim objHttpRequest As HttpWebRequest = WebRequest.Create(m_ServerURL)
             Dim objPartnerRequest As HttpWebRequest = WebRequest.Create("http://www.partner-shop.example")
 
             '--- Enthaelt Proxy-Parameterblock
@@ -297,7 +301,7 @@ Public Class MyLicenseDLL
 
             '--- Ausgabe Debuginformation
             LogMessage("MITETOR-Homepage ist online", "Online-Verbindung")
-            For Each ip As IPAddress In System.Net.Dns.GetHostEntry("www.mitetor.example").AddressList
+            For Each ip As IPAddress In System.Net.Dns.GetHostEntry(New Uri(m_ServerURL).Host).AddressList
                 LogMessage("Verwendete IP-Adresse: " & ip.ToString, "Online-Verbindung")
             Next
 
@@ -570,9 +574,9 @@ Public Class MyLicenseDLL
         '--- Parse die Web-Data
         strReturnData(0) = GetWebKeyValue("Version", "1.0.0", "")
         LogMessage(strReturnData(0), "Online verfügbare Versions:")
-        strReturnData(1) = GetWebKeyValue("DLURL", "http://www.mitetor.example", "")
+        strReturnData(1) = GetWebKeyValue("DLURL", m_ServerURL, "")
         LogMessage(strReturnData(1), "Zuständige Update-URL")
-        strReturnData(2) = GetWebKeyValue("VIURL", "http://www.mitetor.example", "")
+        strReturnData(2) = GetWebKeyValue("VIURL", m_ServerURL, "")
         LogMessage(strReturnData(2), "Versionshinweis-URL")
 
         '--- Hoche den Wartungsvertrag ein um das Updateprozedere zuzulassen oder auszublenden
@@ -628,7 +632,7 @@ Public Class MyLicenseDLL
 
             If p_SerNo.Length > 0 Then strWebAdvURL = strWebAdvURL & "&SerNo=" & p_SerNo
             LogMessage("Prüfe Werbung für Product=" & p_Product & " und SerNo=" & p_SerNo, "Advertise")
-            strAdvURL = GetWebKeyValue("URL", "http://www.mitetor.example", strWebAdvURL)
+            strAdvURL = GetWebKeyValue("URL", m_ServerURL, strWebAdvURL)
             strAdvID = GetWebKeyValue("ID", "0")
 
             '--- Update die Werbe-ID des Produktes
@@ -639,7 +643,7 @@ Public Class MyLicenseDLL
 
             '--- Im Fehlerfall: Setze Werbung freischalten und Standart-Url
             SetRegKeyValue(p_Product, "AdvID", "0")
-            Return "http://www.mitetor.example"
+            Return m_ServerURL
         End Try
 
     End Function
@@ -680,12 +684,12 @@ Public Class MyLicenseDLL
         Dim rk As RegistryKey
 
 
-        txtSubKey = "SOFTWARE\MITETOR GmbH\LicenseManager\" & parmKey
+        txtSubKey = "SOFTWARE\BelreRio\LicenseManager\" & parmKey
         rk = Registry.CurrentUser.OpenSubKey(txtSubKey, True)
 
         If rk Is Nothing Then
             rk = Registry.CurrentUser.OpenSubKey("SOFTWARE", True)
-            rk.CreateSubKey("MITETOR GmbH\LicenseManager\" & parmKey)
+            rk.CreateSubKey("BelreRio\LicenseManager\" & parmKey)
             rk.Close()
         End If
 
@@ -703,7 +707,7 @@ Public Class MyLicenseDLL
         Dim txtSubKey As String
         Dim strResult As String
 
-        txtSubKey = "SOFTWARE\MITETOR GmbH\LicenseManager\" & parmKey
+        txtSubKey = "SOFTWARE\BelreRio\LicenseManager\" & parmKey
         rk = Registry.CurrentUser.OpenSubKey(txtSubKey, True)
 
         If rk Is Nothing Then

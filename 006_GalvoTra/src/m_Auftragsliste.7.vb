@@ -569,7 +569,7 @@ Partial Public Class m_Auftragsliste
 #Region "Settings Import / Export"
 
 	Public Sub ExportOptionsToFile(sender As Object, e As EventArgs)
-		RegistryBackup("MITETOR GmbH")
+		RegistryBackup("BelreRio")
 	End Sub
 
 	Public Sub ImportOptionsFromFile(sender As Object, e As EventArgs)
