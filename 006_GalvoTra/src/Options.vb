@@ -201,7 +201,7 @@ Partial Public Class Options
 			Common.SetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UsageMode", "None")
 		End If
 		Common.SetRegKeyValue("Allgemein", "MITETOR-LeiLaVerwenden", CStr(IIf(m_UseLeiLa.Checked, "Ja", "Nein")))
-		Common.SetProductRegKeyValue("MITETOR-LeiLa", "System", "MITETOR-Lagerfuchs-DB", m_PathToLeiLa.Text)
+		Common.SetProductRegKeyValue("MITETOR-LeiLa", "System", "GalvoTra-DB", m_PathToLeiLa.Text)
 		Common.SetRegKeyValue("Allgemein", "DoLeiLaBilling", CStr(IIf(m_UseLeiLaStorage.Checked, "Ja", "Nein")))
 		Common.SetRegKeyValue("Allgemein", "LeiLaPreise", CStr(IIf(m_UseLeiLaPrices.Checked, "Ja", "Nein")))
 		Common.SetRegKeyValue("Allgemein", "MITETOR-LeiLaOnlineVerwenden", CStr(IIf(m_UseLeiLaOnline.Checked, "Ja", "Nein")))
