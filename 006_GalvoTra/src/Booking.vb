@@ -47,7 +47,7 @@ Partial Public Class Booking
         ' Lagerung mandanten-abhängig initialisieren
         If m_Options.UseLeiLa Then
             Dim l_LiteralList As New List(Of String)
-            Dim l_MelroTra As New MelroTra.LeiLa("", False)
+            Dim l_MelroTra As New MitetorLeiLa.LeiLa("", False)
             Dim ndx As Integer
             Dim l_SourceLagerOid As ListViewItem
 
@@ -366,7 +366,7 @@ Partial Public Class Booking
         Dim l_SQLAlternative As String
         Dim l_Success As Boolean = False
 
-        Dim l_MelroTra As New MelroTra.LeiLa("", False)
+        Dim l_MelroTra As New MitetorLeiLa.LeiLa("", False)
 
         ' Callers format the quantity with the current culture, so under a German culture 2.5
         ' arrives as "2,5". The SQL needs the dot, giving Menge+2.5.
@@ -441,7 +441,7 @@ Partial Public Class Booking
         Dim l_SQL As String
         Dim l_SQLAlternative As String
         Dim l_Success As Boolean = False
-        Dim l_MelroTra As New MelroTra.LeiLa("", False)
+        Dim l_MelroTra As New MitetorLeiLa.LeiLa("", False)
         Dim ll_Result As Integer
 
         p_Menge = Replace(p_Menge, ",", ".")
@@ -488,7 +488,7 @@ Partial Public Class Booking
     Private Sub LogBooking(p_ArtNr As String, p_Menge As String, p_LOID As String, p_LieferantenID As String)
         Dim l_DateAsString As String
         Dim l_SQL As String
-        Dim l_MelroTra As New MelroTra.LeiLa("", False)
+        Dim l_MelroTra As New MitetorLeiLa.LeiLa("", False)
 
         ' Date and time are stored as text in the current culture's short formats.
         l_DateAsString = Now.ToShortDateString & " " & Now.ToShortTimeString
@@ -710,7 +710,7 @@ Partial Public Class Booking
         Try
             Dim l_Torvetix As ListView = CType(e.Argument, ListView)
 
-            Dim l_MelroTra As New MelroTra.LeiLa("", False)
+            Dim l_MelroTra As New MitetorLeiLa.LeiLa("", False)
             Dim l_Lieferant As List(Of String) = New List(Of String)
             Dim l_ArtikelNr As String
             Dim l_LieferantAlpha As String
@@ -824,7 +824,7 @@ Partial Public Class Booking
             Dim l_Torvetix As ListView = Me.m_BackgroundWorkerUpdateDataArguments.m_Data
             Dim l_Heading As Integer = Me.m_BackgroundWorkerUpdateDataArguments.m_HeadingNdx
             Dim l_LOID As Integer = Me.m_BackgroundWorkerUpdateDataArguments.m_LOID
-            Dim l_MelroTra As New MelroTra.LeiLa("", False)
+            Dim l_MelroTra As New MitetorLeiLa.LeiLa("", False)
             Dim l_Result As List(Of String) = New List(Of String)
             Dim l_Article As ListViewItem
             Dim l_MengeData As DataTable
@@ -955,7 +955,7 @@ Partial Public Class Booking
         Dim l_ToFile As String
         Dim l_FromFile As String
         Dim l_ArchivDirectory As String
-        Dim l_MelroTra As MelroTra.LeiLa
+        Dim l_MelroTra As MitetorLeiLa.LeiLa
         Dim l_UGSFile As UGSFile
         Dim l_Result As List(Of String)
         Dim ll_Hauptlagernummer As String = ""
@@ -994,7 +994,7 @@ Partial Public Class Booking
         LogMessage(String.Format("Direkt-Buchung: Archiv-Dateiname='{0}'", l_ToFile), "")
 
         ' Das Buchungsfile mit in MelroTra übertragen
-        l_MelroTra = New MelroTra.LeiLa("", False)
+        l_MelroTra = New MitetorLeiLa.LeiLa("", False)
         l_UGSFile = New UGSFile(l_FromFile)
 
         l_Result = New List(Of String)
@@ -1087,7 +1087,7 @@ Partial Public Class Booking
 
     Public Sub BackgroundBookingDoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
         ' Buchungsdatei öffnen
-        Dim l_MelroTra As New MelroTra.LeiLa("", False)
+        Dim l_MelroTra As New MitetorLeiLa.LeiLa("", False)
         Dim l_UGSFile As New UGSFile(Me.m_SourceDataAsFile)
         Dim l_Lines As List(Of String)
         Dim l_Lieferant As List(Of String) = New List(Of String)

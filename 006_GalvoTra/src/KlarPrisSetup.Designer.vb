@@ -35,7 +35,7 @@ Partial Class KlarPrisSetup
       'KlarPrisLogo
       '
       Me.KlarPrisLogo.BackColor = System.Drawing.Color.White
-      Me.KlarPrisLogo.BackgroundImage = Global.My.Resources.Resources.klarpris
+      Me.KlarPrisLogo.BackgroundImage = Global.GalvoTra.GalvoTra.klarpris
       Me.KlarPrisLogo.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Center
       Me.KlarPrisLogo.InitialImage = Nothing
       Me.KlarPrisLogo.Location = New System.Drawing.Point(12, 11)

@@ -11,7 +11,6 @@ Partial Public Class LoLa
 #End Region
 
 #Region "Properties"
-    Private Property DatabaseState As LoLa.DbState
 #End Region
 
 #Region "Import"

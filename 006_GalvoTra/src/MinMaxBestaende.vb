@@ -146,7 +146,7 @@ Public Partial Class MinMaxBestaende
 					Dim l_SQL_DELETE As String = "Delete * from Bestaende where LONr <> {0} AND ArtikelNr='{1}' AND GHNr={2};"
 					Dim l_SQL1 As String = string.format(l_SQL_DELETE, cb_Lagerorte.selectedValue, l_ArtikelNr.Replace("'", "''"), cb_Lieferanten.selectedValue.toString)
 				
-					If m_LeiLa.runSQL(l_SQL1) = false
+					If m_LeiLa.RunSQL(l_SQL1) = false
 						Common.LogMessage(string.Format("Function ImportMinMax: Löschen fehlgeschlagen {0}", l_SQL1))
 					End If
 				End If

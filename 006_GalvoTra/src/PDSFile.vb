@@ -26,7 +26,7 @@ Public Class PDSFile
             finalPDS = finalPDS & PDSLine
         Next
 
-        If File.Exists(m_Filename) Then
+        If System.IO.File.Exists(m_Filename) Then
             My.Computer.FileSystem.WriteAllText(m_Filename, finalPDS, True)
         Else
             Dim PDS_FileWriter As System.IO.StreamWriter

@@ -1,5 +1,14 @@
 Namespace GalvoTra
 ''' <summary>
+''' Horizontal placement of a cell's text.
+''' </summary>
+Public Enum TextAlign
+    Left
+    Center
+    Right
+End Enum
+
+''' <summary>
 ''' Holds rows of cells; Height and Width report the largest row, not the sum over all rows.
 ''' </summary>
 Public Class PageLayout

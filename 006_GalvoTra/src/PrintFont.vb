@@ -1,5 +1,24 @@
 Namespace GalvoTra
 ''' <summary>
+''' The print roles that PrintFont knows.
+''' </summary>
+Public Enum FontType
+  DefaultFontType
+  Title_1
+  Title_2
+  Title_3
+  Title_4
+  Title_5
+  TableHeader
+  TableContent
+  Code39
+  Code128
+  CodeEAN
+  Header
+  Footer
+End Enum
+
+''' <summary>
 ''' Builds one Font per print role. A size of 0 keeps the role's default point size.
 ''' </summary>
 Public Class PrintFont

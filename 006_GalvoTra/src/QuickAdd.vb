@@ -1,4 +1,11 @@
 Namespace GalvoTra
+''' <summary>
+''' What DoQuickAdd returns when the entry was confirmed.
+''' </summary>
+Public Enum QuickAddResult
+    ok = DialogResult.OK
+End Enum
+
 Public Class QuickAdd
 
     Public Sub New()

@@ -266,14 +266,14 @@ Public Class TransmitData
                       "", ToolTipIcon.None, 300)
       Case "PDS"
         l_MayMarkItemAsBooked = False
-        Dim l_PDS As GalvoTra.PDSFile
+        Dim l_PDS As PDSFile
         Dim l_Member As Mitarbeiterverwaltung = New Mitarbeiterverwaltung
         l_Member.ShowDialog()
         ' The folder is looked up for m_Url after the dialog closes; an empty result skips copy
         ' and delete.
         Dim l_Directory As String = l_Member.GetDirectory(m_Url)
 
-        l_PDS = New GalvoTra.PDSFile(m_Template)
+        l_PDS = New PDSFile(m_Template)
         l_PDS.Transfer(m_ArticleList, _
                        m_UGSFile.GetKDNr, _
                        m_Url)

@@ -1,6 +1,14 @@
 Namespace GalvoTra
 Class XMLFile
 
+    ''' <summary>
+    ''' Values of New's p_Type.
+    ''' </summary>
+    Enum CreateMode
+        Read = 0
+        OverWrite = 1
+    End Enum
+
     Dim m_Filename As String
     Dim m_XMLWriter As System.Xml.XmlWriter
     Dim m_XMLReader As System.Xml.XmlReader

@@ -169,4 +169,12 @@ Namespace GalvoTra.shkgh20AIA
 		
 	End Class
 	
+	<System.SerializableAttribute(),  _
+	 System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://service.shk-connect.de")>  _
+	Public Enum Authentifizierungsmethode
+		Keine
+		Basic
+		Cookie
+	End Enum
+	
 End Namespace
