@@ -435,4 +435,163 @@ Friend Class ExternalProgramm
         Return Execute
     End Function
 End Class
+''' <summary>
+''' Ein Auftrag im UGS-Ordner: die erste Zeile ist der V-Satz (Kopf mit Kunden- und Auftrags-Nr.),
+''' danach folgt je Position ein A-Satz (Großhändler-Kürzel, Artikel-Nr., Menge), in festen Spalten.
+''' </summary>
+Public Class UGSFile
+    Private Const c_Width As Integer = 35
+    Private Const c_HkzWidth As Integer = 10
+    Private Const c_MengeWidth As Integer = 12
+    Private m_Filename As String
+
+    ''' <summary>
+    ''' "" gibt einen leeren Helfer; ein Dateiname ohne Ordner liegt im UGS-Ordner.
+    ''' </summary>
+    Public Sub New(ByVal p_Filename As String)
+        m_Filename = p_Filename
+        If p_Filename.Length = 0 Then Exit Sub
+        If Path.GetFileName(p_Filename) = p_Filename Then
+            m_Filename = Path.Combine(GetRegKeyValue("Allgemein", "UGSHome", "C:\UGS"), p_Filename)
+        End If
+        ' Eigene Aufträge heißen immer *.ugs, damit die Auftragsliste sie findet.
+        If Not File.Exists(m_Filename) AndAlso Path.GetExtension(m_Filename).ToLower = ".ugs" Then
+            m_Filename = Path.ChangeExtension(m_Filename, ".ugs")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Legt einen neuen Auftrag mit seinem V-Satz an; der Dateiname kommt aus der Kunden-Nr. bzw.
+    ''' aus dem Dialog "Speichern unter". Nothing bei Abbruch oder Fehler.
+    ''' </summary>
+    Public Function Create(ByVal p_KDNr As String, ByVal p_AuftragsNr As String, ByVal p_AskForFilename As Boolean,
+                           ByVal p_Kommission As String, ByVal p_Directory As String) As UGSFile
+        Dim l_Directory As String = IIf(p_Directory.Length = 0, GetRegKeyValue("Allgemein", "UGSHome", "C:\UGS"), p_Directory)
+        Dim l_Filename As String = Path.Combine(l_Directory, Path.GetFileNameWithoutExtension(p_KDNr) & ".ugs")
+        Try
+            If p_AskForFilename Then
+                l_Filename = DialogFileSaveAs(l_Directory, Path.GetFileName(l_Filename), ".ugs")
+                If l_Filename.Length = 0 Then Return Nothing
+            End If
+            Directory.CreateDirectory(Path.GetDirectoryName(l_Filename))
+            File.WriteAllText(l_Filename, CreateUGS_V_Satz(Path.GetFileNameWithoutExtension(p_KDNr), p_AuftragsNr, p_Kommission))
+            Return New UGSFile(l_Filename)
+        Catch ex As Exception
+            LogMessage(String.Format("UGSFile.Create: {0} - {1}", l_Filename, ex.Message))
+            Return Nothing
+        End Try
+    End Function
+
+    Public Function Read() As List(Of String)
+        If m_Filename.Length = 0 OrElse Not File.Exists(m_Filename) Then Return New List(Of String)
+        Return New List(Of String)(File.ReadAllLines(m_Filename))
+    End Function
+
+    Public Function GetHKZ(ByVal p_Line As String) As String
+        Return Mid(p_Line, 2, c_HkzWidth).Trim
+    End Function
+
+    Public Function GetArtikelNr(ByVal p_Line As String) As String
+        Return Mid(p_Line, 2 + c_HkzWidth, c_Width).Trim
+    End Function
+
+    Public Function GetMenge(ByVal p_Line As String) As Double
+        Dim l_Menge As Double
+        Double.TryParse(Mid(p_Line, 2 + c_HkzWidth + c_Width, c_MengeWidth).Trim, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, l_Menge)
+        Return l_Menge
+    End Function
+
+    Public Function GetKDNr() As String
+        Dim l_Lines As List(Of String) = Read()
+        If l_Lines.Count = 0 Then Return ""
+        Return Mid(l_Lines(0), 2, c_Width).Trim
+    End Function
+
+    Public Function GetAuftragsNr() As String
+        Dim l_Lines As List(Of String) = Read()
+        If l_Lines.Count = 0 Then Return ""
+        Return Mid(l_Lines(0), 2 + c_Width, c_Width).Trim
+    End Function
+
+    Public Function GetFilename() As String
+        Return Path.GetFileName(m_Filename)
+    End Function
+
+    Public Function GetPathAndFilename() As String
+        Return m_Filename
+    End Function
+
+    Public Function CreateUGS_V_Satz(ByVal p_KDNr As String, ByVal p_AuftragsNr As String, ByVal p_Kommission As String) As String
+        Return ("V" & p_KDNr.PadRight(c_Width) & p_AuftragsNr.PadRight(c_Width) & p_Kommission).TrimEnd & vbCrLf
+    End Function
+
+    Public Function CreateUGS_A_Satz(ByVal p_HKZ As String, ByVal p_ArtikelNr As String, ByVal p_Menge As Double) As String
+        If p_ArtikelNr.StartsWith("--> ") Then p_ArtikelNr = p_ArtikelNr.Substring(4)
+        Return "A" & p_HKZ.PadRight(c_HkzWidth) & p_ArtikelNr.PadRight(c_Width) &
+            p_Menge.ToString("0.000", Globalization.CultureInfo.InvariantCulture).PadLeft(c_MengeWidth) & vbCrLf
+    End Function
+
+    ''' <summary>
+    ''' Hängt den Text so an, wie er ist.
+    ''' </summary>
+    Public Sub Append(ByVal p_Text As String)
+        File.AppendAllText(m_Filename, p_Text)
+    End Sub
+
+    ''' <summary>
+    ''' Schreibt den Kopf und die angehakten Positionen (Artikel-Nr., Menge, Großhändler).
+    ''' </summary>
+    Public Sub Save(ByVal p_Articles As ListView)
+        Dim l_Text As String = CreateUGS_V_Satz(GetKDNr, GetAuftragsNr, "")
+        If GetKDNr.Length = 0 Then l_Text = CreateUGS_V_Satz(Path.GetFileNameWithoutExtension(m_Filename), "", "")
+        For Each l_Item As ListViewItem In p_Articles.CheckedItems
+            l_Text &= CreateUGS_A_Satz(l_Item.SubItems(2).Text, l_Item.SubItems(0).Text, CDbl(l_Item.SubItems(1).Text))
+        Next
+        File.WriteAllText(m_Filename, l_Text)
+    End Sub
+
+    ''' <summary>
+    ''' Teilt die angehakten Positionen in je einen Auftrag je Großhändler ("Auftrag_HKZ.ugs").
+    ''' </summary>
+    Public Sub Split(ByVal p_Articles As ListView)
+        Dim l_Orders As New Dictionary(Of String, String)
+        For Each l_Item As ListViewItem In p_Articles.CheckedItems
+            Dim l_HKZ As String = l_Item.SubItems(2).Text
+            If Not l_Orders.ContainsKey(l_HKZ) Then l_Orders(l_HKZ) = CreateUGS_V_Satz(GetKDNr, GetAuftragsNr, l_HKZ)
+            l_Orders(l_HKZ) &= CreateUGS_A_Satz(l_HKZ, l_Item.SubItems(0).Text, CDbl(l_Item.SubItems(1).Text))
+        Next
+        For Each l_Order As KeyValuePair(Of String, String) In l_Orders
+            Dim l_Name As String = String.Format("{0}_{1}.ugs", Path.GetFileNameWithoutExtension(m_Filename), l_Order.Key.Replace("?", "_"))
+            File.WriteAllText(Path.Combine(Path.GetDirectoryName(m_Filename), l_Name), l_Order.Value)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Ändert Kunden- und Auftrags-Nr.; trägt die Datei den Namen der alten Kunden-Nr., bekommt sie
+    ''' den der neuen.
+    ''' </summary>
+    Public Sub ModifyJobParameter(ByVal p_KDNr As String, ByVal p_AuftragsNr As String)
+        Dim l_Lines As List(Of String) = Read()
+        Dim l_OldKDNr As String = GetKDNr()
+        If l_Lines.Count = 0 Then l_Lines.Add("")
+        l_Lines(0) = CreateUGS_V_Satz(p_KDNr, p_AuftragsNr, Mid(l_Lines(0), 2 + 2 * c_Width).Trim).TrimEnd
+        File.WriteAllLines(m_Filename, l_Lines)
+        Dim l_NewFilename As String = Path.Combine(Path.GetDirectoryName(m_Filename), p_KDNr & Path.GetExtension(m_Filename))
+        If p_KDNr.Length > 0 AndAlso Path.GetFileNameWithoutExtension(m_Filename) = l_OldKDNr AndAlso Not File.Exists(l_NewFilename) Then
+            File.Move(m_Filename, l_NewFilename)
+            m_Filename = l_NewFilename
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Sichert die übertragenen Positionen mit Datum und Aktion unter UGS-Ordner\Backup.
+    ''' </summary>
+    Public Sub Backup(ByVal p_Action As String, ByVal p_Articles As ListView)
+        Dim l_Directory As String = Path.Combine(GetRegKeyValue("Allgemein", "UGSHome", "C:\UGS"), "Backup")
+        Dim l_Backup As New UGSFile(Path.Combine(l_Directory, String.Format("{0:yyyyMMdd-HHmmss}_{1}_{2}", Now, NormalizeFilename(p_Action).Replace("\", "_"), GetFilename)))
+        Directory.CreateDirectory(l_Directory)
+        File.WriteAllText(l_Backup.GetPathAndFilename, CreateUGS_V_Satz(GetKDNr, GetAuftragsNr, p_Action))
+        l_Backup.Save(p_Articles)
+    End Sub
+End Class
 End Namespace
