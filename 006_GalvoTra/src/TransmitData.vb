@@ -387,7 +387,7 @@ Public Class TransmitData
         If l_LeiLa.ImportArticle(m_ArticleList, m_Action) Then
           MsgBox("Daten aus diesem Auftrag wurden erfolgreich in LeiLa übernommen")
         Else
-          MsgBox("Daten aus diesem Auftrag wurden erfolgreich in LeiLa übernommen")
+          MsgBox("Daten aus diesem Auftrag konnten nicht in LeiLa übernommen werden")
         End If
       Case Else
         l_MayMarkItemAsBooked = False
@@ -427,7 +427,11 @@ Public Class TransmitData
                                                      "<Keine Standard-Aktion>")
 
 
-    If l_DefaultAction = "<Keine Standard-Aktion>" Then     ' Do dialog
+    Dim l_Lieferant As ListViewItem = Nothing
+    ' DefaultAction must match the start of an action's text; without a match the dialog opens.
+    If l_DefaultAction <> "<Keine Standard-Aktion>" Then l_Lieferant = m_Actions.FindItemWithText(l_DefaultAction)
+
+    If IsNothing(l_Lieferant) Then     ' Do dialog
       m_Actions.Focus()
       ' Focusing the first action of the ascending list lets OK start without a click, since
       ' OKClick does nothing without a focused item.
@@ -438,11 +442,6 @@ Public Class TransmitData
 
       MyBase.ShowDialog()
     Else
-      Dim l_Lieferant As ListViewItem
-      l_Lieferant = New ListViewItem
-      ' DefaultAction must match the start of an action's text; Transfer needs an item, not
-      ' Nothing.
-      l_Lieferant = m_Actions.FindItemWithText(l_DefaultAction)
       Transfer(l_Lieferant)
     End If
   End Sub
