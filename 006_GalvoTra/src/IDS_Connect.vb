@@ -19,8 +19,8 @@ Public Class IDS_Connect
 	
 	Public Sub GetIDSConnectListing
 		Dim l_URLs(2) as String
-		l_URLs(0) = "https://shkgh20.shk-connect.de/services/AllgemeineAuskuenfte"
-		l_URLs(1) = "https://o-connect.de/services/AllgemeineAuskuenfte"
+		l_URLs(0) = GetDirectoryURL(1) & "/AllgemeineAuskuenfte"
+		l_URLs(1) = GetDirectoryURL(2) & "/AllgemeineAuskuenfte"
 		
 		Dim l_counter as Integer
 		' Both directory servers are queried for both branch IDs. Each failed request shows its
@@ -70,6 +70,13 @@ Public Class IDS_Connect
 		Next
 	End Sub
 	
+	''' <summary>
+	''' Basis-Adresse der Verzeichnis-Server 1 und 2 (Einstellung "IDS-Connect", "Verzeichnis1"/"Verzeichnis2").
+	''' </summary>
+	Public Shared Function GetDirectoryURL(p_Server As Integer) As String
+		Return Common.GetRegKeyValue("IDS-Connect", "Verzeichnis" & p_Server, IIf(p_Server = 1, "https://shkgh20.shk-connect.de/services", "https://o-connect.de/services"))
+	End Function
+	
 	Public Function GetUserID as String
 		Return m_UserID.Text
 	End Function
@@ -94,8 +101,8 @@ Public Class IDS_Connect
 		If p_IDSConnectID.Length =0 Then Return p_DefaultURL
 		
 		Dim l_URLs(2) as String
-		l_URLs(0) = "https://shkgh20.shk-connect.de/services/AnwenderIndividuelleAuskuenfte"
-		l_URLs(1) = "https://o-connect.de/services/AnwenderIndividuelleAuskuenfte"
+		l_URLs(0) = GetDirectoryURL(1) & "/AnwenderIndividuelleAuskuenfte"
+		l_URLs(1) = GetDirectoryURL(2) & "/AnwenderIndividuelleAuskuenfte"
 		
 		Dim l_Versionliste(2) as String
 		l_Versionliste(0) = "1.3"
