@@ -46,8 +46,8 @@ Public Class RestoreDatenDat
             l_Message = String.Format("Datei '{0}' wirklich wiederherstellen?", l_File)
 
             If (MsgBox(l_Message, MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Datei wiederherstellen...") = MsgBoxResult.Ok) Then
-                ' This File.Copy does not overwrite; if the scanner file exists it throws.
-                File.Copy(l_File, l_DatenDat)
+                ' An existing scanner file is overwritten.
+                File.Copy(l_File, l_DatenDat, True)
                 DialogResult = DialogResult.OK
             End If
         End If

@@ -47,7 +47,11 @@ Partial Public Class m_Auftragsliste
         m_AutoPreview = GetRegKeyValue("Allgemein", "AutoVorschau", "Ja") = "Ja"
 
         ' With AutoPreview a single click previews and a double click transfers. Without it, only
-        ' a double click previews.
+        ' a double click previews. InitClass runs again after the settings dialog, so the handlers
+        ' of the previous run are removed first.
+        RemoveHandler m_Auftraege.Click, AddressOf M_AuftraegeClicked
+        RemoveHandler m_Auftraege.DoubleClick, AddressOf FileTransferToolStripMenuItemClick
+        RemoveHandler m_Auftraege.DoubleClick, AddressOf M_AuftraegeClicked
         If m_AutoPreview Then
             AddHandler m_Auftraege.Click, AddressOf M_AuftraegeClicked
             AddHandler m_Auftraege.DoubleClick, AddressOf FileTransferToolStripMenuItemClick

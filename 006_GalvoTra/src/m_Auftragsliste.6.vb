@@ -602,9 +602,9 @@ Partial Public Class m_Auftragsliste
         For item = Me.CurrRow To m_Preview.Items.Count - 1
             ' do not print overlapping columns
             If offset_y + currentHeight + currentHeight > e.PageBounds.Height Then
-                ' Resume point for the next PrintPage call; the rows from CurrRow on are printed
-                ' again on the following page.
-                Me.CurrRow = item - 1
+                ' Resume point for the next PrintPage call: this row is the first one of the
+                ' following page.
+                Me.CurrRow = item
                 e.HasMorePages = True
                 Exit For
             End If
@@ -617,12 +617,11 @@ Partial Public Class m_Auftragsliste
                 For Each CurText In m_Preview.Items(item).SubItems
 
 
-                    ' This writes back into the preview item itself, so the "--> " marker is
-                    ' removed from the list on screen too, not only from the printout.
-                    CurText.Text = Replace(CurText.Text, "--> ", "")
-                    currentHeight = CInt(Math.Max(currentHeight, g.MeasureString(CurText.Text, font, ColWidth(leftInc)).Height))
+                    ' The "--> " marker is left out of the printout only; the list on screen keeps it.
+                    drstr = Replace(CurText.Text, "--> ", "")
+                    currentHeight = CInt(Math.Max(currentHeight, g.MeasureString(drstr, font, ColWidth(leftInc)).Height))
                     rectangleF = New RectangleF(ColXPosition(leftInc), offset_y, ColWidth(leftInc), currentHeight)
-                    g.DrawString(CurText.Text, font, headingbrush, rectangleF)
+                    g.DrawString(drstr, font, headingbrush, rectangleF)
                     leftInc = leftInc + 1
                 Next CurText
                 offset_y = offset_y + (currentHeight + heightInc)
@@ -634,6 +633,8 @@ Partial Public Class m_Auftragsliste
         If e.HasMorePages = True Then Exit Sub
         ' do not print overlapping columns
         If offset_y + currentHeight + currentHeight > e.PageBounds.Height Then
+            ' All rows are printed, so the next page holds only the total.
+            Me.CurrRow = m_Preview.Items.Count
             e.HasMorePages = True
             Exit Sub
         End If
