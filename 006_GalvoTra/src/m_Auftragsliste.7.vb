@@ -254,7 +254,7 @@ Partial Public Class m_Auftragsliste
 			If l_Datanorm.JumboValueExists(2, JumboName) Then
 				MsgBox("Die Jumbo-Nr '" & JumboName & "' existiert bereits - bitte ändern!")
 				JumboName = ""
-			ElseIf l_Datanorm.JumboValueExists(2, JumboDescription) Then
+			ElseIf l_Datanorm.JumboValueExists(6, JumboDescription) Then
 				MsgBox("Die Beschreibung '" & JumboDescription & "' existiert bereits - bitte ändern!")
 				JumboDescription = ""
 			End If
