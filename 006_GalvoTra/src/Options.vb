@@ -731,6 +731,7 @@ Partial Public Class Options
 			If IsNothing(m_NetoCtl) Then
 				m_NetoCtl = New AxNETOLib.AxNetoCtl()
 				m_NetoCtl.CreateControl()
+				AddHandler m_NetoCtl.OnProgress, AddressOf NetO_Progress
 				CType(m_NetoCtl, System.ComponentModel.ISupportInitialize).BeginInit()
 				InitNetO()
 				CType(m_NetoCtl, System.ComponentModel.ISupportInitialize).EndInit()
@@ -744,10 +745,9 @@ Partial Public Class Options
 				MsgBox("COM-Port konnte nicht initialisiert!", MsgBoxStyle.Exclamation)
 				Exit Sub
 			End If
-			' Mid is 1-based, so this takes everything from the fourth character. For example,
-			' "COM3" gives 3 and "COM12" gives 12. A non-numeric remainder throws and is caught
-			' below.
-			m_NetoCtl.COMport = Convert.ToInt16(Mid(m_ComPort.Text, 4))
+			' The port number is the trailing number of the name. For example, "COM3" gives 3 and
+			' "/dev/ttyS0" gives 0. A name without one throws and is caught below.
+			m_NetoCtl.COMport = Convert.ToInt16(System.Text.RegularExpressions.Regex.Match(m_ComPort.Text, "\d+$").Value)
 		Catch ex As Exception
 			MsgBox("COM-Port nicht vorhanden oder NetO.Dll nicht registriert - bitte prüfen!" & vbCrLf & vbCrLf & ex.Message & vbCrLf & vbCrLf & ex.StackTrace, MsgBoxStyle.Exclamation)
 			Exit Sub
@@ -844,7 +844,7 @@ Partial Public Class Options
 				' Skips the copy when the backup folder equals the order folder, compared
 				' case-insensitively and including the trailing backslash.
 				If m_NetOBackupPath.Text.Length > 0 And Not (m_NetOBackupPath.Text.ToUpper() = UgsHome.ToUpper()) Then
-					FileCopy(DatenDatFile.ToUpper(), BackupFile)
+					FileCopy(DatenDatFile, BackupFile)
 				End If
 			End If
 		End If
