@@ -782,7 +782,7 @@ Public Class KlarPrisApi
     ' on it.
     Me.GetWholesalers()
 
-    m_ResultDataGridView.DataSource = Me
+    m_ResultDataGridView.DataSource = m_DataCache
   End Sub
   ''' <summary>
   ''' Same as the first constructor, with the credentials given first.

@@ -1,0 +1,120 @@
+Namespace GalvoTra
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class KlarPris
+    Inherits System.Windows.Forms.Form
+
+    'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Wird vom Windows Form-Designer benötigt.
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.m_SplitContainer = New System.Windows.Forms.SplitContainer()
+        Me.m_Orders = New System.Windows.Forms.DataGridView()
+        Me.m_Positions = New System.Windows.Forms.DataGridView()
+        Me.m_StatusStrip = New System.Windows.Forms.StatusStrip()
+        Me.m_StatusLabel = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.m_ProgressBar = New System.Windows.Forms.ToolStripProgressBar()
+        CType(Me.m_SplitContainer, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.m_SplitContainer.Panel1.SuspendLayout()
+        Me.m_SplitContainer.Panel2.SuspendLayout()
+        Me.m_SplitContainer.SuspendLayout()
+        CType(Me.m_Orders, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.m_Positions, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.m_StatusStrip.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'm_SplitContainer
+        '
+        Me.m_SplitContainer.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.m_SplitContainer.Location = New System.Drawing.Point(0, 0)
+        Me.m_SplitContainer.Name = "m_SplitContainer"
+        Me.m_SplitContainer.Orientation = System.Windows.Forms.Orientation.Horizontal
+        Me.m_SplitContainer.Panel1.Controls.Add(Me.m_Orders)
+        Me.m_SplitContainer.Panel2.Controls.Add(Me.m_Positions)
+        Me.m_SplitContainer.Size = New System.Drawing.Size(884, 539)
+        Me.m_SplitContainer.SplitterDistance = 180
+        Me.m_SplitContainer.TabIndex = 0
+        '
+        'm_Orders
+        '
+        Me.m_Orders.AllowUserToAddRows = False
+        Me.m_Orders.AllowUserToDeleteRows = False
+        Me.m_Orders.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
+        Me.m_Orders.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.m_Orders.MultiSelect = False
+        Me.m_Orders.Name = "m_Orders"
+        Me.m_Orders.ReadOnly = True
+        Me.m_Orders.RowHeadersVisible = False
+        Me.m_Orders.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.m_Orders.TabIndex = 0
+        AddHandler Me.m_Orders.SelectionChanged, AddressOf Me.OrdersSelectionChanged
+        '
+        'm_Positions
+        '
+        Me.m_Positions.AllowUserToAddRows = False
+        Me.m_Positions.AllowUserToDeleteRows = False
+        Me.m_Positions.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
+        Me.m_Positions.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.m_Positions.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.m_Positions.Name = "m_Positions"
+        Me.m_Positions.ReadOnly = True
+        Me.m_Positions.RowHeadersVisible = False
+        Me.m_Positions.TabIndex = 1
+        '
+        'm_StatusStrip
+        '
+        Me.m_StatusStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.m_StatusLabel, Me.m_ProgressBar})
+        Me.m_StatusStrip.Name = "m_StatusStrip"
+        Me.m_StatusStrip.TabIndex = 1
+        '
+        'm_StatusLabel
+        '
+        Me.m_StatusLabel.Name = "m_StatusLabel"
+        Me.m_StatusLabel.Spring = True
+        Me.m_StatusLabel.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'm_ProgressBar
+        '
+        Me.m_ProgressBar.Name = "m_ProgressBar"
+        Me.m_ProgressBar.Size = New System.Drawing.Size(200, 16)
+        '
+        'KlarPris
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(884, 561)
+        Me.Controls.Add(Me.m_SplitContainer)
+        Me.Controls.Add(Me.m_StatusStrip)
+        Me.Name = "KlarPris"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "KlarPris - Aufträge"
+        AddHandler Me.Load, AddressOf Me.KlarPrisLoad
+        Me.m_SplitContainer.Panel1.ResumeLayout(False)
+        Me.m_SplitContainer.Panel2.ResumeLayout(False)
+        CType(Me.m_SplitContainer, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.m_SplitContainer.ResumeLayout(False)
+        CType(Me.m_Orders, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.m_Positions, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.m_StatusStrip.ResumeLayout(False)
+        Me.m_StatusStrip.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Private m_SplitContainer As System.Windows.Forms.SplitContainer
+    Private m_Orders As System.Windows.Forms.DataGridView
+    Private m_Positions As System.Windows.Forms.DataGridView
+    Private m_StatusStrip As System.Windows.Forms.StatusStrip
+    Private m_StatusLabel As System.Windows.Forms.ToolStripStatusLabel
+    Private m_ProgressBar As System.Windows.Forms.ToolStripProgressBar
+End Class
+End Namespace
