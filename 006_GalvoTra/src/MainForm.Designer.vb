@@ -24,6 +24,7 @@ Partial Class MainForm
         Me.m_RemoteSupportItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_CloseItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_NotifyIcon = New System.Windows.Forms.NotifyIcon(Me.components)
+        Me.m_OrderCheckTimer = New System.Windows.Forms.Timer(Me.components)
         Me.m_Menu.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -90,6 +91,10 @@ Partial Class MainForm
         Me.m_NotifyIcon.Visible = True
         AddHandler Me.m_NotifyIcon.DoubleClick, AddressOf Me.NotifyIconDoubleClick
         '
+        'm_OrderCheckTimer
+        '
+        AddHandler Me.m_OrderCheckTimer.Tick, AddressOf Me.CheckForNewOrders
+        '
         'MainForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -118,5 +123,6 @@ Partial Class MainForm
     Private m_RemoteSupportItem As System.Windows.Forms.ToolStripMenuItem
     Private m_CloseItem As System.Windows.Forms.ToolStripMenuItem
     Private m_NotifyIcon As System.Windows.Forms.NotifyIcon
+    Private m_OrderCheckTimer As System.Windows.Forms.Timer
 End Class
 End Namespace

@@ -24,6 +24,28 @@ Public Partial Class MainForm
         m_LoLaCatalogueItem.Enabled = l_UseLoLa
         m_LoLaDatanormItem.Enabled = l_UseLoLa
         m_LoLaAdministrationItem.Enabled = l_UseLoLa
+        ' "Automatische Prüfung nach neuen Aufträgen" alle "Prüfintervall" Sekunden.
+        m_OrderCheckTimer.Interval = Math.Max(1, CInt(Val(GetRegKeyValue("Allgemein", "TimeIntervall", "5")))) * 1000
+        m_OrderCheckTimer.Enabled = (GetRegKeyValue("Allgemein", "UseLaFu", "Ja") = "Ja") AndAlso (GetRegKeyValue("Allgemein", "Convert", "Ja") = "Ja")
+    End Sub
+
+    ''' <summary>
+    ''' Liegt die Scanner-Datei vor, wird sie nach den Konverter-Einstellungen ein Auftrag im
+    ''' UGS-Ordner und kommt ins Archiv (ImportExportConverter.ConvertToUGS).
+    ''' </summary>
+    Public Sub CheckForNewOrders(sender As Object, e As EventArgs)
+        Dim l_ScannerFile As String = GetRegKeyValue("Allgemein", "ScanndyTXT", "C:\UGS\DATEN.DAT")
+        If Not IO.File.Exists(l_ScannerFile) Then Exit Sub
+        m_OrderCheckTimer.Stop()
+        Try
+            Using l_Converter As New ImportExportConverter(l_ScannerFile)
+                Dim l_Order As String = l_Converter.ConvertToUGS()
+                If l_Order.Length > 0 Then NotifyMe(String.Format("Neuer Auftrag '{0}' aus der Scanner-Datei", IO.Path.GetFileName(l_Order)), "", ToolTipIcon.Info, 300)
+            End Using
+        Catch ex As Exception
+            LogMessage("CheckForNewOrders: " & ex.Message, "")
+        End Try
+        m_OrderCheckTimer.Start()
     End Sub
 
     ''' <summary>
