@@ -148,9 +148,8 @@ Partial Public Class Options
 		m_InitComplete = True
 		InitHauptlager()
 		If Not m_AdminMode.Checked Then
-			' Index 3 is the SQL admin tab in the designer's tab order. Reordering the tabs
-			' changes which page is removed here.
-			TabControl.TabPages.RemoveAt(3)
+			' Removed by reference, so a second InitValues ("Übernehmen") removes nothing more.
+			TabControl.TabPages.Remove(m_LeiLaSqlAdmin)
 		End If
 	End Sub
 	
