@@ -271,7 +271,8 @@ Public Class WebServer
 
 
     Public Sub New()
-        m_RootUri = "http://+:80/"
+        ' Adresse und Port aus der Einstellung, z.B. "http://+:80/" für alle Netzwerk-Adressen.
+        m_RootUri = Common.GetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "WebAccessURL", "http://127.0.0.1:8080/")
 
         ' Create a http listener 
         m_HttpListener = New HttpListener()
@@ -817,7 +818,8 @@ Public Class WebServer
                 Me.m_IsActive = False
             End Try
 
-        Loop
+            ' Ends when web access is off, the listener failed or Stop was called.
+        Loop While m_Options.UseWebAccess And Me.m_IsActive And Not Me.m_WebAccess.CancellationPending
     End Sub
 
     Public Sub SendInfoOnProgressChanged(sender As Object, e As ComponentModel.ProgressChangedEventArgs)
