@@ -19,12 +19,15 @@ Partial Class MainForm
         Me.m_LoLaCatalogueItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_LoLaDatanormItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_LoLaAdministrationItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.m_LeiLaDatanormItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.m_ReferenzArtikelItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_OptionsItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_HelpItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_RemoteSupportItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_CloseItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_NotifyIcon = New System.Windows.Forms.NotifyIcon(Me.components)
         Me.m_OrderCheckTimer = New System.Windows.Forms.Timer(Me.components)
+        Me.m_DatanormTimer = New System.Windows.Forms.Timer(Me.components)
         Me.m_Menu.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -35,7 +38,7 @@ Partial Class MainForm
         '
         'm_ProgramMenu
         '
-        Me.m_ProgramMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.m_LoLaCatalogueItem, Me.m_LoLaDatanormItem, Me.m_LoLaAdministrationItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_OptionsItem, Me.m_HelpItem, Me.m_RemoteSupportItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_CloseItem})
+        Me.m_ProgramMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.m_LoLaCatalogueItem, Me.m_LoLaDatanormItem, Me.m_LoLaAdministrationItem, Me.m_LeiLaDatanormItem, Me.m_ReferenzArtikelItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_OptionsItem, Me.m_HelpItem, Me.m_RemoteSupportItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_CloseItem})
         Me.m_ProgramMenu.Name = "m_ProgramMenu"
         Me.m_ProgramMenu.Text = "&Lagerfuchs"
         '
@@ -59,6 +62,18 @@ Partial Class MainForm
         Me.m_LoLaAdministrationItem.Tag = LoLa.LoLaView.Administration
         Me.m_LoLaAdministrationItem.Text = "LoLa-&Administration"
         AddHandler Me.m_LoLaAdministrationItem.Click, AddressOf Me.LoLaViewClick
+        '
+        'm_LeiLaDatanormItem
+        '
+        Me.m_LeiLaDatanormItem.Name = "m_LeiLaDatanormItem"
+        Me.m_LeiLaDatanormItem.Text = "Lei&La-Datanorm"
+        AddHandler Me.m_LeiLaDatanormItem.Click, AddressOf Me.LeiLaDatanormClick
+        '
+        'm_ReferenzArtikelItem
+        '
+        Me.m_ReferenzArtikelItem.Name = "m_ReferenzArtikelItem"
+        Me.m_ReferenzArtikelItem.Text = "&Referenzartikel"
+        AddHandler Me.m_ReferenzArtikelItem.Click, AddressOf Me.ReferenzArtikelClick
         '
         'm_OptionsItem
         '
@@ -95,6 +110,12 @@ Partial Class MainForm
         '
         AddHandler Me.m_OrderCheckTimer.Tick, AddressOf Me.CheckForNewOrders
         '
+        'm_DatanormTimer
+        '
+        Me.m_DatanormTimer.Interval = 60000
+        Me.m_DatanormTimer.Enabled = True
+        AddHandler Me.m_DatanormTimer.Tick, AddressOf Me.DatanormScheduleTick
+        '
         'MainForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -124,5 +145,8 @@ Partial Class MainForm
     Private m_CloseItem As System.Windows.Forms.ToolStripMenuItem
     Private m_NotifyIcon As System.Windows.Forms.NotifyIcon
     Private m_OrderCheckTimer As System.Windows.Forms.Timer
+    Private m_LeiLaDatanormItem As System.Windows.Forms.ToolStripMenuItem
+    Private m_ReferenzArtikelItem As System.Windows.Forms.ToolStripMenuItem
+    Private m_DatanormTimer As System.Windows.Forms.Timer
 End Class
 End Namespace

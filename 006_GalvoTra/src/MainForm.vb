@@ -14,6 +14,30 @@ Public Partial Class MainForm
     Public Sub MainFormLoad(sender As Object, e As EventArgs)
         If GetRegKeyValue("Allgemein", "IconifyMe", "Ja") = "Ja" Then Me.WindowState = FormWindowState.Minimized
         EnableModules()
+        If GetRegKeyValue("Allgemein", "UseLicenseCheck", "Ja") = "Ja" Then CheckLicenseAndUpdate()
+    End Sub
+
+    ''' <summary>
+    ''' Fragt die Lizenz-Bibliothek nach dem Lizenzstatus und nach einem Update; ein angebotenes
+    ''' Update zeigt UpdateInfo.
+    ''' </summary>
+    Private Sub CheckLicenseAndUpdate()
+        Dim l_Product As String = Me.GetType.Assembly.GetName.Name
+        Dim l_License As New BraroLor.MyLicenseDLL.MyLicenseDLL(l_Product, Nothing)
+        l_License.checkLicense(l_Product, "")
+        Select Case l_License.GetStatusCode()
+            Case 1
+                MsgBox("Ihre Lizenz '" & l_License.GetSerNo() & "' ist abgelaufen!", MsgBoxStyle.Exclamation, "MITETOR-Lagerfuchs - Lizenz")
+            Case 2
+                MsgBox("Die Lizenz-Nr '" & l_License.GetSerNo() & "' ist ungültig!", MsgBoxStyle.Exclamation, "MITETOR-Lagerfuchs - Lizenz")
+            Case 3
+                MsgBox("Keine Online-Verbindung - die Lizenz konnte nicht geprüft werden!", MsgBoxStyle.Exclamation, "MITETOR-Lagerfuchs - Lizenz")
+        End Select
+        Dim l_Update As String() = l_License.mitetorUpdate(l_Product, Me.GetType.Assembly.GetName.Version.ToString)
+        If l_Update(1).Length > 0 Then
+            Dim l_UpdateInfo As New UpdateInfo(l_Product, l_Update)
+            l_UpdateInfo.ShowDialog()
+        End If
     End Sub
 
     ''' <summary>
@@ -24,6 +48,8 @@ Public Partial Class MainForm
         m_LoLaCatalogueItem.Enabled = l_UseLoLa
         m_LoLaDatanormItem.Enabled = l_UseLoLa
         m_LoLaAdministrationItem.Enabled = l_UseLoLa
+        m_LeiLaDatanormItem.Enabled = (GetRegKeyValue("Allgemein", "MITETOR-LeiLaVerwenden", "Nein") = "Ja")
+        m_ReferenzArtikelItem.Enabled = (GetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UseForeignBindings", "Nein") = "Ja")
         ' "Automatische Prüfung nach neuen Aufträgen" alle "Prüfintervall" Sekunden.
         m_OrderCheckTimer.Interval = Math.Max(1, CInt(Val(GetRegKeyValue("Allgemein", "TimeIntervall", "5")))) * 1000
         m_OrderCheckTimer.Enabled = (GetRegKeyValue("Allgemein", "UseLaFu", "Ja") = "Ja") AndAlso (GetRegKeyValue("Allgemein", "Convert", "Ja") = "Ja")
@@ -78,9 +104,70 @@ Public Partial Class MainForm
     Public Function RunAutoDatanormUpdate(p_Date As Date) As Boolean
         If m_DatanormUpdateRunning Then Return False
         m_DatanormUpdateRunning = True
-        m_DatanormUpdateRunning = False
+        Dim l_Update As New System.Threading.Thread(Sub() DatanormUpdate(p_Date))
+        l_Update.IsBackground = True
+        l_Update.Start()
         Return True
     End Function
+
+    ''' <summary>
+    ''' Spielt für jeden LeiLa-Lieferanten die Dateien ein, die der Datanorm Download Manager nach
+    ''' p_Date in den Ordner mit dem Kürzel des Lieferanten geladen hat (auch gepackt): erst Artikel,
+    ''' dann Rabatte, dann Preise.
+    ''' </summary>
+    Private Sub DatanormUpdate(p_Date As Date)
+        Dim l_Start As Date = Now
+        Try
+            Dim l_LeiLa As New MitetorLeiLa.LeiLa("", False)
+            Dim l_DownloadPath As String = GetProductRegKeyValue("DatanormDownloadManager", "System", "Downloadverzeichnis", GetRegKeyValue("Allgemein", "UGSHome", "C:\UGS") & "\Datanorm")
+            For Each l_Lieferant As DataRow In l_LeiLa.RunQuery("SELECT ID, Kürzel FROM Lieferanten;").Rows
+                Dim l_Path As String = l_DownloadPath & "\" & l_Lieferant("Kürzel").ToString
+                If Not IO.Directory.Exists(l_Path) Then Continue For
+                Dim l_Files As List(Of DatanormFile) = New DatanormFile().GetDatanormFiles(l_Path, p_Date)
+                l_Files.Sort(AddressOf DatanormFile.SortFiles)
+                For Each l_Type As String In {"DATANORM", "RABATTE", "DATPREIS"}
+                    For Each l_File As DatanormFile In l_Files.FindAll(Function(f) f.GetFileType = l_Type)
+                        LogMessage("Datanorm-Update: " & l_File.GetFilename, "")
+                        Select Case l_Type
+                            Case "DATANORM"
+                                l_LeiLa.ImportDatanorm(l_File.GetFilename, l_Lieferant("ID").ToString)
+                            Case "RABATTE"
+                                l_LeiLa.ImportDatanormRabatte(l_File.GetFilename, l_Lieferant("ID").ToString)
+                            Case Else
+                                l_LeiLa.ImportDatanormPreise(l_File.GetFilename, l_Lieferant("ID").ToString)
+                        End Select
+                    Next
+                Next
+            Next
+            SetRegKeyValue("Allgemein", "LeiLaDatanormLastUpdate", l_Start.ToString)
+            If Me.IsHandleCreated Then Me.BeginInvoke(Sub() NotifyMe("Datanorm-Update abgeschlossen.", "", ToolTipIcon.Info, 3000))
+        Catch ex As Exception
+            LogMessage("Datanorm-Update: " & ex.Message, "")
+        Finally
+            m_DatanormUpdateRunning = False
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Startet einmal am Tag nach der "Startzeit für Datanorm-Update" die Aktualisierung mit den
+    ''' Dateien seit der letzten.
+    ''' </summary>
+    Public Sub DatanormScheduleTick(sender As Object, e As EventArgs)
+        If GetRegKeyValue("Allgemein", "DoLeiLaDatanormUpdate", "Nein") <> "Ja" Then Exit Sub
+        Dim l_Start As Date = Today.Add(TimeSpan.Parse(GetRegKeyValue("Allgemein", "LeiLaDatanormUpdateSchedule", "12:00:00")))
+        Dim l_LastUpdate As Date = Date.Parse(GetRegKeyValue("Allgemein", "LeiLaDatanormLastUpdate", Date.MinValue.ToString))
+        If Now >= l_Start AndAlso l_LastUpdate < l_Start Then RunAutoDatanormUpdate(l_LastUpdate)
+    End Sub
+
+    Public Sub LeiLaDatanormClick(sender As Object, e As EventArgs)
+        Dim l_LeiLaDatanorm As New LeiLaDatanorm
+        l_LeiLaDatanorm.Show()
+    End Sub
+
+    Public Sub ReferenzArtikelClick(sender As Object, e As EventArgs)
+        Dim l_ReferenzArtikel As New ReferenzArtikel
+        l_ReferenzArtikel.Show()
+    End Sub
 
     Public Sub OptionsClick(sender As Object, e As EventArgs)
         Dim l_Options As New Options
