@@ -24,6 +24,27 @@ Public Class Net0
 #End Region
 
     ''' <summary>
+    ''' Reads the NetO settings that the options dialog writes, creates the control and attaches
+    ''' its events, so the waits in Download and Upload end on its final protocol message.
+    ''' </summary>
+    Public Sub New()
+        m_ComPort = Common.GetRegKeyValue("System\NetO", "Comport", "")
+        m_Baudrate = Common.GetRegKeyValue("System\NetO", "Baudrate", "115200")
+        m_ByteSize = Common.GetRegKeyValue("System\NetO", "Datenbits", "8")
+        m_Parity = Common.GetRegKeyValue("System\NetO", "Parity", "Keine")
+        m_StopBits = Common.GetRegKeyValue("System\NetO", "Stopbits", "1")
+        m_DeviceProtocol = Common.GetRegKeyValue("System\NetO", "Protocol", "Kein IrDA")
+        m_PollTimeout = Common.GetRegKeyValue("System\NetO", "Timeout", "10000")
+        m_UseNetO = (Common.GetRegKeyValue("System\NetO", "UseNetO", "Nein") = "Ja")
+        m_NetOBackupPath = Common.GetRegKeyValue("System\NetO", "BackupPath", "")
+        m_NetoCtl = New NetoCtlClass
+        AddHandler m_NetoCtl.ShowPoll, AddressOf NetO_ShowPoll
+        AddHandler m_NetoCtl.Progress, AddressOf NetO_ShowProgress
+        AddHandler m_NetoCtl.ProtocolMessage, AddressOf NetO_Protocol
+        InitNetO()
+    End Sub
+
+    ''' <summary>
     ''' Counts the names parsed from "Receiving file ... complete" messages since the last Download.
     ''' </summary>
     ReadOnly Property NoOfFilesReceived
@@ -174,7 +195,7 @@ Public Class Net0
             Select Case DeviceProtocol
                 Case "Kein IrDA"
                     m_NetoCtl.IrDADevice = NETOLib.enumIRDADev.undefinedIRDADev
-                Case "Litelink"
+                Case "Litelink", "Litelink "
                     m_NetoCtl.IrDADevice = NETOLib.enumIRDADev.liteLink
                 Case "Tekram"
                     m_NetoCtl.IrDADevice = NETOLib.enumIRDADev.tekram

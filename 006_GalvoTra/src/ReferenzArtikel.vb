@@ -106,9 +106,11 @@ Public Class ReferenzArtikel
                     End If
 
                 Case 1
-                    Dim strCmd = String.Format("Insert into ForeignBindings Values(0, '{0}', '{1}');",
+                    Dim strCmd = String.Format("Insert into ForeignBindings Values('{0}', '{1}', '{2}');",
                                                editedGridView.Cells(e.ColumnIndex - 1).Value.ToString,
-                                               editedGridView.Cells(e.ColumnIndex).Value.ToString)
+                                               editedGridView.Cells(e.ColumnIndex).Value.ToString,
+                                               Convert.ToString(editedGridView.Cells(e.ColumnIndex + 1).Value))
+                    m_LoLa.ExecuteNonQuery(strCmd)
             End Select
             Return
         End If
@@ -124,9 +126,11 @@ Public Class ReferenzArtikel
                 End If
 
             Case 1
-                Dim strCmd = String.Format("REPLACE into ForeignBindings Values(0, '{0}', '{1}');",
+                Dim strCmd = String.Format("REPLACE into ForeignBindings Values('{0}', '{1}', '{2}');",
                                            editedGridView.Cells(e.ColumnIndex - 1).Value.ToString,
-                                           editedGridView.Cells(e.ColumnIndex).Value.ToString)
+                                           editedGridView.Cells(e.ColumnIndex).Value.ToString,
+                                           Convert.ToString(editedGridView.Cells(e.ColumnIndex + 1).Value))
+                m_LoLa.ExecuteNonQuery(strCmd)
 
         End Select
     End Sub
@@ -208,7 +212,12 @@ Public Class ReferenzArtikel
     End Sub
 
     Public Sub DeleteClicked(sender As Object, e As EventArgs) Handles DeleteToolStripMenuItem.Click
-
+        ' The rows of the selected cells leave the grid; Save writes the table without them.
+        Dim selectedRows = dgv_ForeignBindings.SelectedCells.Cast(Of DataGridViewCell).Select(Function(c) c.OwningRow).Distinct().Where(Function(r) Not r.IsNewRow).ToList()
+        If selectedRows.Count = 0 OrElse MsgBox("Diese Daten wirklich löschen?", vbYesNo Or vbQuestion, "Daten löschen...") = MsgBoxResult.No Then Exit Sub
+        For Each selectedRow As DataGridViewRow In selectedRows
+            dgv_ForeignBindings.Rows.Remove(selectedRow)
+        Next
     End Sub
 
     Public Sub UploadToScanner(sender As Object, e As EventArgs) Handles ScannerUploadToolStripMenuItem.Click
