@@ -5,6 +5,7 @@ Namespace GalvoTra
 ''' </summary>
 Public Partial Class MainForm
     Private m_DatanormUpdateRunning As Boolean
+    Private m_WebServer As WebServer
 
     Public Sub New()
         InitializeComponent()
@@ -53,6 +54,14 @@ Public Partial Class MainForm
         ' "Automatische Prüfung nach neuen Aufträgen" alle "Prüfintervall" Sekunden.
         m_OrderCheckTimer.Interval = Math.Max(1, CInt(Val(GetRegKeyValue("Allgemein", "TimeIntervall", "5")))) * 1000
         m_OrderCheckTimer.Enabled = (GetRegKeyValue("Allgemein", "UseLaFu", "Ja") = "Ja") AndAlso (GetRegKeyValue("Allgemein", "Convert", "Ja") = "Ja")
+        ' Der Web-Server läuft, solange "Web-Server aktivieren" eingestellt ist.
+        Dim l_UseWebAccess As Boolean = (GetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UseWebAccess", "Nein") = "Ja")
+        If l_UseWebAccess AndAlso (m_WebServer Is Nothing OrElse Not m_WebServer.IsRunning) Then
+            m_WebServer = New WebServer
+            m_WebServer.Start()
+        ElseIf Not l_UseWebAccess AndAlso m_WebServer IsNot Nothing Then
+            m_WebServer.Stop()
+        End If
     End Sub
 
     ''' <summary>
