@@ -16,6 +16,7 @@ Partial Class MainForm
         Me.components = New System.ComponentModel.Container()
         Me.m_Menu = New System.Windows.Forms.MenuStrip()
         Me.m_ProgramMenu = New System.Windows.Forms.ToolStripMenuItem()
+        Me.m_OrdersItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_LoLaCatalogueItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_LoLaDatanormItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_LoLaAdministrationItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -38,9 +39,15 @@ Partial Class MainForm
         '
         'm_ProgramMenu
         '
-        Me.m_ProgramMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.m_LoLaCatalogueItem, Me.m_LoLaDatanormItem, Me.m_LoLaAdministrationItem, Me.m_LeiLaDatanormItem, Me.m_ReferenzArtikelItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_OptionsItem, Me.m_HelpItem, Me.m_RemoteSupportItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_CloseItem})
+        Me.m_ProgramMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.m_OrdersItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_LoLaCatalogueItem, Me.m_LoLaDatanormItem, Me.m_LoLaAdministrationItem, Me.m_LeiLaDatanormItem, Me.m_ReferenzArtikelItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_OptionsItem, Me.m_HelpItem, Me.m_RemoteSupportItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_CloseItem})
         Me.m_ProgramMenu.Name = "m_ProgramMenu"
         Me.m_ProgramMenu.Text = "&Lagerfuchs"
+        '
+        'm_OrdersItem
+        '
+        Me.m_OrdersItem.Name = "m_OrdersItem"
+        Me.m_OrdersItem.Text = "&Aufträge"
+        AddHandler Me.m_OrdersItem.Click, AddressOf Me.OrdersClick
         '
         'm_LoLaCatalogueItem
         '
@@ -136,6 +143,7 @@ Partial Class MainForm
 
     Private m_Menu As System.Windows.Forms.MenuStrip
     Private m_ProgramMenu As System.Windows.Forms.ToolStripMenuItem
+    Private m_OrdersItem As System.Windows.Forms.ToolStripMenuItem
     Private m_LoLaCatalogueItem As System.Windows.Forms.ToolStripMenuItem
     Private m_LoLaDatanormItem As System.Windows.Forms.ToolStripMenuItem
     Private m_LoLaAdministrationItem As System.Windows.Forms.ToolStripMenuItem

@@ -49,6 +49,7 @@ Public Partial Class MainForm
         m_LoLaCatalogueItem.Enabled = l_UseLoLa
         m_LoLaDatanormItem.Enabled = l_UseLoLa
         m_LoLaAdministrationItem.Enabled = l_UseLoLa
+        m_OrdersItem.Enabled = (GetRegKeyValue("Allgemein", "UseLaFu", "Ja") = "Ja")
         m_LeiLaDatanormItem.Enabled = (GetRegKeyValue("Allgemein", "MITETOR-LeiLaVerwenden", "Nein") = "Ja")
         m_ReferenzArtikelItem.Enabled = (GetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UseForeignBindings", "Nein") = "Ja")
         ' "Automatische Prüfung nach neuen Aufträgen" alle "Prüfintervall" Sekunden.
@@ -176,6 +177,14 @@ Public Partial Class MainForm
     Public Sub ReferenzArtikelClick(sender As Object, e As EventArgs)
         Dim l_ReferenzArtikel As New ReferenzArtikel
         l_ReferenzArtikel.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Die Auftragsliste; ohne LeiLa zeigt sie das KlarPris-Fenster (m_Auftragsliste.ShowDialog).
+    ''' </summary>
+    Public Sub OrdersClick(sender As Object, e As EventArgs)
+        Dim l_Orders As New m_Auftragsliste
+        l_Orders.ShowDialog()
     End Sub
 
     Public Sub OptionsClick(sender As Object, e As EventArgs)
