@@ -745,9 +745,11 @@ Partial Public Class Booking
                                                                 l_LieferantAlpha}, 0)
                 End If
 
-                ' For LoLa the short code is not looked up, so column 6 holds the incoming column
-                ' 2 text unchanged.
+                ' For LoLa the short code is looked up in its Lieferanten table (hkz -> id).
                 If Me.m_Options.UseLoLa Then
+                    For Each l_LoLaLieferant As DataRow In m_LoLa.ExecuteQuery("SELECT id, hkz FROM Lieferanten;").Rows
+                        If l_LoLaLieferant("hkz").ToString = l_Article.SubItems(2).Text Then l_LieferantAlpha = l_LoLaLieferant("id").ToString
+                    Next
                     l_NewArticle = New ListViewItem(New String() {l_ArtikelNr, _
                                                                 l_Article.SubItems(1).Text, _
                                                                 "", _
@@ -1000,7 +1002,7 @@ Partial Public Class Booking
         l_Result = New List(Of String)
 
         ' Source-Lager auf das Inventurlager einstellen
-        ll_Hauptlagernummer = GetProductRegKeyValue("MelroTra", "Lager", "Hauptlager", "")
+        ll_Hauptlagernummer = GetProductRegKeyValue("MITETOR-LeiLa", "Lager", "Hauptlager", "")
 
         Me.m_BackgroundBookingInProgress = True
         ' Every early exit clears m_BackgroundBookingInProgress again.
