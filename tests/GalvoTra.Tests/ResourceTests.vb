@@ -1,5 +1,8 @@
 Imports Xunit
 
+' The tests share one registry (Mono: $HOME/.mono/registry), so they run one after another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The program's images and texts come from its embedded resources.
 ''' </summary>
