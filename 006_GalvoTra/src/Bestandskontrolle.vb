@@ -33,6 +33,9 @@ Public Class Bestandskontrolle
         ' An empty file name means no order file was built. GetFilename returns it unchanged when
         ' the form is cancelled or no row has a Bedarf above 0.
         m_FileName = ""
+
+        ' Bestellbedarf ermitteln und anzeigen
+        InitBedarfsTabelle(BedarfErmitteln())
     End Sub
     ''' <summary>
     ''' Ermitteln des Bestellbedarfs für alle Artikel, bei denen der Mindestbestand größer als 0 ist.

@@ -10,6 +10,8 @@ Public Partial Class MinMaxBestaende
 		' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
 		m_Options = New Options
 		m_LeiLa = New MitetorLeiLa.LeiLa("", False)
+		' Feld Maximalbestand wie in der Bestandskontrolle anlegen, falls noch nicht vorhanden
+		m_LeiLa.RunSQL("ALTER TABLE ArtikelBasis ADD COLUMN MaximalBestand SHORT")
 		
 	End Sub
 	
