@@ -72,9 +72,9 @@ Partial Public Class LoLa
         End If
         dgv_Catalogue.DataSource = ExecuteQuery(m_SqlCommand)
 
-        ' These column names must exist in the result of the catalogue query, otherwise the
-        ' indexer returns Nothing and the access throws.
-        dgv_Catalogue.Columns("Id").Visible = m_Options.AdminMode
+        ' These column names must exist in the result of the catalogue query, spelled as SQLite
+        ' names them ("id" from Pricelist), otherwise the indexer returns Nothing and the access throws.
+        dgv_Catalogue.Columns("id").Visible = m_Options.AdminMode
         dgv_Catalogue.Columns("EAN").Visible = m_Options.AdminMode
         dgv_Catalogue.Columns("Werks-Nr").Visible = m_Options.AdminMode
         dgv_Catalogue.Columns("Brutto").DefaultCellStyle.Format = "C2"

@@ -72,8 +72,9 @@ Partial Public Class LoLa
     End Sub
 
     Private Sub InitDatabase()
-        m_LeiLa = New LeiLa("", False)
-        ' Nothing happens unless the older LeiLa store exists. The state then stays as it is.
+        ' With the check, a missing LeiLa store is created empty, so a first start migrates empty
+        ' tables and reaches Ready.
+        m_LeiLa = New LeiLa("", True)
         If File.Exists(m_LeiLa.GetLeiLaPath) Then
             Dim SqlCmd As String = ""
             Dim flgMigrationOK As Boolean
