@@ -22,6 +22,10 @@ Partial Class MainForm
         Me.m_LoLaAdministrationItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_LeiLaDatanormItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_ReferenzArtikelItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.m_LagerorteItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.m_MinMaxItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.m_OrderHistoryItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.m_LoLaInventurItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_OptionsItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_HelpItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_RemoteSupportItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -29,6 +33,7 @@ Partial Class MainForm
         Me.m_NotifyIcon = New System.Windows.Forms.NotifyIcon(Me.components)
         Me.m_OrderCheckTimer = New System.Windows.Forms.Timer(Me.components)
         Me.m_DatanormTimer = New System.Windows.Forms.Timer(Me.components)
+        Me.m_StockTimer = New System.Windows.Forms.Timer(Me.components)
         Me.m_Menu.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -39,7 +44,7 @@ Partial Class MainForm
         '
         'm_ProgramMenu
         '
-        Me.m_ProgramMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.m_OrdersItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_LoLaCatalogueItem, Me.m_LoLaDatanormItem, Me.m_LoLaAdministrationItem, Me.m_LeiLaDatanormItem, Me.m_ReferenzArtikelItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_OptionsItem, Me.m_HelpItem, Me.m_RemoteSupportItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_CloseItem})
+        Me.m_ProgramMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.m_OrdersItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_LoLaCatalogueItem, Me.m_LoLaDatanormItem, Me.m_LoLaAdministrationItem, Me.m_LeiLaDatanormItem, Me.m_ReferenzArtikelItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_LagerorteItem, Me.m_MinMaxItem, Me.m_OrderHistoryItem, Me.m_LoLaInventurItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_OptionsItem, Me.m_HelpItem, Me.m_RemoteSupportItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_CloseItem})
         Me.m_ProgramMenu.Name = "m_ProgramMenu"
         Me.m_ProgramMenu.Text = "&Lagerfuchs"
         '
@@ -100,6 +105,34 @@ Partial Class MainForm
         Me.m_RemoteSupportItem.Text = "&Fernwartung"
         AddHandler Me.m_RemoteSupportItem.Click, AddressOf Me.LaunchRemoteSupport
         '
+        'm_LagerorteItem
+        '
+        Me.m_LagerorteItem.Name = "m_LagerorteItem"
+        Me.m_LagerorteItem.Tag = GetType(LeiLaLagerorte)
+        Me.m_LagerorteItem.Text = "Lager&orte/Kommissionen"
+        AddHandler Me.m_LagerorteItem.Click, AddressOf Me.StockScreenClick
+        '
+        'm_MinMaxItem
+        '
+        Me.m_MinMaxItem.Name = "m_MinMaxItem"
+        Me.m_MinMaxItem.Tag = GetType(MinMaxBestaende)
+        Me.m_MinMaxItem.Text = "&Min-/Max-Bestände"
+        AddHandler Me.m_MinMaxItem.Click, AddressOf Me.StockScreenClick
+        '
+        'm_OrderHistoryItem
+        '
+        Me.m_OrderHistoryItem.Name = "m_OrderHistoryItem"
+        Me.m_OrderHistoryItem.Tag = GetType(LeiLaOrderHistory)
+        Me.m_OrderHistoryItem.Text = "Einkaufs&volumen"
+        AddHandler Me.m_OrderHistoryItem.Click, AddressOf Me.StockScreenClick
+        '
+        'm_LoLaInventurItem
+        '
+        Me.m_LoLaInventurItem.Name = "m_LoLaInventurItem"
+        Me.m_LoLaInventurItem.Tag = GetType(LoLaInventur)
+        Me.m_LoLaInventurItem.Text = "LoLa-&Inventur"
+        AddHandler Me.m_LoLaInventurItem.Click, AddressOf Me.StockScreenClick
+        '
         'm_CloseItem
         '
         Me.m_CloseItem.Name = "m_CloseItem"
@@ -122,6 +155,12 @@ Partial Class MainForm
         Me.m_DatanormTimer.Interval = 60000
         Me.m_DatanormTimer.Enabled = True
         AddHandler Me.m_DatanormTimer.Tick, AddressOf Me.DatanormScheduleTick
+        '
+        'm_StockTimer
+        '
+        Me.m_StockTimer.Interval = 60000
+        Me.m_StockTimer.Enabled = True
+        AddHandler Me.m_StockTimer.Tick, AddressOf Me.StockScheduleTick
         '
         'MainForm
         '
@@ -156,5 +195,10 @@ Partial Class MainForm
     Private m_LeiLaDatanormItem As System.Windows.Forms.ToolStripMenuItem
     Private m_ReferenzArtikelItem As System.Windows.Forms.ToolStripMenuItem
     Private m_DatanormTimer As System.Windows.Forms.Timer
+    Private m_LagerorteItem As System.Windows.Forms.ToolStripMenuItem
+    Private m_MinMaxItem As System.Windows.Forms.ToolStripMenuItem
+    Private m_OrderHistoryItem As System.Windows.Forms.ToolStripMenuItem
+    Private m_LoLaInventurItem As System.Windows.Forms.ToolStripMenuItem
+    Private m_StockTimer As System.Windows.Forms.Timer
 End Class
 End Namespace

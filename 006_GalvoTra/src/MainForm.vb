@@ -6,6 +6,7 @@ Namespace GalvoTra
 Public Partial Class MainForm
     Private m_DatanormUpdateRunning As Boolean
     Private m_WebServer As WebServer
+    Private m_UpcomingOrdersChecked As Date
 
     Public Sub New()
         InitializeComponent()
@@ -52,6 +53,13 @@ Public Partial Class MainForm
         m_OrdersItem.Enabled = (GetRegKeyValue("Allgemein", "UseLaFu", "Ja") = "Ja")
         m_LeiLaDatanormItem.Enabled = (GetRegKeyValue("Allgemein", "MITETOR-LeiLaVerwenden", "Nein") = "Ja")
         m_ReferenzArtikelItem.Enabled = (GetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UseForeignBindings", "Nein") = "Ja")
+        ' Die Lager-Fenster gehören zur "MITETOR-Lagerverwaltung" auf LeiLa bzw. LoLa.
+        Dim l_UseStock As Boolean = (GetRegKeyValue("Allgemein", "DoLeiLaBilling", "Nein") = "Ja")
+        Dim l_UseLeiLa As Boolean = (GetRegKeyValue("Allgemein", "MITETOR-LeiLaVerwenden", "Nein") = "Ja")
+        m_LagerorteItem.Enabled = l_UseStock AndAlso (l_UseLeiLa Or l_UseLoLa)
+        m_MinMaxItem.Enabled = l_UseStock AndAlso l_UseLeiLa
+        m_OrderHistoryItem.Enabled = l_UseLeiLa
+        m_LoLaInventurItem.Enabled = l_UseStock AndAlso l_UseLoLa
         ' "Automatische Prüfung nach neuen Aufträgen" alle "Prüfintervall" Sekunden.
         m_OrderCheckTimer.Interval = Math.Max(1, CInt(Val(GetRegKeyValue("Allgemein", "TimeIntervall", "5")))) * 1000
         m_OrderCheckTimer.Enabled = (GetRegKeyValue("Allgemein", "UseLaFu", "Ja") = "Ja") AndAlso (GetRegKeyValue("Allgemein", "Convert", "Ja") = "Ja")
@@ -167,6 +175,58 @@ Public Partial Class MainForm
         Dim l_Start As Date = Today.Add(TimeSpan.Parse(GetRegKeyValue("Allgemein", "LeiLaDatanormUpdateSchedule", "12:00:00")))
         Dim l_LastUpdate As Date = Date.Parse(GetRegKeyValue("Allgemein", "LeiLaDatanormLastUpdate", Date.MinValue.ToString))
         If Now >= l_Start AndAlso l_LastUpdate < l_Start Then RunAutoDatanormUpdate(l_LastUpdate)
+    End Sub
+
+    ''' <summary>
+    ''' "Bestell-Bedarf prüfen" einmal am Tag nach der eingestellten Zeit; mit "Einlagerung ... nach
+    ''' Download vom FTP-Server" jede Minute die Lieferscheine.
+    ''' </summary>
+    Public Sub StockScheduleTick(sender As Object, e As EventArgs)
+        m_StockTimer.Stop()
+        If GetProductRegKeyValue("MITETOR-LeiLa", "Lager", "CheckForUpcomingOrders", "Nein") = "Ja" Then
+            Dim l_Start As Date = Today.Add(TimeSpan.Parse(GetProductRegKeyValue("MITETOR-LeiLa", "Lager", "UpcomingOrdersSchedule", "15:00:00")))
+            If Now >= l_Start AndAlso m_UpcomingOrdersChecked < l_Start Then
+                m_UpcomingOrdersChecked = Now
+                CheckForUpcomingOrders()
+            End If
+        End If
+        If GetProductRegKeyValue("MITETOR-LeiLa", "Lager", "AutoBookingDeposit", "Nein") = "Ja" AndAlso
+           GetProductRegKeyValue("MITETOR-LeiLa", "Lager", "GetDeliveryNotesFromServer", "Nein") = "Ja" Then DownloadDeliveryNotes()
+        m_StockTimer.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Zeigt die Artikel unter ihrem Mindestbestand (Bestandskontrolle); "Bestellen" legt je
+    ''' Lagerort einen Auftrag im UGS-Ordner an.
+    ''' </summary>
+    Public Sub CheckForUpcomingOrders()
+        Using l_Check As New Bestandskontrolle
+            If l_Check.BedarfErmitteln().Rows.Count = 0 Then Exit Sub
+            l_Check.ShowDialog()
+            If l_Check.GetFilename.Length > 0 Then NotifyMe(String.Format("Nachbestellung '{0}' im UGS-Ordner angelegt", l_Check.GetFilename), "", ToolTipIcon.Info, 300)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Holt neue Lieferscheine vom Server des Dialogs FtpServer in dessen Zielordner und bucht jeden
+    ''' als Wareneingang ins Hauptlager.
+    ''' </summary>
+    Public Sub DownloadDeliveryNotes()
+        Dim l_Server As New FtpServer
+        If Not l_Server.InitCompleted Then Exit Sub
+        Dim l_Ftp As New FTPFile(l_Server.Server, l_Server.UserId, l_Server.Password)
+        For Each l_RemoteFile As String In l_Ftp.GetFiles()
+            Dim l_DeliveryNote As String = l_Ftp.DownloadFTP(l_RemoteFile, l_Server.DestDirectory, False)
+            If String.IsNullOrEmpty(l_DeliveryNote) Then Continue For
+            Dim l_Booking As New Booking("Wareneingang", l_DeliveryNote)
+            l_Booking.DirectBooking("Wareneingang", True)
+            NotifyMe(String.Format("Lieferschein '{0}' als Wareneingang gebucht", IO.Path.GetFileName(l_DeliveryNote)), "", ToolTipIcon.Info, 300)
+        Next
+    End Sub
+
+    Public Sub StockScreenClick(sender As Object, e As EventArgs)
+        Dim l_Screen As Form = CType(Activator.CreateInstance(CType(CType(sender, ToolStripMenuItem).Tag, Type)), Form)
+        l_Screen.Show()
     End Sub
 
     Public Sub LeiLaDatanormClick(sender As Object, e As EventArgs)
