@@ -304,7 +304,7 @@ Partial Public Class LoLa
                                 Dim sqlDate = CreateSqlDate(SqlDateFormat.DateAndTime, "")
                                 LoLaSQL = $"REPLACE INTO {p_LeiLaTableName} " &
                                           $"Values('{row("ArtNr").ToString.Replace("'", "''")}', " &
-                                          $"{row("Menge")}, " &
+                                          $"{row("Menge").ToString.Replace(",", ".")}, " &
                                           $"{row("LoNr")}, " &
                                           $"datetime('{sqlDate}'), " &
                                           $"'{row("Bewegungsgrund").ToString.Replace("'", "''")}', " &
@@ -364,7 +364,7 @@ Partial Public Class LoLa
                                 LoLaSQL = $"REPLACE INTO {p_LeiLaTableName} " &
                                           $"Values({row("LoNr")}, " &
                                           $"'{row("ArtikelNr").ToString.Replace("'", "''")}', " &
-                                          $"{row("Menge")}, " &
+                                          $"{row("Menge").ToString.Replace(",", ".")}, " &
                                           $"'{row("Lagerplatz").ToString.Replace("'", "''")}', " &
                                           $"{itemNr}, " &
                                           "datetime('now'), " &
