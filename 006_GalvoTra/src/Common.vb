@@ -1096,6 +1096,8 @@ Public Module Common
       Dim prgLaunchFile As New Process()
       ' Übergeben der benötigten Startparameter
       Dim prgStartInfo As New ProcessStartInfo(p_Filename)
+      ' Unter Linux (Mono) öffnet xdg-open Dateien und Adressen mit dem zugehörigen Programm.
+      If Environment.OSVersion.Platform = PlatformID.Unix Then prgStartInfo = New ProcessStartInfo("xdg-open", """" & p_Filename & """")
       ' normalen Ablauf definieren
       prgStartInfo.UseShellExecute = True
       prgStartInfo.WindowStyle = ProcessWindowStyle.Normal
