@@ -54,7 +54,7 @@ Public Class UGLFile
 	End Function
 
 	Public Function GetPathAndFilename() As String
-		Return m_Filename.ToUpper
+		Return m_Filename
 	End Function
 
 	''' <summary>
