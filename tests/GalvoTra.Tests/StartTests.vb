@@ -1,0 +1,111 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' The start path: the setup assistant's steps, the shop assistant's template list from the
+''' service server, and the settings dialog keeping what was entered.
+''' </summary>
+Public Class StartTests
+
+    Private Shared Function Field(Of T)(p_Form As Object, p_Name As String) As T
+        Return CType(p_Form.GetType().GetField(p_Name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(p_Form), T)
+    End Function
+
+    Private Shared Function TempFolder() As String
+        TempFolder = Path.Combine(Path.GetTempPath(), "StartTests-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(TempFolder)
+    End Function
+
+    <Fact>
+    Public Sub AssistantSavesTheOrderFolderAndStoreOnlyWhenRunToTheEnd()
+        Dim l_UGSHome As String = TempFolder()
+        Dim l_Store As String = Path.Combine(l_UGSHome, "LeiLa", "BC-Leser.mde")
+        GalvoTra.Common.SetProductRegKeyValue("MITETOR-LeiLa", "System", "GalvoTra-DB", l_Store)
+        GalvoTra.Common.DeleteRegKeyValue("Allgemein", "UGSHome")
+
+        Dim l_Aborted As New GalvoTra.Setup_Assistant_Dialog()
+        l_Aborted.M_NextButtonClick(Nothing, Nothing)
+        Field(Of TextBox)(l_Aborted, "m_InputText").Text = l_UGSHome
+        l_Aborted.M_NextButtonClick(Nothing, Nothing)
+        l_Aborted.M_AbortButtonClick(Nothing, Nothing)
+        l_Aborted.M_NextButtonClick(Nothing, Nothing)
+        Assert.Equal("C:\UGS", GalvoTra.Common.GetRegKeyValue("Allgemein", "UGSHome", "C:\UGS"))
+
+        Dim l_Dialog As New GalvoTra.Setup_Assistant_Dialog()
+        l_Dialog.M_NextButtonClick(Nothing, Nothing)
+        Field(Of TextBox)(l_Dialog, "m_InputText").Text = l_UGSHome
+        l_Dialog.M_NextButtonClick(Nothing, Nothing)
+        Assert.Equal(l_Store, Field(Of TextBox)(l_Dialog, "m_InputText").Text)
+        l_Dialog.M_NextButtonClick(Nothing, Nothing)
+        ' Online-Shops sind schon eingerichtet: Schritt überspringen
+        Field(Of CheckBox)(l_Dialog, "m_InputCheckBox").Checked = True
+        l_Dialog.M_InputCheckBoxClick(Nothing, Nothing)
+        l_Dialog.M_NextButtonClick(Nothing, Nothing)
+        l_Dialog.M_NextButtonClick(Nothing, Nothing)
+        Assert.Equal(l_UGSHome, GalvoTra.Common.GetRegKeyValue("Allgemein", "UGSHome", ""))
+        Assert.Equal("Ja", GalvoTra.Common.GetRegKeyValue("Allgemein", "MITETOR-LeiLaVerwenden", ""))
+        Assert.Equal(l_Store, New MitetorLeiLa.LeiLa("", False).GetLeiLaPath)
+    End Sub
+
+    <Fact>
+    Public Sub ShopAssistantListsTheTemplatesOfTheServiceServer()
+        Dim l_Listener As New TcpListener(IPAddress.Loopback, 0)
+        l_Listener.Start()
+        Dim l_Port As Integer = CType(l_Listener.LocalEndpoint, IPEndPoint).Port
+        l_Listener.Stop()
+        Dim l_Server As New LicenseServer.LicenseServer(l_Port)
+        l_Server.Start()
+        Try
+            GalvoTra.Common.SetProductRegKeyValue("LicenseManager", "System", "ServerURL", l_Server.BaseURL)
+            Using l_Assistant As New GalvoTra.ShopAssistent()
+                Dim l_Names As New List(Of String)
+                For Each l_Item As ListViewItem In Field(Of ListView)(l_Assistant, "m_Shops").Items
+                    l_Names.Add(l_Item.Text)
+                Next
+                Assert.Contains("<Musterhandel Elektro>", l_Names)
+                Assert.Contains("<Lieferant per Fax>", l_Names)
+            End Using
+        Finally
+            GalvoTra.Common.DeleteProductRegKey("LicenseManager", "System")
+            l_Server.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SettingsAndShopsAreShownAgainAfterSaving()
+        Dim l_UGSHome As String = TempFolder()
+        Using l_Options As New GalvoTra.Options()
+            Dim l_Tabs As Integer = Field(Of TabControl)(l_Options, "TabControl").TabPages.Count
+            Field(Of TextBox)(l_Options, "m_UGSHome").Text = l_UGSHome
+            Field(Of CheckBox)(l_Options, "m_MinimizeOnStartup").Checked = False
+            Field(Of RadioButton)(l_Options, "m_BarcodeLabelWin").Checked = True
+            l_Options.SaveClicked(Nothing, Nothing)
+            l_Options.SaveClicked(Nothing, Nothing)
+            Assert.Equal(l_Tabs, Field(Of TabControl)(l_Options, "TabControl").TabPages.Count)
+        End Using
+
+        ' A shop as the shop dialog saves it, then deleted again
+        Using l_Shop As New GalvoTra.Shop(Nothing)
+            Field(Of TextBox)(l_Shop, "m_GH").Text = "Elektro Nord"
+            Field(Of TextBox)(l_Shop, "m_Kürzel").Text = "ELE"
+            l_Shop.SaveClick(Nothing, Nothing)
+        End Using
+        Using l_Options As New GalvoTra.Options()
+            Assert.Equal(l_UGSHome, Field(Of TextBox)(l_Options, "m_UGSHome").Text)
+            Assert.False(Field(Of CheckBox)(l_Options, "m_MinimizeOnStartup").Checked)
+            Assert.True(Field(Of RadioButton)(l_Options, "m_BarcodeLabelWin").Checked)
+            Dim l_Shop As ListViewItem = l_Options.GetShops().FindItemWithText("Elektro Nord")
+            Assert.Equal("ELE", l_Shop.SubItems(1).Text)
+            Using l_Delete As New GalvoTra.Shop(l_Shop)
+                l_Delete.Delete()
+            End Using
+        End Using
+        Using l_Options As New GalvoTra.Options()
+            Assert.Null(l_Options.GetShops().FindItemWithText("Elektro Nord"))
+        End Using
+    End Sub
+End Class
