@@ -45,6 +45,7 @@ Partial Class LeiLaDatanorm
         '
         'm_Lieferanten
         '
+        Me.m_Lieferanten.AllowUserToAddRows = False
         Me.m_Lieferanten.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.m_Lieferanten.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.m_Lieferanten.Location = New System.Drawing.Point(12, 25)

@@ -21,7 +21,11 @@ Public Class ReferenzArtikel
         Dim strCmd = "CREATE TABLE IF NOT EXISTS ForeignBindings ( bnr TEXT, anr TEXT, descr CHAR (80), PRIMARY KEY (bnr));"
         m_LoLa.ExecuteNonQuery(strCmd)
         strCmd = "Select bnr 'Referenz-Nr', anr 'Artikel-Nr', descr 'Beschreibung' from ForeignBindings ORDER BY bnr ASC;"
+        ' Under Mono a grid that sizes its columns to all cells fails while it is bound, so the
+        ' columns are sized once the binding is done.
+        dgv_ForeignBindings.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         dgv_ForeignBindings.DataSource = m_LoLa.ExecuteQuery(strCmd)
+        dgv_ForeignBindings.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
     End Sub
 
     Public Sub ImportFileClicked(sender As Object,
@@ -44,7 +48,9 @@ Public Class ReferenzArtikel
         Me.UseWaitCursor = True
         ' Unlike InitLoLa, this query has no ORDER BY.
         Dim strCmd = "Select bnr 'Referenz-Nr', anr 'Artikel-Nr', descr 'Beschreibung' from ForeignBindings;"
+        dgv_ForeignBindings.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         dgv_ForeignBindings.DataSource = m_LoLa.ExecuteQuery(strCmd)
+        dgv_ForeignBindings.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         Me.UseWaitCursor = False
     End Sub
 
