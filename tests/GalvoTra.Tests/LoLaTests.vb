@@ -49,4 +49,73 @@ Public Class LoLaTests
             Assert.Equal(2.5, CDbl(l_LoLa.ExecuteQuery("SELECT Bestand FROM Inventur WHERE Nr='4711';").Rows(0)(0)), 3)
         End Using
     End Sub
+
+    Private Shared Function Field(Of T)(p_Form As Object, p_Name As String) As T
+        Return CType(p_Form.GetType().GetField(p_Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(p_Form), T)
+    End Function
+
+    <Fact>
+    Public Sub DatanormViewAddsASupplierAndReadsItsDatanormFiles()
+        Dim l_Articles As String = Path.Combine(m_UGSHome, "DATANORM.001")
+        File.WriteAllLines(l_Articles, {"V 011226Elektro Nord Datanorm", "A;N;4711;;Kabel NYM;3x1,5;;;m;1250;R1"}, Text.Encoding.GetEncoding(28591))
+        Dim l_Discounts As String = Path.Combine(m_UGSHome, "DATANORM.RAB")
+        File.WriteAllLines(l_Discounts, {"V 011226Elektro Nord Rabatte", "R;A;R1;1;2000;Kabel"}, Text.Encoding.GetEncoding(28591))
+        Using l_LoLa As New GalvoTra.LoLa(GalvoTra.LoLa.LoLaView.Datanorm)
+            l_LoLa.Show()
+            l_LoLa.DatanormNewToolStripButtonClick(Nothing, Nothing)
+            Field(Of TextBox)(l_LoLa, "tb_DatanormLieferantHkz").Text = "ELN"
+            Field(Of TextBox)(l_LoLa, "tb_DatanormLieferantName").Text = "Elektro Nord"
+            l_LoLa.DatanormSaveToolStripButtonClick(Nothing, Nothing)
+            Dim l_Id As Integer = CInt(Field(Of Label)(l_LoLa, "lbl_DatanormLieferantenID").Text)
+            Assert.Equal(800001, l_Id)
+            Assert.Equal(1, l_LoLa.GetWholesalers().Rows.Count)
+
+            Assert.True(l_LoLa.ImportDatanormFile(l_Id, l_Articles, "Artikel"))
+            Assert.True(l_LoLa.ImportDatanormFile(l_Id, l_Discounts, "Rabatte"))
+            l_LoLa.ProcessDatanormData("Artikel")
+            l_LoLa.ProcessDatanormData("Rabatte")
+            Dim l_Price As DataRow = l_LoLa.ExecuteQuery("SELECT Kurztext, Brutto, Netto FROM Pricelist WHERE anr='4711';").Rows(0)
+            Assert.Equal("Kabel NYM 3x1,5", l_Price("Kurztext"))
+            Assert.Equal(12.5, CDbl(l_Price("Brutto")), 3)
+            Assert.Equal(10.0, CDbl(l_Price("Netto")), 3)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CatalogueSavesANewArticleThatTheSearchFinds()
+        Using l_LoLa As New GalvoTra.LoLa(GalvoTra.LoLa.LoLaView.Invisible)
+            l_LoLa.ExecuteNonQuery("INSERT INTO Lieferanten VALUES(800001, 'ELN', 'Elektro Nord', 'Lieferant', datetime('now'), '2001-01-01 00:00:00', '2001-01-01 00:00:00');")
+        End Using
+        Using l_LoLa As New GalvoTra.LoLa(GalvoTra.LoLa.LoLaView.Catalogue)
+            l_LoLa.Show()
+            l_LoLa.CatalogueArticleNewClicked(Nothing, Nothing)
+            Dim l_Catalogues As ListBox = Field(Of ListBox)(l_LoLa, "tb_ArticleCatalogueId")
+            l_Catalogues.SelectedItem = "Elektro Nord"
+            Field(Of TextBox)(l_LoLa, "tb_ArticleNo").Text = "0815"
+            Field(Of TextBox)(l_LoLa, "tb_ArticleKurztext").Text = "Schalter"
+            Field(Of TextBox)(l_LoLa, "tb_ArticleBrutto").Text = "4,00"
+            Field(Of TextBox)(l_LoLa, "tb_ArticleNetto").Text = "3,00"
+            l_LoLa.CatalogueArticleSaveClicked(Nothing, Nothing)
+            Field(Of ToolStripTextBox)(l_LoLa, "CatalogueFilterStripTextBox").Text = "08"
+            l_LoLa.CatalogueSearchExecute(Nothing, Nothing)
+            Dim l_Found As DataTable = CType(Field(Of DataGridView)(l_LoLa, "dgv_Catalogue").DataSource, DataTable)
+            Assert.Equal("0815", l_Found.Rows(0)("Artikelnummer"))
+            Assert.Equal(3.0, CDbl(l_Found.Rows(0)("Netto")), 3)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AdministrationRunsSqlAndReinitialisesTheDatabase()
+        Using l_LoLa As New GalvoTra.LoLa(GalvoTra.LoLa.LoLaView.Administration)
+            Field(Of RichTextBox)(l_LoLa, "rtb_AdminModeExecuteSql").Text = "DROP VIEW Inventur;"
+            l_LoLa.Btn_AdminModeExecuteSqlClick(Nothing, Nothing)
+            Assert.Equal(0, l_LoLa.ExecuteQuery("SELECT name FROM sqlite_master WHERE name='Inventur';").Rows.Count)
+            l_LoLa.Btn_AdminModeInitLeiLaClick(Nothing, Nothing)
+            Assert.False(l_LoLa.CanUse)
+        End Using
+        Using l_LoLa As New GalvoTra.LoLa(GalvoTra.LoLa.LoLaView.Invisible)
+            Assert.True(l_LoLa.CanUse)
+            Assert.Equal(1, l_LoLa.ExecuteQuery("SELECT name FROM sqlite_master WHERE name='Inventur';").Rows.Count)
+        End Using
+    End Sub
 End Class
