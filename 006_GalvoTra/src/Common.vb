@@ -421,6 +421,16 @@ Public Module Common
     Dim Name As String
     Dim string_Array() As String
 
+    ' Mono's registry gives key names in lower case: they are mapped back to the names of the
+    ' sections and of the shop list.
+    Dim l_Names As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+    For Each Name In {"Allgemein", "Mitarbeiterverwaltung", "Shops", "System"}
+      l_Names(Name) = Name
+    Next
+    For i = 1 To CInt(Val(GetRegKeyValue("Shops", "TotalShops", "0")))
+      Name = GetRegKeyValue("Shops", i.ToString, "")
+      If Name.Length > 0 Then l_Names(Name) = Name
+    Next
     ' Shops is cleared and rebuilt from scratch on every call.
     DeleteRegKey("Shops")
     rkstr = "SOFTWARE\BelreRio\GalvoTra"
@@ -430,6 +440,7 @@ Public Module Common
       string_Array = rkRegistry.GetSubKeyNames()
       i = 0
       For Each Name In string_Array
+        If l_Names.ContainsKey(Name) Then Name = l_Names(Name)
         ' Every subkey other than these four sections counts as a shop, numbered from 1 in
         ' GetSubKeyNames order. Example: Allgemein, Nord, Sued and System give Shops\1 = Nord,
         ' Shops\2 = Sued and TotalShops = 2.
@@ -1097,7 +1108,7 @@ Public Module Common
       ' Übergeben der benötigten Startparameter
       Dim prgStartInfo As New ProcessStartInfo(p_Filename)
       ' Unter Linux (Mono) öffnet xdg-open Dateien und Adressen mit dem zugehörigen Programm.
-      If Environment.OSVersion.Platform = PlatformID.Unix Then prgStartInfo = New ProcessStartInfo("xdg-open", """" & p_Filename & """")
+      If Environment.OSVersion.Platform = PlatformID.Unix Then prgStartInfo = New ProcessStartInfo("xdg-open", """" & p_Filename.Replace("\", "/") & """")
       ' normalen Ablauf definieren
       prgStartInfo.UseShellExecute = True
       prgStartInfo.WindowStyle = ProcessWindowStyle.Normal
