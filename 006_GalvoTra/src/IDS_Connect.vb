@@ -71,10 +71,10 @@ Public Class IDS_Connect
 	End Sub
 	
 	''' <summary>
-	''' Basis-Adresse der Verzeichnis-Server 1 und 2 (Einstellung "IDS-Connect", "Verzeichnis1"/"Verzeichnis2").
+	''' Basis-Adresse der Verzeichnis-Server 1 und 2 (Einstellung "System\IDS-Connect", "Verzeichnis1"/"Verzeichnis2").
 	''' </summary>
 	Public Shared Function GetDirectoryURL(p_Server As Integer) As String
-		Return Common.GetRegKeyValue("IDS-Connect", "Verzeichnis" & p_Server, IIf(p_Server = 1, "https://shkgh20.shk-connect.de/services", "https://o-connect.de/services"))
+		Return Common.GetRegKeyValue("System\IDS-Connect", "Verzeichnis" & p_Server, IIf(p_Server = 1, "https://shkgh20.shk-connect.de/services", "https://o-connect.de/services"))
 	End Function
 	
 	Public Function GetUserID as String

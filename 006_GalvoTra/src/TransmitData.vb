@@ -311,7 +311,7 @@ Public Class TransmitData
         l_FTP.TransferScannerFile()
       Case "FTP (UGS)"
         Dim l_UGSFullFilename As String
-        l_UGSFullFilename = l_UGSFilename + "\" + m_ShortCut + ".UGS"
+        l_UGSFullFilename = l_UGSFilename + Path.DirectorySeparatorChar + m_ShortCut + ".UGS"
         Dim l_FTP As FTPFile = New FTPFile(m_Url, m_UserId, m_Passwort)
         l_FTP.TransferAsUGS(m_ArticleList, l_UGSFullFilename)
       Case "FTP (UGL)"
@@ -333,7 +333,7 @@ Public Class TransmitData
       Case "EXE"
         l_MayMarkItemAsBooked = False
         Dim l_FullFilename As String
-        l_FullFilename = l_UGSFilename + "\" + m_UGSFile.GetFilename
+        l_FullFilename = l_UGSFilename + Path.DirectorySeparatorChar + m_UGSFile.GetFilename
         Dim Studio31 As ExternalProgramm = New ExternalProgramm(l_FullFilename, m_UGSFile, m_Template)
         Studio31.Execute(m_ArticleList, m_Url)
       Case "CSV"
@@ -365,7 +365,7 @@ Public Class TransmitData
       Case "Softwedge"
         l_MayMarkItemAsBooked = False
         Dim l_TargetFullFilename As String
-        l_TargetFullFilename = l_UGSFilename + "\" + m_ShortCut + ".ini"
+        l_TargetFullFilename = l_UGSFilename + Path.DirectorySeparatorChar + m_ShortCut + ".ini"
         Dim l_Softwedge As Softwedge = New Softwedge(m_Filename, l_TargetFullFilename, m_Template)
         l_Softwedge.Transfer(m_ArticleList, m_UserId, m_UserName, m_Passwort, m_Url, m_Action)
       Case "KWP"

@@ -40,13 +40,13 @@ Public Class UGLFile
 		Dim tmpBaseName As String
 		Dim tmpI As Integer = 1
 
-		tmpBaseName = p_Path & "\A" & Microsoft.VisualBasic.Mid(CStr(Year(Now)), 2) & Format(Month(Now), "0#") & Format(Microsoft.VisualBasic.Day(Now), "0#")
+		tmpBaseName = p_Path & System.IO.Path.DirectorySeparatorChar & "A" & Microsoft.VisualBasic.Mid(CStr(Year(Now)), 2) & Format(Month(Now), "0#") & Format(Microsoft.VisualBasic.Day(Now), "0#")
 		Do While Common.FileExists(tmpBaseName & "." & Format(tmpI, "00#"), Date.MinValue) = True
 			tmpI = tmpI + 1
 		Loop
 
 		tmpRC = "A" & Microsoft.VisualBasic.Mid(CStr(Year(Now)), 2) & Format(Month(Now), "0#") & Format(Microsoft.VisualBasic.Day(Now), "0#") & "." & Format(tmpI, "00#")
-		Return p_Path & "\" & tmpRC
+		Return p_Path & System.IO.Path.DirectorySeparatorChar & tmpRC
 	End Function
 
 	Public Function GetFilename() As String

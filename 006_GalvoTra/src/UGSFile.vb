@@ -112,7 +112,7 @@ Public Class EasyScanFile
             Dim p As Process = New Process()
             Dim info As ProcessStartInfo = New ProcessStartInfo(m_Filename)
             ' Unter Linux (Mono) öffnet xdg-open die Datei mit dem zugehörigen Programm.
-            If Environment.OSVersion.Platform = PlatformID.Unix Then info = New ProcessStartInfo("xdg-open", """" & m_Filename & """")
+            If Environment.OSVersion.Platform = PlatformID.Unix Then info = New ProcessStartInfo("xdg-open", """" & m_Filename.Replace("\", "/") & """")
             ' Shell execute opens the HTML file with whatever program is associated with it.
             info.UseShellExecute = True
             info.WindowStyle = ProcessWindowStyle.Normal
@@ -186,7 +186,7 @@ Public Class EasyScanFile
             Dim p As Process = New Process()
             Dim info As ProcessStartInfo = New ProcessStartInfo(m_Filename)
             ' Unter Linux (Mono) öffnet xdg-open die Datei mit dem zugehörigen Programm.
-            If Environment.OSVersion.Platform = PlatformID.Unix Then info = New ProcessStartInfo("xdg-open", """" & m_Filename & """")
+            If Environment.OSVersion.Platform = PlatformID.Unix Then info = New ProcessStartInfo("xdg-open", """" & m_Filename.Replace("\", "/") & """")
             info.UseShellExecute = True
             info.WindowStyle = ProcessWindowStyle.Normal
             p.StartInfo = info
@@ -402,11 +402,11 @@ Friend Class ExternalProgramm
 
         m_UGSFile = New UGSFile(p_Filename)
         m_UGSFile.Append(m_UGSFile.CreateUGS_V_Satz(p_UGSFile.GetKDNr, p_UGSFile.GetAuftragsNr, ""))
-        ' Extra arguments come before the file name, e.g. "/q" and "C:\x.ugs" give "/q C:\x.ugs".
+        ' Extra arguments come before the quoted file name, e.g. "/q" and "C:\x.ugs" give "/q "C:\x.ugs"".
         If p_Arguments.Length > 0 Then
-            m_Args = p_Arguments & " " & p_Filename
+            m_Args = p_Arguments & " """ & p_Filename & """"
         Else
-            m_Args = p_Filename
+            m_Args = """" & p_Filename & """"
         End If
     End Sub
 

@@ -1,7 +1,7 @@
 ' Stand-in für die IDS-Connect-Verzeichnis-Server (SOAP): Startprogramm.
 ' Aufruf: IDSConnect.exe [-port 8766] [-register]
 ' -register trägt die beiden Verzeichnisse des Stand-ins als Einstellungen des Programms ein
-' (HKCU\SOFTWARE\BelreRio\GalvoTra\IDS-Connect, Werte Verzeichnis1 und Verzeichnis2).
+' (HKCU\SOFTWARE\BelreRio\GalvoTra\System\IDS-Connect, Werte Verzeichnis1 und Verzeichnis2).
 Imports Microsoft.Win32
 
 Public Module Program
@@ -20,7 +20,7 @@ Public Module Program
         Dim l_Server As New DirectoryServer(l_Port, IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "verzeichnis.txt"))
         l_Server.Start()
         If l_Register Then
-            Dim l_Key As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\BelreRio\GalvoTra\IDS-Connect")
+            Dim l_Key As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\BelreRio\GalvoTra\System\IDS-Connect")
             l_Key.SetValue("Verzeichnis1", l_Server.BaseURL & "1/services")
             l_Key.SetValue("Verzeichnis2", l_Server.BaseURL & "2/services")
             l_Key.Close()
