@@ -81,6 +81,8 @@ Partial Public Class m_Auftragsliste
 			End If
 			l_SelectedArticleItem.Selected = False
 			l_SelectedArticleItem.Focused = False
+			' A cancelled first dialog leaves no action for the other orders: the run ends.
+			If l_PreviousTransmitPrefix.Text.Length = 0 Then Exit For
 
 			l_OneJobPerTransfer += 1  ' for first iteration only (as every other one is automatically done!)
 		Next
