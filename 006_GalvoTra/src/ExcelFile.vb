@@ -320,6 +320,11 @@ Friend Class ExcelFile
 
 	Sub ExportDatagridview(ByVal p_Data As DataGridView, ByVal p_ColFormat() As String)
 
+		If Not m_IsExcelInstalled Then
+			MsgBox("Excel konnte nicht initialisiert werden!", MsgBoxStyle.Exclamation, "Datenexport...")
+			Exit Sub
+		End If
+
 		' One step per grid column plus the final "Excel wird gestartet" step.
 		m_DlgStatus = New StatusForm(p_Data.Columns.Count + 1)
 		m_DlgStatus.Show()

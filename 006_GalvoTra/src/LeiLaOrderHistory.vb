@@ -35,8 +35,8 @@ Partial Public Class LeiLaOrderHistory
 
         ' Column order Rabattgruppe, Rabatt, Volumen, Name matches the column indexes in Refresh
         ' and the four export formats.
-        Me.m_SQLTemplRab = "SELECT tmpBestellJournal.Rabattgruppe, tmpBestellJournal.MeinRabatt as Rabatt, Sum(tmpBestellJournal.Wert) AS Volumen, Lieferanten.Name " + _
-            "From (" + m_SQLTemplate + ") AS tmpBestellJournal GROUP BY tmpBestellJournal.Rabattgruppe, tmpBestellJournal.MeinRabatt, Lieferanten.Name "
+        Me.m_SQLTemplRab = "SELECT tmpBestellJournal.Rabattgruppe, tmpBestellJournal.MeinRabatt as Rabatt, Sum(tmpBestellJournal.Wert) AS Volumen, tmpBestellJournal.Name " + _
+            "From (" + m_SQLTemplate + ") AS tmpBestellJournal GROUP BY tmpBestellJournal.Rabattgruppe, tmpBestellJournal.MeinRabatt, tmpBestellJournal.Name "
 
 
         m_StartDate.Value = New Date(Now.Year, 1, 1)

@@ -15,6 +15,8 @@ Friend Module StockTestData
     Function NewStockStore() As MitetorLeiLa.LeiLa
         Dim l_Home As String = Path.Combine(Path.GetTempPath(), "StockTests-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(l_Home)
+        ' Files that the program opens (LaunchFile) are opened by no viewer here
+        Environment.SetEnvironmentVariable("BROWSER", "true")
         SetRegKeyValue("Allgemein", "UGSHome", l_Home)
         SetRegKeyValue("Allgemein", "MITETOR-LeiLaVerwenden", "Ja")
         SetProductRegKeyValue("MITETOR-LeiLa", "System", "GalvoTra-DB", Path.Combine(l_Home, "LeiLa", "BC-Leser.mde"))
@@ -195,6 +197,28 @@ Public Class BookingTests
         Assert.Equal(1, l_Stock.Rows.Count)
         Assert.Equal(800001L, CLng(l_Stock.Rows(0)("id")))
         Assert.Equal(4.0, CDbl(l_Stock.Rows(0)("Menge")))
+    End Sub
+
+    <Fact>
+    Public Sub DeliveryNotesFromTheServerAreBookedInOnce()
+        Dim l_Store As MitetorLeiLa.LeiLa = NewStockStore()
+        Dim l_Server As String = Path.Combine(GetRegKeyValue("Allgemein", "UGSHome", ""), "Server")
+        Directory.CreateDirectory(l_Server)
+        File.Move(WriteOrder("LS-1.ugs", "GH", "4711;4", "0815;2"), Path.Combine(l_Server, "LS-1.ugs"))
+        ' As the FtpServer dialog saves them, here for a folder in place of the FTP server
+        For Each l_Setting As String() In {({"Server", l_Server}), ({"UserId", "lager"}), ({"Password", "geheim"}),
+                                           ({"DestDirectory", GetRegKeyValue("Allgemein", "UGSHome", "")}), ({"TransferMode", "LocalCopy"})}
+            SetRegKeyValue("System\Download", l_Setting(0), l_Setting(1))
+        Next
+        SetRegKeyValue("Allgemein", "NotifyMe", "Nein")
+
+        Using l_MainForm As New GalvoTra.MainForm
+            Assert.Empty(AnswerMessages(Sub() l_MainForm.DownloadDeliveryNotes()))
+            Assert.Empty(AnswerMessages(Sub() l_MainForm.DownloadDeliveryNotes()))
+        End Using
+
+        Assert.Equal(14, Stock(l_Store, "4711", 1))
+        Assert.Equal(2, Stock(l_Store, "0815", 1))
     End Sub
 
 End Class

@@ -71,4 +71,78 @@ Public Class StockTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LocationsShowStockAndValueAndExportToExcel()
+        Dim l_Store As MitetorLeiLa.LeiLa = NewStockStore()
+        Using l_Locations As New GalvoTra.LeiLaLagerorte
+            l_Locations.Show()
+            Dim l_List As ListView = Field(Of ListView)(l_Locations, "m_Lagerorte")
+            Assert.Equal({"Hauptlager", "Halle 3"}, l_List.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+            l_List.Items(0).Focused = True
+            l_Locations.LagerorteClick(Nothing, Nothing)
+
+            Dim l_Position As ListViewItem = Field(Of ListView)(l_Locations, "m_Positionen").Items.Cast(Of ListViewItem).Single()
+            Assert.Equal({"4711", "10,000", "Rohr", "25,00 €"}, l_Position.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(i) i.Text))
+            Assert.Equal("25,00 €", Field(Of Label)(l_Locations, "m_TotalValue").Text)
+
+            AnswerMessages(Sub() l_Locations.MenuToolStripCreateExcelClick(Nothing, Nothing))
+            Assert.True(IsWorkbook(Path.Combine(GetRegKeyValue("Allgemein", "UGSHome", ""), "Material_Hauptlager.xlsx")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseVolumePerArticleAndDiscountGroupInTheDateRangeAndExcelExport()
+        Dim l_Store As MitetorLeiLa.LeiLa = NewStockStore()
+        l_Store.RunSQL("INSERT INTO Rabattgruppen (HKZ, RabNr, Rabatt, Beschreibung) VALUES (1, 'R1', 0.2, 'Rohre');")
+        l_Store.RunSQL("UPDATE ArtikelBasis SET Rab = 'R1' WHERE Nr = '4711';")
+        ' As the order list logs what it sends
+        Dim l_Sent As New ListView
+        For Each l_Position As String() In {({"4711", "10", "GH"}), ({"4711", "5", "GH"}), ({"0815", "3", "GH"})}
+            l_Sent.Items.Add(New ListViewItem(l_Position)).Checked = True
+        Next
+        l_Store.LogOrders(l_Sent, "UGS")
+
+        Using l_History As New GalvoTra.LeiLaOrderHistory
+            l_History.Show()
+            Assert.Equal({"0815;Muffe;3;1;3;Großhandel", "4711;Rohr;15;2;30;Großhandel"}, Rows(Field(Of DataGridView)(l_History, "m_Bestellungen")))
+            Assert.Equal({";;3;Großhandel", "Rohre;0,2;30;Großhandel"}, Rows(Field(Of DataGridView)(l_History, "m_Rabattgruppen")))
+
+            l_History.M_AktualisierenClick(Nothing, Nothing)
+            AnswerMessages(Sub() l_History.MaterialExport2Excel(Nothing, Nothing))
+            Assert.True(IsWorkbook(Path.Combine(GetRegKeyValue("Allgemein", "UGSHome", ""), l_History.Text & ".xlsx")))
+        End Using
+
+        ' Orders before the range are not counted
+        Dim l_Empty As New List(Of String)
+        Using l_History As New GalvoTra.LeiLaOrderHistory
+            Field(Of DateTimePicker)(l_History, "m_EndDate").Value = Date.Today.AddDays(-1)
+            l_Empty = AnswerMessages(Sub() l_History.M_AktualisierenClick(Nothing, Nothing), "OK")
+        End Using
+        Assert.Single(l_Empty)
+        Assert.Contains("KEINE Bestellungen", l_Empty(0))
+    End Sub
+
+    <Fact>
+    Public Sub LoLaInventoryValuesTheStockPerLocation()
+        Dim l_Store As MitetorLeiLa.LeiLa = NewStockStore()
+        l_Store.RunSQL("INSERT INTO Bestaende (LONr, ArtikelNr, Menge, Lagerplatz, GHNr) VALUES (2, '0815', 4, 'R1', 1);")
+        SetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UseLoLa", "Ja")
+
+        Using l_Inventory As New GalvoTra.LoLaInventur
+            l_Inventory.Show()
+            Assert.Equal("29,00 €", Field(Of Label)(l_Inventory, "lbl_LocationValue").Text)
+            l_Inventory.GetInventoryData("Halle 3")
+            Assert.Equal({"0815;0815;Muffe ;4;1;4"}, Rows(Field(Of DataGridView)(l_Inventory, "dgv_InventurData")))
+            Assert.Equal("4,00 €", Field(Of Label)(l_Inventory, "lbl_LocationValue").Text)
+        End Using
+    End Sub
+
+    Private Shared Function Rows(p_Grid As DataGridView) As IEnumerable(Of String)
+        Return p_Grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(";", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) Convert.ToString(c.Value)))).OrderBy(Function(r) r)
+    End Function
+
+    Private Shared Function IsWorkbook(p_File As String) As Boolean
+        Return File.Exists(p_File) AndAlso File.ReadAllBytes(p_File).Take(2).SequenceEqual({CByte(AscW("P"c)), CByte(AscW("K"c))})
+    End Function
+
 End Class
