@@ -33,7 +33,8 @@ Public Class Details
         Using l_Database As New JetDatabase(l_LeiLa.GetLeiLaPath)
             l_Found = l_Database.Fill("SELECT DISTINCT ArtikelBasis.Nr, Lieferanten.Kürzel, ArtikelBasis.Bezeichnung " &
                                       "FROM ArtikelBasis INNER JOIN Lieferanten ON ArtikelBasis.Lieferant = Lieferanten.ID " &
-                                      "WHERE ArtikelBasis.Nr = ? OR ArtikelBasis.Nr IN (SELECT Alle.Nr FROM EAN2ANR AS Gesucht INNER JOIN EAN2ANR AS Alle ON Gesucht.EAN = Alle.EAN WHERE Gesucht.Nr = ? OR Gesucht.EAN = ?);",
+                                      "WHERE ArtikelBasis.Nr = ? OR ArtikelBasis.Nr IN (SELECT Alle.Nr FROM EAN2ANR AS Gesucht INNER JOIN EAN2ANR AS Alle ON Gesucht.EAN = Alle.EAN WHERE Gesucht.Nr = ? OR Gesucht.EAN = ?) " &
+                                      "ORDER BY ArtikelBasis.Nr, Lieferanten.Kürzel;",
                                       m_ArtNr.Text, m_ArtNr.Text, m_ArtNr.Text)
         End Using
         m_Alternatives.Items.Clear()
