@@ -21,12 +21,25 @@ Public Class MitetorPrinter
     ''' </summary>
     Public Sub NewPage(Optional ByVal p_Page As Integer = 0)
         'Startwerte Ausdrucken
-        m_TopPos = CInt(m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Top)
-        m_LeftPos = CInt(m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Left)
+        m_TopPos = CInt(PrintableArea.Top)
+        m_LeftPos = CInt(PrintableArea.Left)
         m_LineHeight = 0
         m_PageNo = p_Page
         m_ContinueOnNextPage = False
     End Sub
+
+    ''' <summary>
+    ''' Der bedruckbare Bereich des Druckers. Mono meldet ihn leer; dann gilt das Papier ohne die
+    ''' Seitenränder.
+    ''' </summary>
+    Private ReadOnly Property PrintableArea As RectangleF
+        Get
+            With m_PrintDocument.PrinterSettings.DefaultPageSettings
+                If Not .PrintableArea.IsEmpty Then Return .PrintableArea
+                Return New RectangleF(.Margins.Left, .Margins.Top, .PaperSize.Width - .Margins.Left - .Margins.Right, .PaperSize.Height - .Margins.Top - .Margins.Bottom)
+            End With
+        End Get
+    End Property
 
     'Eine Methode liefert den Papierbreitenabschnitt in Prozent an
     Public Function PrintWidth(ByVal p_Percentage As Integer) As Single
@@ -41,10 +54,10 @@ Public Class MitetorPrinter
     ''' new page and MaxWidth and MaxHeight are re-read from the current printer.
     ''' </summary>
     Private Sub MyQueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles m_PrintDocument.QueryPageSettings
-        Me.Left = CInt(m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Left)
-        Me.Top = CInt(m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Top)
-        Me.MaxWidth = CInt(m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Width)
-        Me.MaxHeight = CInt(m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Height)
+        Me.Left = CInt(PrintableArea.Left)
+        Me.Top = CInt(PrintableArea.Top)
+        Me.MaxWidth = CInt(PrintableArea.Width)
+        Me.MaxHeight = CInt(PrintableArea.Height)
     End Sub
 
     Private m_TopPos As Integer
@@ -180,7 +193,7 @@ Public Class MitetorPrinter
 
         ' Page-full check: if fewer than two font heights remain above the printable bottom,
         ' nothing is drawn and True is returned. The flag stays True until NewPage clears it.
-        If m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Bottom < m_TopPos + (p_Font.GetHeight() * 2) Then
+        If PrintableArea.Bottom < m_TopPos + (p_Font.GetHeight() * 2) Then
             m_ContinueOnNextPage = True
             Return m_ContinueOnNextPage
         End If
@@ -195,7 +208,7 @@ Public Class MitetorPrinter
                 ursprunksposition = CInt((m_PrintDocument.DefaultPageSettings.PaperSize.Width / 2) - (myStringSize.Width / 2))
             Case 2
                 'Rechtsbündig
-                ursprunksposition = CInt(m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Right - myStringSize.Width)
+                ursprunksposition = CInt(PrintableArea.Right - myStringSize.Width)
             Case 3
                 'Zentriert auf definierten Text
                 ursprunksposition = CInt(CInt(m_LeftPos) + myStringSize.Width / 2)
@@ -224,7 +237,7 @@ Public Class MitetorPrinter
     Public Function WriteLine(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal p_TextToPrint As String, ByVal p_Font As Font, Optional ByVal p_TextAlign As Integer = 0) As Boolean
         ' This is the same bottom check as in Write. When the page is full, the cursor is not
         ' moved and the line is not drawn.
-        If m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Bottom < m_TopPos + (p_Font.GetHeight() * 2) Then
+        If PrintableArea.Bottom < m_TopPos + (p_Font.GetHeight() * 2) Then
             m_ContinueOnNextPage = True
         Else
             Write(e, p_TextToPrint, p_Font, p_TextAlign, 0, True)
@@ -239,7 +252,7 @@ Public Class MitetorPrinter
         Return m_ContinueOnNextPage
     End Function
     Public Sub DrawLine(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        e.Graphics.DrawLine(System.Drawing.Pens.Black, CSng(m_LeftPos), CSng(m_TopPos), m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Right, CSng(m_TopPos))
+        e.Graphics.DrawLine(System.Drawing.Pens.Black, CSng(m_LeftPos), CSng(m_TopPos), PrintableArea.Right, CSng(m_TopPos))
     End Sub
 
     Public Sub New(ByVal p_EventHandler As PrintPageEventHandler, Optional ByVal p_DocName As String = "Lagerfuchs-Dokument")
@@ -256,13 +269,13 @@ Public Class MitetorPrinter
         m_PrintPreviewDlg.PrintPreviewControl.Zoom = 1
         m_PrintPreviewDlg.Document = m_PrintDocument
 
-        Me.Left = CInt(m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Left)
+        Me.Left = CInt(PrintableArea.Left)
         ' Print start
-        Me.Top = CInt(m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Top)
+        Me.Top = CInt(PrintableArea.Top)
         ' Max Width
-        Me.MaxWidth = CInt(m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Width)
+        Me.MaxWidth = CInt(PrintableArea.Width)
         ' Max Height
-        Me.MaxHeight = CInt(m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Height)
+        Me.MaxHeight = CInt(PrintableArea.Height)
 
     End Sub
 
@@ -288,11 +301,11 @@ Public Class MitetorPrinter
         AddHandler m_PrintDocument.PrintPage, p_EventHandler
 
         ' Max Width
-        Me.MaxWidth = CInt(m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Width)
-        Me.MaxHeight = CInt(m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Height)
+        Me.MaxWidth = CInt(PrintableArea.Width)
+        Me.MaxHeight = CInt(PrintableArea.Height)
 
-        Me.Left = CInt(m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Left)
-        Me.Top = CInt(m_PrintDocument.PrinterSettings.DefaultPageSettings.PrintableArea.Top)
+        Me.Left = CInt(PrintableArea.Left)
+        Me.Top = CInt(PrintableArea.Top)
     End Sub
 
     Public Sub Print()

@@ -66,6 +66,27 @@ Partial Public Class PrintableObject
     End Property
 
     ''' <summary>
+    ''' Legt ein Objekt in die Liste: den Text, bei Barcode und Etikett zusätzlich den Barcode des
+    ''' Textes in seiner Schrift, beim Etikett noch die Beschreibung. Ohne Schrift wird der Text in
+    ''' der Standard-Schrift gedruckt.
+    ''' </summary>
+    Public Sub Add(p_Text As String, p_TextFont As Font, p_Format As Format, p_BarcodeType As Common.BarcodeType,
+                   p_BarcodeFont As Font, p_Description As String, p_LabelSize As SizeF, p_DisplayLabelFrame As Boolean)
+        Dim l_Label As New Label
+        l_Label.Type = p_Format
+        l_Label.PlainText = p_Text
+        l_Label.PlainTextFont = If(p_TextFont, (New PrintFont(FontType.DefaultFontType)).GetFont)
+        If p_Format <> Format.PlainText Then
+            l_Label.Barcode = Common.CreateBarcode(p_Text, p_BarcodeType)
+            l_Label.BarcodeFont = p_BarcodeFont
+        End If
+        l_Label.Description = p_Description
+        l_Label.LabelSize = p_LabelSize
+        l_Label.DisplayLableFrame = p_DisplayLabelFrame
+        PrintableObjectColletion.Add(l_Label)
+    End Sub
+
+    ''' <summary>
     ''' Text entries get no barcode font, no description, no label size and the frame flag set to
     ''' True.
     ''' </summary>

@@ -270,8 +270,89 @@ Partial Public Class Printer
         m_DocumentToPrint.DefaultPageSettings.Margins = m_PageSettings.Margins
         m_DocumentToPrint.DefaultPageSettings.PaperSize = m_PageSettings.PaperSize
 
-        'Ab geht's!
+        'Ab geht's! (Mono lässt den Controller der Vorschau am Dokument stehen)
+        m_DocumentToPrint.PrintController = New StandardPrintController
         m_DocumentToPrint.Print()
+    End Sub
+
+    ''' <summary>
+    ''' Legt die Etiketten in ein Raster aus Etikett-Größe und Zwischenräumen innerhalb der
+    ''' Seitenränder (alles in mm). Seiten, die nicht gedruckt werden sollen, werden nur gezählt.
+    ''' </summary>
+    Private Sub PrintPage(ByVal p_Sender As Object, ByVal e As PrintPageEventArgs)
+        Dim l_LabelWidth As Integer = mm2Pixel(Convert.ToDouble(m_LabelWith.Text))
+        Dim l_LabelHeight As Integer = mm2Pixel(Convert.ToDouble(m_LabelHeight.Text))
+        Dim l_Padding As Printing.Margins = m_PageSettings.Padding
+        Dim l_Margins As Printing.Margins = m_PageSettings.Margins
+        Dim l_CellWidth As Integer = l_Padding.Left + l_LabelWidth + l_Padding.Right
+        Dim l_CellHeight As Integer = l_Padding.Top + l_LabelHeight + l_Padding.Bottom
+
+        'Wie viele Etiketten passen auf eine Seite?
+        Dim l_Columns As Integer = Math.Max(1, (e.PageBounds.Width - l_Margins.Left - l_Margins.Right) \ l_CellWidth)
+        Dim l_Rows As Integer = Math.Max(1, (e.PageBounds.Height - l_Margins.Top - l_Margins.Bottom) \ l_CellHeight)
+        Dim l_PerPage As Integer = l_Columns * l_Rows
+        Dim l_Count As Integer = m_ObjectsToPrint.PrintableObjectColletion.Count
+
+        'Seiten außerhalb des Bereichs überspringen
+        Do
+            m_ActPage += 1
+            ReDim Preserve m_ItemsPerPage(CInt(m_ActPage))
+            m_ItemsPerPage(CInt(m_ActPage)) = Math.Max(0, Math.Min(l_PerPage, l_Count - CInt(m_ActPage - 1) * l_PerPage))
+        Loop Until PrintThisPage(CInt(m_ActPage)) OrElse m_ActPage * l_PerPage >= l_Count
+
+        If PrintThisPage(CInt(m_ActPage)) Then
+            Dim l_First As Integer = CInt(m_ActPage - 1) * l_PerPage
+            For l_Ndx As Integer = 0 To m_ItemsPerPage(CInt(m_ActPage)) - 1
+                Dim l_Area As New RectangleF(l_Margins.Left + (l_Ndx Mod l_Columns) * l_CellWidth + l_Padding.Left,
+                                             l_Margins.Top + (l_Ndx \ l_Columns) * l_CellHeight + l_Padding.Top,
+                                             l_LabelWidth, l_LabelHeight)
+                PrintLabel(m_ObjectsToPrint(l_First + l_Ndx), l_Area, e.Graphics)
+            Next
+        End If
+        e.HasMorePages = m_ActPage * l_PerPage < l_Count AndAlso PrintThisPage(CInt(m_ActPage + 1))
+    End Sub
+
+    ''' <summary>
+    ''' Ein Etikett: Barcode, darunter der Text und die Beschreibung, waagrecht mittig.
+    ''' </summary>
+    Private Sub PrintLabel(ByVal p_Label As PrintableObject.Label, ByVal p_Area As RectangleF, ByVal p_Graphics As Graphics)
+        Dim l_Format As New StringFormat With {.Alignment = StringAlignment.Center}
+        Dim l_Top As Single = p_Area.Top
+        If m_PageSettings.DrawLabelFrame Or p_Label.DisplayLableFrame Then
+            p_Graphics.DrawRectangle(Pens.Black, p_Area.Left, p_Area.Top, p_Area.Width, p_Area.Height)
+        End If
+        If Not String.IsNullOrEmpty(p_Label.Barcode) Then
+            p_Graphics.DrawString(p_Label.Barcode, p_Label.BarcodeFont, Brushes.Black, New RectangleF(p_Area.Left, l_Top, p_Area.Width, p_Area.Bottom - l_Top), l_Format)
+            l_Top += p_Graphics.MeasureString(p_Label.Barcode, p_Label.BarcodeFont, CInt(p_Area.Width)).Height
+        End If
+        For Each l_Text As String In {p_Label.PlainText, p_Label.Description}
+            If String.IsNullOrEmpty(l_Text) Then Continue For
+            p_Graphics.DrawString(l_Text, p_Label.PlainTextFont, Brushes.Black, New RectangleF(p_Area.Left, l_Top, p_Area.Width, p_Area.Bottom - l_Top), l_Format)
+            l_Top += p_Graphics.MeasureString(l_Text, p_Label.PlainTextFont, CInt(p_Area.Width)).Height
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Nimmt Papier, bedruckbaren Bereich und (mit p_FromPrinter) die festen Ränder vom Drucker,
+    ''' Ränder, Zwischenräume, Ausrichtung und Rahmen aus dem Dialog. Ohne p_PageSettings bleiben
+    ''' die Werte des Druckers, wie sie sind.
+    ''' </summary>
+    Private Sub InitPrinterPageSettings(ByVal p_PageSettings As PageSettings, ByVal p_FromPrinter As Boolean)
+        If Not IsNothing(p_PageSettings) Then
+            If p_FromPrinter Then
+                m_PageSettings.HardMarginX = p_PageSettings.HardMarginX
+                m_PageSettings.HardMarginY = p_PageSettings.HardMarginY
+            End If
+            m_PageSettings.Bounds = p_PageSettings.Bounds
+            m_PageSettings.PaperSize = p_PageSettings.PaperSize
+            m_PageSettings.PrintableArea = p_PageSettings.PrintableArea
+        End If
+        m_PageSettings.Landscape = m_Querformat.Checked
+        m_PageSettings.Margins = New Printing.Margins(mm2Pixel(Convert.ToDouble(m_MarginLeft.Text)), mm2Pixel(Convert.ToDouble(m_MarginRight.Text)),
+                                                      mm2Pixel(Convert.ToDouble(m_MarginTop.Text)), mm2Pixel(Convert.ToDouble(m_MarginBottom.Text)))
+        m_PageSettings.Padding = New Printing.Margins(mm2Pixel(Convert.ToDouble(m_PaddingLeft.Text)), mm2Pixel(Convert.ToDouble(m_PaddingRight.Text)),
+                                                      mm2Pixel(Convert.ToDouble(m_PaddingTop.Text)), mm2Pixel(Convert.ToDouble(m_PaddingBottom.Text)))
+        m_PageSettings.DrawLabelFrame = m_DrawLabelFrame.Checked
     End Sub
 
     Public Function PrintThisPage(ByVal p_PageNo As Integer) As Boolean

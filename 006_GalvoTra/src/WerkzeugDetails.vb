@@ -116,8 +116,8 @@ Public Class WerkzeugDetails
         Beschreibung = p_Descr
         Standort = p_Location
         Typ = p_ToolType
-        Bestand = p_MinAmount
-        MinBestand = p_DefaultAmount
+        Bestand = p_DefaultAmount
+        MinBestand = p_MinAmount
 
         m_ModifyTool = p_Modify
         If p_Modify Then

@@ -269,7 +269,6 @@ Namespace GalvoTra
             Me.etikettenZweckformNr3659ToolStripMenuItem.Name = "etikettenZweckformNr3659ToolStripMenuItem"
             Me.etikettenZweckformNr3659ToolStripMenuItem.Size = New System.Drawing.Size(249, 22)
             Me.etikettenZweckformNr3659ToolStripMenuItem.Text = "Werkzeuge (&Zweckform Nr. 3659)"
-            Me.etikettenZweckformNr3659ToolStripMenuItem.Visible = False
             AddHandler Me.etikettenZweckformNr3659ToolStripMenuItem.Click, AddressOf Me.EtikettenZweckformNr3659ToolStripMenuItemClick
             '
             'standorteToolStripMenuItem

@@ -128,14 +128,14 @@ Namespace GalvoTra
                 Case CurrentConfig.LoLa
 
                     ' Tabelle anlegen, wenn nicht vorhanden
-                    Dim sql As String = "CREATE TABLE If Not Exists Werkzeuge (MatchCode TEXT, Description TEXT, Location TEXT, ToolType TEXT, MinAmount INT, CurAmount INT, LastUpdate TIMESTAMP, PRIMARY KEY (MatchCode));"
+                    Dim sql As String = "CREATE TABLE If Not Exists Werkzeuge (MatchCode TEXT, Description TEXT, Location TEXT, ToolType TEXT, MinAmount INT, CurAmount INT, LastUpdate TEXT, PRIMARY KEY (MatchCode));"
                     ' Runs on every start. IF NOT EXISTS keeps an existing table and its data.
                     m_LoLa.ExecuteNonQuery(sql)
                     sql = "CREATE INDEX WerkzeugeNdx ON Werkzeuge (MatchCode, Description, Location);"
                     m_LoLa.ExecuteNonQuery(sql)
 
                     'Tabelle für das Loggen erstellen, wenn noch nicht vorhanden
-                    sql = "CREATE TABLE If Not Exists WerkzeugLog (MatchCode TEXT, Source TEXT, Destination TEXT, Amount INT, LogDate TIMESTAMP);"
+                    sql = "CREATE TABLE If Not Exists WerkzeugLog (MatchCode TEXT, Source TEXT, Destination TEXT, Amount INT, LogDate TEXT);"
                     m_LoLa.ExecuteNonQuery(sql)
                     sql = "CREATE INDEX WerkzeugLogNdx ON WerkzeugLog (MatchCode, Source, Destination);"
                     m_LoLa.ExecuteNonQuery(sql)
@@ -337,7 +337,7 @@ Namespace GalvoTra
                 e.Cancel = True
             Else
                 ' Liste aktualisieren
-                Dim Sql As String = "DELETE * from Werkzeuge WHERE MatchCode='" & SqlText(m_Werkzeuge.Item(0, e.Row.Index).Value.ToString) & "';"
+                Dim Sql As String = "DELETE from Werkzeuge WHERE MatchCode='" & SqlText(m_Werkzeuge.Item(0, e.Row.Index).Value.ToString) & "';"
                 MetaExecuteSqlCmd(Sql)
             End If
         End Sub
@@ -363,21 +363,21 @@ Namespace GalvoTra
 
             m_Werkzeuge.Columns.Clear()
             m_Werkzeuge.Refresh()
-            Dim DTab As DataTable = MetaExecuteSqlQuery(m_ToolsSqlSource)
+            Dim DTab As DataTable = MetaExecuteSqlQuery(Sql)
             DTab.DefaultView.RowFilter = Filter
             m_Werkzeuge.DataSource = DTab
 
             ' nach der Kurzbeschre. suchen
             If m_Werkzeuge.Rows.Count = 0 Then
-                DTab = MetaExecuteSqlQuery(m_ToolsSqlSource)
+                DTab = MetaExecuteSqlQuery(Sql)
                 Filter = String.Format("Kurztext like '*{0}*'", SqlText(p_StringToSearch))
                 DTab.DefaultView.RowFilter = Filter
                 m_Werkzeuge.DataSource = DTab
             End If
 
-            ' nach dem Standort suchen
-            If m_Werkzeuge.Rows.Count = 0 Then
-                DTab = MetaExecuteSqlQuery(m_ToolsSqlSource)
+            ' nach dem Standort suchen (die Bedarfsliste hat keinen)
+            If m_Werkzeuge.Rows.Count = 0 AndAlso DTab.Columns.Contains("Standort") Then
+                DTab = MetaExecuteSqlQuery(Sql)
                 Filter = String.Format("Standort like '*{0}*'", SqlText(Common.UmlauteNormalisieren(p_StringToSearch).ToUpper))
                 DTab.DefaultView.RowFilter = Filter
                 m_Werkzeuge.DataSource = DTab
@@ -418,6 +418,7 @@ Namespace GalvoTra
                 m_Buchungen.Columns(3).Name = "geht an"
                 m_Buchungen.Columns(4).Name = "Zeit"
                 m_Buchungen.AllowUserToAddRows = False
+                m_Buchungen.Rows.Clear()
 
                 Try
                     Using sr As StreamReader = New StreamReader(p_Filename)
@@ -1198,10 +1199,11 @@ UpdateSearch:
                         LabelRow.AddCell(LabelCell)
 
                         ' und dann starte eine neue Zeile
-                        LabelRow = New PageLayout.Row(e.Graphics)
                         BaseLabelLayout.AddRow(LabelRow)
+                        LabelRow = New PageLayout.Row(e.Graphics)
                     End If
                 Next
+                If Not IsNothing(LabelRow) AndAlso LabelRow.Cells.Count > 0 Then BaseLabelLayout.AddRow(LabelRow)
             End If
 
             ' Ausgabe
