@@ -170,6 +170,7 @@ Public Class KlarPrisApi
     l_sUrl = String.Format("{0}GetToken?apikey={1}&username={2}&password={3}", Me.ApiRootUrl, Me.ApiKey, Uri.EscapeDataString(If(p_UserId, "")), Uri.EscapeDataString(If(p_Password, "")))
     l_ApiToken = New StreamReader(Common.mitetorHttpWebRequest(l_sUrl))
     m_ApiToken = l_ApiToken.ReadLine()
+    l_ApiToken.Close()
     ' An empty first line disables the service, so later service calls return without a request.
     If String.IsNullOrEmpty(m_ApiToken) Then
       Me.IsActive = False
@@ -284,6 +285,7 @@ Public Class KlarPrisApi
 
           l_JsonSerializer = New DataContractJsonSerializer(GetType(KlarPrisApi.ApiArticleResponse))
           l_JsonRaw = l_ApiResult.ReadToEnd()
+          l_ApiResult.Close()
           Common.LogMessage(String.Format("KlarPrisApi/SearchProducts: ApiArticleResponse: {0}", l_JsonRaw))
           l_JsonMemoryStream = New MemoryStream(Encoding.UTF8.GetBytes(l_JsonRaw))
           l_ApiArticleResponse = l_JsonSerializer.ReadObject(l_JsonMemoryStream)
@@ -303,6 +305,7 @@ Public Class KlarPrisApi
                 l_ApiResult = New StreamReader(Common.mitetorHttpWebRequest(l_sUrl))
                 l_JsonSerializer = New DataContractJsonSerializer(GetType(KlarPrisApi.ApiArticleResponse))
                 l_ApiArticleResponse = l_JsonSerializer.ReadObject(l_ApiResult.BaseStream)
+                l_ApiResult.Close()
               End If
             End If
 
@@ -466,6 +469,7 @@ Public Class KlarPrisApi
 
           l_JsonSerializer = New DataContractJsonSerializer(GetType(KlarPrisApi.ApiArticleResponse))
           l_ApiArticleResponse = l_JsonSerializer.ReadObject(l_ApiResult.BaseStream)
+          l_ApiResult.Close()
 
           Dim l_ResultRow As DataRow
 
@@ -598,6 +602,7 @@ Public Class KlarPrisApi
 
         l_JsonSerializer = New DataContractJsonSerializer(GetType(KlarPrisApi.ApiWholesalerResponse))
         l_ApiWholesalerResponse = l_JsonSerializer.ReadObject(l_ApiResult.BaseStream)
+        l_ApiResult.Close()
 
         ' These four ids are added on top of the service list so that they always get columns.
         Dim l_IdWholesaler As Integer() = New Integer() {104, 105, 106, 107}
