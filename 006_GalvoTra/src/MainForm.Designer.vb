@@ -26,6 +26,7 @@ Partial Class MainForm
         Me.m_MinMaxItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_OrderHistoryItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_LoLaInventurItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.m_ToolsManagementItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_OptionsItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_HelpItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_RemoteSupportItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -44,7 +45,7 @@ Partial Class MainForm
         '
         'm_ProgramMenu
         '
-        Me.m_ProgramMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.m_OrdersItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_LoLaCatalogueItem, Me.m_LoLaDatanormItem, Me.m_LoLaAdministrationItem, Me.m_LeiLaDatanormItem, Me.m_ReferenzArtikelItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_LagerorteItem, Me.m_MinMaxItem, Me.m_OrderHistoryItem, Me.m_LoLaInventurItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_OptionsItem, Me.m_HelpItem, Me.m_RemoteSupportItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_CloseItem})
+        Me.m_ProgramMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.m_OrdersItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_LoLaCatalogueItem, Me.m_LoLaDatanormItem, Me.m_LoLaAdministrationItem, Me.m_LeiLaDatanormItem, Me.m_ReferenzArtikelItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_LagerorteItem, Me.m_MinMaxItem, Me.m_OrderHistoryItem, Me.m_LoLaInventurItem, Me.m_ToolsManagementItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_OptionsItem, Me.m_HelpItem, Me.m_RemoteSupportItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_CloseItem})
         Me.m_ProgramMenu.Name = "m_ProgramMenu"
         Me.m_ProgramMenu.Text = "&Lagerfuchs"
         '
@@ -133,6 +134,12 @@ Partial Class MainForm
         Me.m_LoLaInventurItem.Text = "LoLa-&Inventur"
         AddHandler Me.m_LoLaInventurItem.Click, AddressOf Me.StockScreenClick
         '
+        'm_ToolsManagementItem
+        '
+        Me.m_ToolsManagementItem.Name = "m_ToolsManagementItem"
+        Me.m_ToolsManagementItem.Text = "&Werkzeugverwaltung"
+        AddHandler Me.m_ToolsManagementItem.Click, AddressOf Me.ToolsManagementClick
+        '
         'm_CloseItem
         '
         Me.m_CloseItem.Name = "m_CloseItem"
@@ -199,6 +206,7 @@ Partial Class MainForm
     Private m_MinMaxItem As System.Windows.Forms.ToolStripMenuItem
     Private m_OrderHistoryItem As System.Windows.Forms.ToolStripMenuItem
     Private m_LoLaInventurItem As System.Windows.Forms.ToolStripMenuItem
+    Private m_ToolsManagementItem As System.Windows.Forms.ToolStripMenuItem
     Private m_StockTimer As System.Windows.Forms.Timer
 End Class
 End Namespace

@@ -60,6 +60,7 @@ Public Partial Class MainForm
         m_MinMaxItem.Enabled = l_UseStock AndAlso l_UseLeiLa
         m_OrderHistoryItem.Enabled = l_UseLeiLa
         m_LoLaInventurItem.Enabled = l_UseStock AndAlso l_UseLoLa
+        m_ToolsManagementItem.Enabled = (GetRegKeyValue("Allgemein", "UseToolsManagement", "Nein") = "Ja")
         ' "Automatische Prüfung nach neuen Aufträgen" alle "Prüfintervall" Sekunden.
         m_OrderCheckTimer.Interval = Math.Max(1, CInt(Val(GetRegKeyValue("Allgemein", "TimeIntervall", "5")))) * 1000
         m_OrderCheckTimer.Enabled = (GetRegKeyValue("Allgemein", "UseLaFu", "Ja") = "Ja") AndAlso (GetRegKeyValue("Allgemein", "Convert", "Ja") = "Ja")
@@ -227,6 +228,11 @@ Public Partial Class MainForm
     Public Sub StockScreenClick(sender As Object, e As EventArgs)
         Dim l_Screen As Form = CType(Activator.CreateInstance(CType(CType(sender, ToolStripMenuItem).Tag, Type)), Form)
         l_Screen.Show()
+    End Sub
+
+    Public Sub ToolsManagementClick(sender As Object, e As EventArgs)
+        Dim l_Tools As New WerkzeugVerwaltung
+        l_Tools.Show()
     End Sub
 
     Public Sub LeiLaDatanormClick(sender As Object, e As EventArgs)
