@@ -131,7 +131,7 @@ Partial Public Class Options
 		m_UpcomingOrdersSchedule.Value = DateTime.Today.Add(UpcomingTime)
 		m_LogOrdersInLeiLa.Checked = (Common.GetProductRegKeyValue("MITETOR-LeiLa", "Allgemein", "LogOrdersInLeiLa", "Nein") = "Ja")
 		m_UseToolsManagement.Checked = (Common.GetRegKeyValue("Allgemein", "UseToolsManagement", "Nein") = "Ja")
-		m_PathToToolsData.Text = Common.GetRegKeyValue("Allgemein", "ToolsDataLocation", "C:\UGS\werkzeug.dat")
+		m_PathToToolsData.Text = Common.GetRegKeyValue("Allgemein", "ToolsDataLocation", IO.Path.Combine(m_UGSHome.Text, "werkzeug.dat"))
 		m_ComPort.Text = Common.GetRegKeyValue("System\NetO", "Comport", "")
 		m_Baudrate.Text = Common.GetRegKeyValue("System\NetO", "Baudrate", "115200")
 		m_ByteSize.Text = Common.GetRegKeyValue("System\NetO", "Datenbits", "8")
