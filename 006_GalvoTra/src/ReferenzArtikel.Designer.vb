@@ -48,7 +48,7 @@ Partial Class ReferenzArtikel
         '
         'dgv_ForeignBindings
         '
-        Me.dgv_ForeignBindings.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
+        Me.dgv_ForeignBindings.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
         Me.dgv_ForeignBindings.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgv_ForeignBindings.Location = New System.Drawing.Point(12, 64)
         Me.dgv_ForeignBindings.Name = "dgv_ForeignBindings"

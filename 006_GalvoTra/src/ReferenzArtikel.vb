@@ -21,11 +21,7 @@ Public Class ReferenzArtikel
         Dim strCmd = "CREATE TABLE IF NOT EXISTS ForeignBindings ( bnr TEXT, anr TEXT, descr CHAR (80), PRIMARY KEY (bnr));"
         m_LoLa.ExecuteNonQuery(strCmd)
         strCmd = "Select bnr 'Referenz-Nr', anr 'Artikel-Nr', descr 'Beschreibung' from ForeignBindings ORDER BY bnr ASC;"
-        ' Under Mono a grid that sizes its columns to all cells fails while it is bound, so the
-        ' columns are sized once the binding is done.
-        dgv_ForeignBindings.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         dgv_ForeignBindings.DataSource = m_LoLa.ExecuteQuery(strCmd)
-        dgv_ForeignBindings.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
     End Sub
 
     Public Sub ImportFileClicked(sender As Object,
@@ -48,9 +44,7 @@ Public Class ReferenzArtikel
         Me.UseWaitCursor = True
         ' Unlike InitLoLa, this query has no ORDER BY.
         Dim strCmd = "Select bnr 'Referenz-Nr', anr 'Artikel-Nr', descr 'Beschreibung' from ForeignBindings;"
-        dgv_ForeignBindings.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         dgv_ForeignBindings.DataSource = m_LoLa.ExecuteQuery(strCmd)
-        dgv_ForeignBindings.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         Me.UseWaitCursor = False
     End Sub
 
@@ -218,11 +212,12 @@ Public Class ReferenzArtikel
     End Sub
 
     Public Sub DeleteClicked(sender As Object, e As EventArgs) Handles DeleteToolStripMenuItem.Click
-        ' The rows of the selected cells leave the grid; Save writes the table without them.
+        ' The rows of the selected cells leave the bound table; Save writes the table without them.
         Dim selectedRows = dgv_ForeignBindings.SelectedCells.Cast(Of DataGridViewCell).Select(Function(c) c.OwningRow).Distinct().Where(Function(r) Not r.IsNewRow).ToList()
         If selectedRows.Count = 0 OrElse MsgBox("Diese Daten wirklich löschen?", vbYesNo Or vbQuestion, "Daten löschen...") = MsgBoxResult.No Then Exit Sub
+        dgv_ForeignBindings.CurrentCell = Nothing
         For Each selectedRow As DataGridViewRow In selectedRows
-            dgv_ForeignBindings.Rows.Remove(selectedRow)
+            CType(selectedRow.DataBoundItem, DataRowView).Delete()
         Next
     End Sub
 
