@@ -22,6 +22,7 @@ Partial Class MainForm
         Me.m_LoLaAdministrationItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_LeiLaDatanormItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_ReferenzArtikelItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.m_ReporterItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_LagerorteItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_MinMaxItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.m_OrderHistoryItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -45,7 +46,7 @@ Partial Class MainForm
         '
         'm_ProgramMenu
         '
-        Me.m_ProgramMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.m_OrdersItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_LoLaCatalogueItem, Me.m_LoLaDatanormItem, Me.m_LoLaAdministrationItem, Me.m_LeiLaDatanormItem, Me.m_ReferenzArtikelItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_LagerorteItem, Me.m_MinMaxItem, Me.m_OrderHistoryItem, Me.m_LoLaInventurItem, Me.m_ToolsManagementItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_OptionsItem, Me.m_HelpItem, Me.m_RemoteSupportItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_CloseItem})
+        Me.m_ProgramMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.m_OrdersItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_LoLaCatalogueItem, Me.m_LoLaDatanormItem, Me.m_LoLaAdministrationItem, Me.m_LeiLaDatanormItem, Me.m_ReferenzArtikelItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_LagerorteItem, Me.m_MinMaxItem, Me.m_OrderHistoryItem, Me.m_LoLaInventurItem, Me.m_ToolsManagementItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_ReporterItem, Me.m_OptionsItem, Me.m_HelpItem, Me.m_RemoteSupportItem, New System.Windows.Forms.ToolStripSeparator(), Me.m_CloseItem})
         Me.m_ProgramMenu.Name = "m_ProgramMenu"
         Me.m_ProgramMenu.Text = "&Lagerfuchs"
         '
@@ -87,6 +88,12 @@ Partial Class MainForm
         Me.m_ReferenzArtikelItem.Name = "m_ReferenzArtikelItem"
         Me.m_ReferenzArtikelItem.Text = "&Referenzartikel"
         AddHandler Me.m_ReferenzArtikelItem.Click, AddressOf Me.ReferenzArtikelClick
+        '
+        'm_ReporterItem
+        '
+        Me.m_ReporterItem.Name = "m_ReporterItem"
+        Me.m_ReporterItem.Text = "MITETOR-Re&porter"
+        AddHandler Me.m_ReporterItem.Click, AddressOf Me.ReporterClick
         '
         'm_OptionsItem
         '
@@ -201,6 +208,7 @@ Partial Class MainForm
     Private m_OrderCheckTimer As System.Windows.Forms.Timer
     Private m_LeiLaDatanormItem As System.Windows.Forms.ToolStripMenuItem
     Private m_ReferenzArtikelItem As System.Windows.Forms.ToolStripMenuItem
+    Private m_ReporterItem As System.Windows.Forms.ToolStripMenuItem
     Private m_DatanormTimer As System.Windows.Forms.Timer
     Private m_LagerorteItem As System.Windows.Forms.ToolStripMenuItem
     Private m_MinMaxItem As System.Windows.Forms.ToolStripMenuItem

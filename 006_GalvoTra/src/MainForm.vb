@@ -245,6 +245,11 @@ Public Partial Class MainForm
         l_ReferenzArtikel.Show()
     End Sub
 
+    Public Sub ReporterClick(sender As Object, e As EventArgs)
+        Dim l_Reporter As New MITETOR_Reporter
+        l_Reporter.Show()
+    End Sub
+
     ''' <summary>
     ''' Die Auftragsliste; ohne LeiLa zeigt sie das KlarPris-Fenster (m_Auftragsliste.ShowDialog).
     ''' </summary>
