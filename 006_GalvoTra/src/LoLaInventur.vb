@@ -41,7 +41,7 @@ Public Class LoLaInventur
         If p_Lagerort.Length Then
             ' Single quotes in the name are doubled so the name stays one SQL string literal.
             m_Sql = String.Format("SELECT Lagernummer, Nr,  Kurztext, Sum(Bestand) Bestand, Einzelpreis, SUM(Gesamt) Gesamtwert " &
-                                  "FROM Inventur Group By Lagernummer HAVING Lagerort='{0}';", p_Lagerort.Replace("'", "''"))
+                                  "FROM Inventur WHERE Lagerort='{0}' Group By Lagernummer;", p_Lagerort.Replace("'", "''"))
         Else
             m_Sql = String.Format("SELECT Lagernummer, Nr,  Kurztext, Sum(Bestand) Bestand, Einzelpreis, SUM(Gesamt) Gesamtwert " &
                                   "FROM Inventur Group By Lagernummer;")

@@ -126,14 +126,15 @@ Public Class StockTests
     Public Sub LoLaInventoryValuesTheStockPerLocation()
         Dim l_Store As MitetorLeiLa.LeiLa = NewStockStore()
         l_Store.RunSQL("INSERT INTO Bestaende (LONr, ArtikelNr, Menge, Lagerplatz, GHNr) VALUES (2, '0815', 4, 'R1', 1);")
+        l_Store.RunSQL("INSERT INTO Bestaende (LONr, ArtikelNr, Menge, Lagerplatz, GHNr) VALUES (2, '4711', 2, 'R2', 1);")
         SetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UseLoLa", "Ja")
 
         Using l_Inventory As New GalvoTra.LoLaInventur
             l_Inventory.Show()
-            Assert.Equal("29,00 €", Field(Of Label)(l_Inventory, "lbl_LocationValue").Text)
+            Assert.Equal("34,00 €", Field(Of Label)(l_Inventory, "lbl_LocationValue").Text)
             l_Inventory.GetInventoryData("Halle 3")
-            Assert.Equal({"0815;0815;Muffe ;4;1;4"}, Rows(Field(Of DataGridView)(l_Inventory, "dgv_InventurData")))
-            Assert.Equal("4,00 €", Field(Of Label)(l_Inventory, "lbl_LocationValue").Text)
+            Assert.Equal({"0815;0815;Muffe ;4;1;4", "4711;4711;Rohr ;2;2,5;5"}, Rows(Field(Of DataGridView)(l_Inventory, "dgv_InventurData")))
+            Assert.Equal("9,00 €", Field(Of Label)(l_Inventory, "lbl_LocationValue").Text)
         End Using
     End Sub
 
