@@ -63,7 +63,8 @@ Partial Class KlarPris
         Me.m_Positions.AllowUserToAddRows = False
         Me.m_Positions.AllowUserToDeleteRows = False
         Me.m_Positions.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
-        Me.m_Positions.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.m_Positions.ColumnHeadersHeight = 36
+        Me.m_Positions.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
         Me.m_Positions.Dock = System.Windows.Forms.DockStyle.Fill
         Me.m_Positions.Name = "m_Positions"
         Me.m_Positions.ReadOnly = True

@@ -183,6 +183,7 @@ Partial Public Class KlarPris
 
     Public Sub KlarPrisLoad(ByVal sender As Object, ByVal e As EventArgs)
         FillOrders(m_Orders)
+        m_Orders.AutoResizeColumns()
     End Sub
 
     Public Sub OrdersSelectionChanged(ByVal sender As Object, ByVal e As EventArgs)
@@ -191,6 +192,7 @@ Partial Public Class KlarPris
         End If
         Cursor = Cursors.WaitCursor
         FillPositions(m_Orders.CurrentRow.Index, m_Positions)
+        m_Positions.AutoResizeColumns()
         Cursor = Cursors.Default
     End Sub
 
