@@ -222,7 +222,9 @@ Public Module Common
     ' An empty p_StartKey backs up the whole branch used by the Get/Set functions above. Otherwise
     ' it backs up HKCU\SOFTWARE\<p_StartKey>.
     strStartKey = IIf(p_StartKey.Length = 0, "SOFTWARE\BelreRio\", String.Format("SOFTWARE\{0}\", p_StartKey))
-    rkRegistry = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(strStartKey, True)
+    ' Without the trailing backslash: Mono keeps it in the key's name, and the subkeys' names
+    ' written below would get a double one that RegistryRestore cannot open.
+    rkRegistry = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(strStartKey.TrimEnd("\"c), True)
     strAllSettings = GetRecursiveRegistry(rkRegistry)
 
     LogMessage(String.Format("Registry-Values for '{0}':{1}{2}{1}", strStartKey.ToString, vbCrLf, strAllSettings))
