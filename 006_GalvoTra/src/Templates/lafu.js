@@ -25,19 +25,23 @@ function ToggleWholesaler(colId) {
   }
 }
 // Füllt je Großhändler seinen Warenkorb mit den gewählten Positionen und zeigt die Warenkörbe.
+// Mehrere Spalten können in denselben Warenkorb gehen (z.B. KlarPris für alle Großhändler ohne Shop).
 function BuildOrders() {
   var template = document.getElementById('WarenkorbTemplate').value;
   var head = RowBoxes('ItemsRow0');
+  var items = {};
   for (var h = 0; h < head.length; h++) {
-    var items = '';
+    if (!(head[h].value in items)) items[head[h].value] = '';
     for (var r = 1; document.getElementById('ItemsRow' + r); r++) {
       var boxes = RowBoxes('ItemsRow' + r);
       for (var i = 0; i < boxes.length; i++) {
-        if (boxes[i].id == head[h].id && boxes[i].checked) items += boxes[i].value;
+        if (boxes[i].id == head[h].id && boxes[i].checked) items[head[h].value] += boxes[i].value;
       }
     }
-    var basket = document.getElementById(head[h].value + '_Warenkorb');
-    if (basket) basket.value = items.length > 0 ? template.replace('[MITETOR-UGS-Content]', items) : '';
+  }
+  for (var id in items) {
+    var basket = document.getElementById(id + '_Warenkorb');
+    if (basket) basket.value = items[id].length > 0 ? template.replace('[MITETOR-UGS-Content]', items[id]) : '';
   }
   document.getElementById('Baskets').style.display = '';
 }
