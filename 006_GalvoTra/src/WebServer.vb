@@ -345,7 +345,8 @@ Public Class WebServer
             Response.AddHeader("Expires", "0")
         End If
 
-        l_Buffer = System.Text.Encoding.UTF8.GetBytes(l_Target)
+        ' In the charset the pages declare (ISO-8859-1)
+        l_Buffer = System.Text.Encoding.GetEncoding("ISO-8859-1").GetBytes(l_Target)
 
 
         Using l_Output As System.IO.Stream = Response.OutputStream
