@@ -78,6 +78,8 @@ Partial Public Class m_Auftragsliste
                 ' The file name comes from the input box, relative to m_UGSHome; an existing file
                 ' of that name is overwritten.
                 sb = New StreamWriter(m_ConcatFilename)
+                ' UGS lines end with CR/LF on every system; the order list counts the CRs.
+                sb.NewLine = vbCrLf
                 Try
                     first = 0
                     last = m_Auftraege.SelectedItems.Count - 1
