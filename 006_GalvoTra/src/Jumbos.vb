@@ -663,7 +663,8 @@ Public Class Jumbos
 	End Sub
 	
 	Public Function GetArticleDetails(p_ArtikelNo As String) As DataGridViewRow
-		Dim Adet As New DataGridView
+		' Without a new-entry row, so the cloned columns (sized to their cells) meet only full rows.
+		Dim Adet As New DataGridView With {.AllowUserToAddRows = False}
 		
 		' Die Komponenten selektieren:
 		Dim sqlStatement as String = _
