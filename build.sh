@@ -15,9 +15,9 @@ passed=0; failed=0
 for dir in tests/*/; do
   name=$(basename "$dir")
   dll="$dir/bin/Debug/net48/$name.dll"
-  [ -f "$dll" ] || continue
+  [ -f "$dll" ] || { echo "$name: nicht gebaut"; failed=$((failed + 1)); continue; }
   home=$(mktemp -d)   # eigene Registry (Mono: $HOME/.mono/registry) je Testlauf
-  out=$(HOME="$home" $RUN mono "$XUNIT" "$dll" 2>&1)
+  out=$(HOME="$home" timeout 1500 $RUN mono "$XUNIT" "$dll" 2>&1)
   echo "$out" | grep -v "Could not set X locale"
   line=$(echo "$out" | grep -E "^\s*$name\s+Total:" | tail -1)
   if [ -z "$line" ]; then
