@@ -66,8 +66,9 @@ Public Class OrderListTests
     Private Shared Function OpenList() As m_Auftragsliste
         OpenList = New m_Auftragsliste
         Dim l_Orders As ListView = Field(Of ListView)(OpenList, "m_Auftraege")
-        ' Mono keeps a selection only once the list has its window handle
+        ' Mono keeps a selection only once the lists have their window handles
         Dim l_Handle As IntPtr = l_Orders.Handle
+        l_Handle = Field(Of ListView)(OpenList, "m_Preview").Handle
         l_Orders.Items(0).Selected = True
         l_Orders.Items(0).Focused = True
     End Function
@@ -146,6 +147,14 @@ Public Class OrderListTests
         l_List.ItemSelectBestPriceToolStripMenuItemClick(Nothing, Nothing)
         Assert.Equal({False, True, True}, l_Checked())
         Assert.Equal("Wert (2 Pos.): 12,60 €", l_Total.Text)
+
+        ' Next and previous step through the chosen positions only
+        l_List.GotoNextArticleClick(Nothing, Nothing)
+        Assert.Same(l_Preview.Items(1), l_Preview.FocusedItem)
+        l_List.GotoNextArticleClick(Nothing, Nothing)
+        Assert.Same(l_Preview.Items(2), l_Preview.FocusedItem)
+        l_List.GotoPreviousArticleClick(Nothing, Nothing)
+        Assert.Same(l_Preview.Items(1), l_Preview.FocusedItem)
 
         l_List.SearchArtikel("Pressfitting")
         Assert.Same(l_Preview.Items(2), l_Preview.FocusedItem)
