@@ -548,7 +548,8 @@ Public Class UGSFile
     Public Sub Save(ByVal p_Articles As ListView)
         Dim l_Text As String = CreateUGS_V_Satz(GetKDNr, GetAuftragsNr, "")
         If GetKDNr.Length = 0 Then l_Text = CreateUGS_V_Satz(Path.GetFileNameWithoutExtension(m_Filename), "", "")
-        For Each l_Item As ListViewItem In p_Articles.CheckedItems
+        For Each l_Item As ListViewItem In p_Articles.Items
+            If Not l_Item.Checked Then Continue For
             l_Text &= CreateUGS_A_Satz(l_Item.SubItems(2).Text, l_Item.SubItems(0).Text, CDbl(l_Item.SubItems(1).Text))
         Next
         File.WriteAllText(m_Filename, l_Text)
@@ -559,7 +560,8 @@ Public Class UGSFile
     ''' </summary>
     Public Sub Split(ByVal p_Articles As ListView)
         Dim l_Orders As New Dictionary(Of String, String)
-        For Each l_Item As ListViewItem In p_Articles.CheckedItems
+        For Each l_Item As ListViewItem In p_Articles.Items
+            If Not l_Item.Checked Then Continue For
             Dim l_HKZ As String = l_Item.SubItems(2).Text
             If Not l_Orders.ContainsKey(l_HKZ) Then l_Orders(l_HKZ) = CreateUGS_V_Satz(GetKDNr, GetAuftragsNr, l_HKZ)
             l_Orders(l_HKZ) &= CreateUGS_A_Satz(l_HKZ, l_Item.SubItems(0).Text, CDbl(l_Item.SubItems(1).Text))
