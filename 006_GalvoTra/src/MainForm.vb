@@ -84,8 +84,17 @@ Public Partial Class MainForm
         m_OrderCheckTimer.Stop()
         Try
             Using l_Converter As New ImportExportConverter(l_ScannerFile)
+                ' The order list shows file times to the second.
+                Dim l_Start As Date = Now.AddSeconds(-1)
                 Dim l_Order As String = l_Converter.ConvertToUGS()
                 If l_Order.Length > 0 Then NotifyMe(String.Format("Neuer Auftrag '{0}' aus der Scanner-Datei", IO.Path.GetFileName(l_Order)), "", ToolTipIcon.Info, 300)
+                ' With a standard action (Einstellungen) the new order goes out at once.
+                If l_Order.Length > 0 AndAlso GetRegKeyValue("Allgemein", "DefaultAction", "<Keine Standard-Aktion>") <> "<Keine Standard-Aktion>" Then
+                    Dim l_Orders As New m_Auftragsliste
+                    l_Orders.Show()
+                    l_Orders.AutoTransfer(l_Start)
+                    l_Orders.Close()
+                End If
             End Using
         Catch ex As Exception
             LogMessage("CheckForNewOrders: " & ex.Message, "")
