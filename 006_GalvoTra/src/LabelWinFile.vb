@@ -31,7 +31,6 @@ Public Class LabelWinFile
                                           FormatNumber(StringToDouble(l_Item.SubItems(1).Text), 3, , , TriState.False),
                                           p_KDNr, p_AuftragsNr))
         Next
-        Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(m_Filename)))
         File.WriteAllText(m_Filename, l_Text.ToString, System.Text.Encoding.GetEncoding("ISO-8859-1"))
 
         If p_Program.Length > 0 Then
