@@ -12,7 +12,7 @@ Imports Xunit
 Public Class TransmitTests
     Implements IDisposable
 
-    Private Shared s_MainForm As GalvoTra.MainForm
+    Private m_MainForm As GalvoTra.MainForm
     Private m_Home As String
     Private m_Order As String
     Private m_Articles As ListView
@@ -31,10 +31,8 @@ Public Class TransmitTests
         Process.Start("chmod", "+x """ & Path.Combine(m_Home, "xdg-open") & """").WaitForExit()
         Environment.SetEnvironmentVariable("PATH", m_Home & ":" & Environment.GetEnvironmentVariable("PATH"))
         ' Several transfers announce their result through the main window, Application.OpenForms(0)
-        If s_MainForm Is Nothing Then
-            s_MainForm = New GalvoTra.MainForm
-            s_MainForm.Show()
-        End If
+        m_MainForm = New GalvoTra.MainForm
+        m_MainForm.Show()
 
         Dim l_Order As New GalvoTra.UGSFile("4711.ugs")
         File.WriteAllText(l_Order.GetPathAndFilename, l_Order.CreateUGS_V_Satz("4711", "", "") &
@@ -52,6 +50,7 @@ Public Class TransmitTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         m_Closer.Dispose()
+        m_MainForm.Dispose()
         GalvoTra.Common.DeleteRegKey("Shops")
         SetProductRegKeyValue("MITETOR-LeiLa", "Allgemein", "LogOrdersInLeiLa", "Nein")
         SetProductRegKeyValue("MITETOR-LeiLa", "Lager", "AutoBookingDeposit", "Nein")
