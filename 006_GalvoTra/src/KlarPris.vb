@@ -17,11 +17,11 @@ Partial Public Class KlarPris
     Private m_ReportProgress As ReportProgressCallBack
 
     ''' <summary>
-    ''' p_ApiRoot is the price service's address; the setting KlarPris\ApiRoot replaces it.
+    ''' p_ApiRoot is the price service's address; the setting System\KlarPris\ApiRoot replaces it.
     ''' </summary>
     Public Sub New(ByVal p_ApiRoot As String)
         InitializeComponent()
-        m_ApiRoot = Common.GetRegKeyValue("KlarPris", "ApiRoot", p_ApiRoot)
+        m_ApiRoot = Common.GetRegKeyValue("System\KlarPris", "ApiRoot", p_ApiRoot)
         m_ErrorHandler = AddressOf ShowError
         m_ReportProgress = AddressOf ShowProgress
     End Sub

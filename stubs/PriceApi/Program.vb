@@ -1,7 +1,7 @@
 ' Stand-in für die Preis-API (REST) von KlarPris: Startprogramm.
 ' Aufruf: PriceApi.exe [-port 8767] [-register]
 ' -register trägt die Adresse des Stand-ins als Adresse der Preis-API ein
-' (HKCU\SOFTWARE\BelreRio\GalvoTra\KlarPris, Wert ApiRoot).
+' (HKCU\SOFTWARE\BelreRio\GalvoTra\System\KlarPris, Wert ApiRoot).
 Imports Microsoft.Win32
 
 Public Module Program
@@ -20,7 +20,7 @@ Public Module Program
         Dim l_Server As New PriceServer(l_Port)
         l_Server.Start()
         If l_Register Then
-            Dim l_Key As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\BelreRio\GalvoTra\KlarPris")
+            Dim l_Key As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\BelreRio\GalvoTra\System\KlarPris")
             l_Key.SetValue("ApiRoot", l_Server.BaseURL)
             l_Key.Close()
         End If

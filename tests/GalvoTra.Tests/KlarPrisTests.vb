@@ -26,7 +26,7 @@ Public Class KlarPrisTests
         m_Orders = Path.Combine(Path.GetTempPath(), "KlarPrisTests-" & Guid.NewGuid().ToString("N"))
         Common.SetRegKeyValue("Allgemein", "UGSHome", m_Orders)
         Common.SetRegKeyValue("Allgemein", "UseKlarPris", "Ja")
-        Common.SetRegKeyValue("KlarPris", "ApiRoot", m_Server.BaseURL)
+        Common.SetRegKeyValue("System\KlarPris", "ApiRoot", m_Server.BaseURL)
         Common.SetRegKeyValue("KlarPris", "UserName", "demo")
         Common.SetRegKeyValue("KlarPris", "OnlinePW", "demo")
 
