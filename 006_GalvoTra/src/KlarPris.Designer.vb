@@ -68,6 +68,7 @@ Partial Class KlarPris
         Me.m_Positions.Dock = System.Windows.Forms.DockStyle.Fill
         Me.m_Positions.Name = "m_Positions"
         Me.m_Positions.ReadOnly = True
+        AddHandler Me.m_Positions.CellDoubleClick, AddressOf Me.PositionDoubleClick
         Me.m_Positions.RowHeadersVisible = False
         Me.m_Positions.TabIndex = 1
         '

@@ -196,5 +196,15 @@ Partial Public Class KlarPris
         Cursor = Cursors.Default
     End Sub
 
+    ''' <summary>
+    ''' Doppelklick auf eine Position zeigt Preise und Bestand je Lagerort des Artikels.
+    ''' </summary>
+    Public Sub PositionDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+        If e.RowIndex < 0 Then Return
+        Using l_Details As New KlarPrisArtikelDetails(CStr(m_Positions.Rows(e.RowIndex).Cells("Nr").Value))
+            l_Details.ShowDialog()
+        End Using
+    End Sub
+
 End Class
 End Namespace

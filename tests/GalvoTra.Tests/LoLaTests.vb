@@ -31,8 +31,10 @@ Public Class LoLaTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub FilledLeiLaStoreIsMigratedWithPricesAndFractionalStock()
+    ''' <summary>
+    ''' A LeiLa store with one supplier, one article (12,50 less 20 %) and 2,5 of it in stock.
+    ''' </summary>
+    Private Shared Sub FillLeiLaStore()
         Dim l_LeiLa As New MitetorLeiLa.LeiLa("", True)
         For Each l_Sql As String In {"INSERT INTO Lieferanten (ID, Name, Kürzel) VALUES (1, 'Elektro Nord', 'ELE');",
                                      "INSERT INTO ArtikelBasis (Nr, Lieferant, Bezeichnung, Mengeneinheit, Preis, Rab) VALUES ('4711', 1, 'Kabel NYM 3x1,5', 'm', 12.5, 'R1');",
@@ -41,6 +43,11 @@ Public Class LoLaTests
                                      "INSERT INTO Bestaende (LONr, ArtikelNr, Menge, Lagerplatz, GHNr) VALUES (1, '4711', 2.5, 'A1', 1);"}
             Assert.True(l_LeiLa.RunSQL(l_Sql), l_Sql)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub FilledLeiLaStoreIsMigratedWithPricesAndFractionalStock()
+        FillLeiLaStore()
         Using l_LoLa As New GalvoTra.LoLa(GalvoTra.LoLa.LoLaView.Invisible)
             Assert.True(l_LoLa.CanUse)
             Dim l_Price As DataRow = l_LoLa.ExecuteQuery("SELECT Name, Netto FROM Pricelist WHERE anr='4711';").Rows(0)
@@ -116,6 +123,17 @@ Public Class LoLaTests
         Using l_LoLa As New GalvoTra.LoLa(GalvoTra.LoLa.LoLaView.Invisible)
             Assert.True(l_LoLa.CanUse)
             Assert.Equal(1, l_LoLa.ExecuteQuery("SELECT name FROM sqlite_master WHERE name='Inventur';").Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ArticleDetailsShowPricesAndStockPerLocation()
+        FillLeiLaStore()
+        Using l_Details As New GalvoTra.KlarPrisArtikelDetails("4711")
+            Assert.Equal(FormatCurrency(10), Field(Of TextBox)(l_Details, "m_Netto").Text)
+            Dim l_Stock As DataTable = CType(Field(Of DataGridView)(l_Details, "m_Bestaende").DataSource, DataTable)
+            Assert.Equal("Halle", l_Stock.Rows(0)("Lagerort"))
+            Assert.Equal(2.5, CDbl(l_Stock.Rows(0)("Bestand")), 3)
         End Using
     End Sub
 End Class
