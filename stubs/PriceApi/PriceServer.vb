@@ -11,54 +11,14 @@ Imports System.Net
 Imports System.Text
 
 Public Class PriceServer
-    Private m_Listener As HttpListener
-    Private m_BaseURL As String
-    Private m_DataFolder As String
+    Inherits StandInServer
     Private m_Tokens As New List(Of String)
 
     Public Sub New(ByVal p_Port As Integer, Optional ByVal p_DataFolder As String = "")
-        If p_DataFolder.Length = 0 Then
-            p_DataFolder = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
-        End If
-        m_DataFolder = p_DataFolder
-        m_BaseURL = "http://127.0.0.1:" & p_Port
-        m_Listener = New HttpListener
-        m_Listener.Prefixes.Add(m_BaseURL & "/")
+        MyBase.New(p_Port, p_DataFolder)
     End Sub
 
-    Public ReadOnly Property BaseURL As String
-        Get
-            Return m_BaseURL
-        End Get
-    End Property
-
-    Public Sub Start()
-        m_Listener.Start()
-        m_Listener.BeginGetContext(AddressOf OnRequest, Nothing)
-    End Sub
-
-    Public Sub [Stop]()
-        m_Listener.Close()
-    End Sub
-
-    Private Sub OnRequest(ByVal p_Result As IAsyncResult)
-        Dim l_Context As HttpListenerContext
-        Try
-            l_Context = m_Listener.EndGetContext(p_Result)
-            m_Listener.BeginGetContext(AddressOf OnRequest, Nothing)
-        Catch ex As Exception
-            Return '--- Server wurde beendet
-        End Try
-
-        Try
-            Answer(l_Context)
-        Catch ex As Exception
-            l_Context.Response.StatusCode = 500
-        End Try
-        l_Context.Response.Close()
-    End Sub
-
-    Private Sub Answer(ByVal p_Context As HttpListenerContext)
+    Protected Overrides Sub Answer(ByVal p_Context As HttpListenerContext)
         Dim l_Query As NameValueCollection = p_Context.Request.QueryString
         Dim l_KeyGiven As Boolean = Len(l_Query("apikey")) > 0
 
