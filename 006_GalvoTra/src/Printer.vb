@@ -288,8 +288,11 @@ Partial Public Class Printer
         Dim l_CellHeight As Integer = l_Padding.Top + l_LabelHeight + l_Padding.Bottom
 
         'Wie viele Etiketten passen auf eine Seite?
-        Dim l_Columns As Integer = Math.Max(1, (e.PageBounds.Width - l_Margins.Left - l_Margins.Right) \ l_CellWidth)
-        Dim l_Rows As Integer = Math.Max(1, (e.PageBounds.Height - l_Margins.Top - l_Margins.Bottom) \ l_CellHeight)
+        Dim l_Paper As PaperSize = e.PageSettings.PaperSize
+        Dim l_PageWidth As Integer = If(e.PageSettings.Landscape, l_Paper.Height, l_Paper.Width)
+        Dim l_PageHeight As Integer = If(e.PageSettings.Landscape, l_Paper.Width, l_Paper.Height)
+        Dim l_Columns As Integer = Math.Max(1, (l_PageWidth - l_Margins.Left - l_Margins.Right) \ l_CellWidth)
+        Dim l_Rows As Integer = Math.Max(1, (l_PageHeight - l_Margins.Top - l_Margins.Bottom) \ l_CellHeight)
         Dim l_PerPage As Integer = l_Columns * l_Rows
         Dim l_Count As Integer = m_ObjectsToPrint.PrintableObjectColletion.Count
 
