@@ -1441,7 +1441,7 @@ UpdateSearch:
                     Dim updateSql As String = "UPDATE Werkzeuge SET MatchCode = '{1}', Description = '{2}', Location = '{3}', ToolType = '{4}', MinAmount = {5}, CurAmount = {6}  WHERE MatchCode='{0}';"
                     Dim saveSql As String = String.Format(updateSql, SqlText(selKey), SqlText(ToolDetails.WerkzeugNr), SqlText(ToolDetails.Beschreibung), SqlText(ToolDetails.Standort), SqlText(ToolDetails.Typ), ToolDetails.MinBestand, ToolDetails.Bestand)
                     MetaExecuteSqlCmd(saveSql)
-                    m_Werkzeuge.Refresh()
+                    SearchTool(m_SearchFilter.Text)
                 End If
             End If
         End Sub

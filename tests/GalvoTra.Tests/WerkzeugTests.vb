@@ -125,7 +125,7 @@ Public Class WerkzeugTests
         Assert.Empty(Shown(0))
         Assert.Equal(Drawing.Color.OrangeRed, Field(Of TextBox)(m_Tools, "m_SearchFilter").BackColor)
 
-        m_Tools.SearchTool("BM01")
+        Field(Of TextBox)(m_Tools, "m_SearchFilter").Text = "BM01"
         Grid.CurrentCell = Grid.Rows(0).Cells(1)
         Dim l_Offered As String() = Nothing
         WithDialog(Of GalvoTra.WerkzeugDetails)(Sub() m_Tools.ModifyTool(Nothing, Nothing),
@@ -137,6 +137,7 @@ Public Class WerkzeugTests
             End Sub)
         Assert.Equal({"5", "2"}, l_Offered)
         Assert.Equal({"Bohrhammer", "LAGER", "Standard", "5", "3"}, Tool("BM01"))
+        Assert.Equal({"Bohrhammer"}, Shown(1))
 
         WithDialog(Of Form)(Sub() m_Tools.WerkzeugeUserDeletingRow(Grid, New DataGridViewRowCancelEventArgs(Grid.Rows(0))))
         Assert.Empty(Tool("BM01"))
