@@ -120,7 +120,8 @@ Public Partial Class MainForm
 	End Sub
 	
 	Sub ReadMoreClick(sender As Object, e As EventArgs)
-		Process.Start(m_Url)
+		' Unter Linux (Mono) öffnet xdg-open die Adresse im Standard-Browser.
+		If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", m_Url) Else Process.Start(m_Url)
 	End Sub
 
     Public Sub GotoNewWebLocation(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserNavigatingEventArgs)
