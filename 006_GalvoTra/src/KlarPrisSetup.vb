@@ -4,7 +4,7 @@ Imports System.IO
 Namespace GalvoTra
 Partial Public Class KlarPrisSetup
   Public Sub InfoURLLinkClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs)
-    System.Diagnostics.Process.Start("http://www.suprice.de")
+    LaunchFile("http://www.suprice.de")
   End Sub
 
   Public Sub SaveKlarPrisSetupClick(ByVal sender As Object, ByVal e As EventArgs)
