@@ -81,19 +81,22 @@ Partial Class MainForm
         '
         Me.m_LeiLaDatanormItem.Name = "m_LeiLaDatanormItem"
         Me.m_LeiLaDatanormItem.Text = "Lei&La-Datanorm"
-        AddHandler Me.m_LeiLaDatanormItem.Click, AddressOf Me.LeiLaDatanormClick
+        Me.m_LeiLaDatanormItem.Tag = GetType(LeiLaDatanorm)
+        AddHandler Me.m_LeiLaDatanormItem.Click, AddressOf Me.ScreenClick
         '
         'm_ReferenzArtikelItem
         '
         Me.m_ReferenzArtikelItem.Name = "m_ReferenzArtikelItem"
         Me.m_ReferenzArtikelItem.Text = "&Referenzartikel"
-        AddHandler Me.m_ReferenzArtikelItem.Click, AddressOf Me.ReferenzArtikelClick
+        Me.m_ReferenzArtikelItem.Tag = GetType(ReferenzArtikel)
+        AddHandler Me.m_ReferenzArtikelItem.Click, AddressOf Me.ScreenClick
         '
         'm_ReporterItem
         '
         Me.m_ReporterItem.Name = "m_ReporterItem"
         Me.m_ReporterItem.Text = "MITETOR-Re&porter"
-        AddHandler Me.m_ReporterItem.Click, AddressOf Me.ReporterClick
+        Me.m_ReporterItem.Tag = GetType(MITETOR_Reporter)
+        AddHandler Me.m_ReporterItem.Click, AddressOf Me.ScreenClick
         '
         'm_OptionsItem
         '
@@ -118,28 +121,28 @@ Partial Class MainForm
         Me.m_LagerorteItem.Name = "m_LagerorteItem"
         Me.m_LagerorteItem.Tag = GetType(LeiLaLagerorte)
         Me.m_LagerorteItem.Text = "Lager&orte/Kommissionen"
-        AddHandler Me.m_LagerorteItem.Click, AddressOf Me.StockScreenClick
+        AddHandler Me.m_LagerorteItem.Click, AddressOf Me.ScreenClick
         '
         'm_MinMaxItem
         '
         Me.m_MinMaxItem.Name = "m_MinMaxItem"
         Me.m_MinMaxItem.Tag = GetType(MinMaxBestaende)
         Me.m_MinMaxItem.Text = "&Min-/Max-Bestände"
-        AddHandler Me.m_MinMaxItem.Click, AddressOf Me.StockScreenClick
+        AddHandler Me.m_MinMaxItem.Click, AddressOf Me.ScreenClick
         '
         'm_OrderHistoryItem
         '
         Me.m_OrderHistoryItem.Name = "m_OrderHistoryItem"
         Me.m_OrderHistoryItem.Tag = GetType(LeiLaOrderHistory)
         Me.m_OrderHistoryItem.Text = "Einkaufs&volumen"
-        AddHandler Me.m_OrderHistoryItem.Click, AddressOf Me.StockScreenClick
+        AddHandler Me.m_OrderHistoryItem.Click, AddressOf Me.ScreenClick
         '
         'm_LoLaInventurItem
         '
         Me.m_LoLaInventurItem.Name = "m_LoLaInventurItem"
         Me.m_LoLaInventurItem.Tag = GetType(LoLaInventur)
         Me.m_LoLaInventurItem.Text = "LoLa-&Inventur"
-        AddHandler Me.m_LoLaInventurItem.Click, AddressOf Me.StockScreenClick
+        AddHandler Me.m_LoLaInventurItem.Click, AddressOf Me.ScreenClick
         '
         'm_ToolsManagementItem
         '

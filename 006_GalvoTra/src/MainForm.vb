@@ -234,7 +234,10 @@ Public Partial Class MainForm
         Next
     End Sub
 
-    Public Sub StockScreenClick(sender As Object, e As EventArgs)
+    ''' <summary>
+    ''' Öffnet das Fenster, dessen Typ im Tag des Menüeintrags steht.
+    ''' </summary>
+    Public Sub ScreenClick(sender As Object, e As EventArgs)
         Dim l_Screen As Form = CType(Activator.CreateInstance(CType(CType(sender, ToolStripMenuItem).Tag, Type)), Form)
         l_Screen.Show()
     End Sub
@@ -242,21 +245,6 @@ Public Partial Class MainForm
     Public Sub ToolsManagementClick(sender As Object, e As EventArgs)
         Dim l_Tools As New WerkzeugVerwaltung
         l_Tools.Show()
-    End Sub
-
-    Public Sub LeiLaDatanormClick(sender As Object, e As EventArgs)
-        Dim l_LeiLaDatanorm As New LeiLaDatanorm
-        l_LeiLaDatanorm.Show()
-    End Sub
-
-    Public Sub ReferenzArtikelClick(sender As Object, e As EventArgs)
-        Dim l_ReferenzArtikel As New ReferenzArtikel
-        l_ReferenzArtikel.Show()
-    End Sub
-
-    Public Sub ReporterClick(sender As Object, e As EventArgs)
-        Dim l_Reporter As New MITETOR_Reporter
-        l_Reporter.Show()
     End Sub
 
     ''' <summary>
