@@ -454,6 +454,9 @@ Public Class Jumbos
 				
 				datanormfile.Close()
 				m_IsLoadingFile = false
+				' A loaded file holds no jumbo that is being entered (Mono reports the empty grid's
+				' new-entry row as added and never validates it).
+				m_IsAppendingJumbo = False
 				
 			End Using	' datanormfile
 			
@@ -606,7 +609,7 @@ Public Class Jumbos
 					Datanorm.AppendLine(longTextLine)
 				else
 					strLine = String.Format(
-						"A;N;{0};40;{1};;1;;;{2};;;;;;;{3}",
+						"A;N;{0};40;{1};1;;;{2};;;;;;;{3}",
 						row.Cells(0).Value,
 						Datanorm.BuildShortText(strDescriptionJumbo),
 						Convert.ToInt64(vkJumbo).ToString(),

@@ -1,0 +1,102 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports GalvoTra.Common
+Imports Xunit
+
+''' <summary>
+''' Datanorm: the Download Manager's catalogues brought into the LeiLa store, article sets
+''' (Jumbos) priced through Preiskalkulation and written as DATANORM files that the store reads
+''' back, and the Jumbo file of the order list.
+''' </summary>
+<Collection("Settings")>
+Public Class DatanormTests
+
+    <Fact>
+    Public Sub ScheduledUpdateImportsTheDownloadedCatalogueOnceAndNeverTwiceAtATime()
+        Dim l_Store As MitetorLeiLa.LeiLa = NewStockStore()
+        ' The Download Manager's folder of supplier GH
+        Dim l_Folder As String = Path.Combine(GetRegKeyValue("Allgemein", "UGSHome", ""), "Datanorm", "GH")
+        Directory.CreateDirectory(l_Folder)
+        File.WriteAllLines(Path.Combine(l_Folder, "DATANORM.001"), {"V 010126Katalog", "A;N;9000;00;Waschbecken;weiss;1;0;ST;5000;R1;;"})
+        File.WriteAllLines(Path.Combine(l_Folder, "DATPREIS.001"), {"V 010126Preise", "P;A;9000;1;4500;;;;;;;"})
+        SetRegKeyValue("Allgemein", "DoLeiLaDatanormUpdate", "Ja")
+        SetRegKeyValue("Allgemein", "LeiLaDatanormUpdateSchedule", "00:00")
+        DeleteRegKeyValue("Allgemein", "LeiLaDatanormLastUpdate")
+        Try
+            Using l_Main As New GalvoTra.MainForm
+                l_Main.DatanormScheduleTick(Nothing, Nothing)
+                While Field(Of Boolean)(l_Main, "m_DatanormUpdateRunning")
+                    Application.DoEvents()
+                End While
+                ' Articles first, then the prices
+                Assert.Equal({"Waschbecken weiss", "45"}, l_Store.Query("SELECT Bezeichnung, Preis FROM ArtikelBasis WHERE Nr='9000';"))
+
+                ' Done for today
+                l_Main.DatanormScheduleTick(Nothing, Nothing)
+                Assert.False(Field(Of Boolean)(l_Main, "m_DatanormUpdateRunning"))
+
+                l_Main.GetType().GetField("m_DatanormUpdateRunning", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(l_Main, True)
+                Assert.False(l_Main.RunAutoDatanormUpdate(Today))
+            End Using
+        Finally
+            SetRegKeyValue("Allgemein", "DoLeiLaDatanormUpdate", "Nein")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub JumboPartsArePricedAndItsDatanormFilesAreReadBackByTheStore()
+        Dim l_Store As MitetorLeiLa.LeiLa = NewStockStore()
+        l_Store.RunSQL("INSERT INTO Preiskalkulation (Faktor, [Preis von], [Preis bis]) VALUES (2, 0, 2);")
+        l_Store.RunSQL("INSERT INTO Preiskalkulation (Faktor, [Preis von], [Preis bis]) VALUES (1.5, 2, 10);")
+        Dim l_Folder As String = GetRegKeyValue("Allgemein", "UGSHome", "")
+        Using l_Jumbos As New GalvoTra.Jumbos
+            l_Jumbos.Show()
+            Dim l_Jumbo As DataGridView = Field(Of DataGridView)(l_Jumbos, "m_Jumbo")
+            l_Jumbo.Rows.Add("WT60", "Waschtisch 60 cm", "1;4711;2000|1;0815;3000")
+            ' Under Mono the shown grid's current new-entry row counts as added by the user; the
+            ' row is left as the user leaves it.
+            l_Jumbos.JumboRowValidated(Nothing, Nothing)
+            l_Jumbos.PreiseBerechnenToolStripMenuItemClick(Nothing, Nothing)
+            Assert.Equal(3, Field(Of DataGridView)(l_Jumbos, "m_Components").Rows.Count)
+            ' 2 x 2,50 at factor 1,5 and 3 x 1,00 at factor 2
+            Assert.Equal({FormatCurrency(8), FormatCurrency(13.5)}, {l_Jumbo.Rows(0).Cells(3).Value, l_Jumbo.Rows(0).Cells(4).Value})
+
+            l_Jumbos.CreateDatanormFiles(Path.Combine(l_Folder, "DATANORM.001"), Path.Combine(l_Folder, "DATPREIS.001"))
+        End Using
+        Assert.StartsWith("A;A;WT60;", File.ReadAllLines(Path.Combine(l_Folder, "DATANORM.002"))(1))
+        l_Store.RunSQL("INSERT INTO Lieferanten (Name, Kürzel) VALUES ('Sets', 'SET');")
+        l_Store.ImportDatanorm(Path.Combine(l_Folder, "DATANORM.001"), "2")
+        Assert.Equal({"Waschtisch 60 cm", "13,5"}, l_Store.Query("SELECT Bezeichnung, Preis FROM ArtikelBasis WHERE Nr='WT60';"))
+        l_Store.ImportDatanormPreise(Path.Combine(l_Folder, "DATPREIS.001"), "2")
+        Assert.Equal({"8"}, l_Store.Query("SELECT Preis FROM ArtikelBasis WHERE Nr='WT60';"))
+    End Sub
+
+    <Fact>
+    Public Sub OrderListJumboRefusesANumberOrDescriptionThatTheFileHasAlready()
+        NewStockStore()
+        WriteOrder("Baustelle.ugs", "K1", "4711;2", "0815;3")
+        Dim l_Jumbo As String = Path.Combine(GetRegKeyValue("Allgemein", "UGSHome", ""), "JUMBO.600")
+        Using l_List As New GalvoTra.m_Auftragsliste
+            Dim l_Orders As ListView = Field(Of ListView)(l_List, "m_Auftraege")
+            Dim l_Handle As IntPtr = l_Orders.Handle
+            l_Handle = Field(Of ListView)(l_List, "m_Preview").Handle
+            l_Orders.Items(0).Selected = True
+            l_Orders.Items(0).Focused = True
+            ' The order's positions as the list shows them, both checked
+            Dim l_Preview As ListView = Field(Of ListView)(l_List, "m_Preview")
+            l_Preview.Items.Add(New ListViewItem({"4711", "2,000", "GH", "Rohr", "2,50 €", "5,00 €"})).Checked = True
+            l_Preview.Items.Add(New ListViewItem({"0815", "3,000", "GH", "Muffe", "1,00 €", "3,00 €"})).Checked = True
+            Using l_Answers As New DialogAnswers With {.FilePath = l_Jumbo}
+                l_Answers.Inputs.Enqueue({"WT60", "Waschtisch"})
+                l_List.DatanormJumboErzeugenToolStripMenuItemClick(Nothing, Nothing)
+                l_Answers.Inputs.Enqueue({"WT60", "Becken"})
+                l_Answers.Inputs.Enqueue({"WT80", "Waschtisch"})
+                l_List.DatanormJumboErzeugenToolStripMenuItemClick(Nothing, Nothing)
+                Assert.Contains("Die Jumbo-Nr 'WT60' existiert bereits - bitte ändern!", l_Answers.Seen)
+                Assert.Contains("Die Beschreibung 'Waschtisch' existiert bereits - bitte ändern!", l_Answers.Seen)
+            End Using
+        End Using
+        Assert.Equal({"J;N;WT60;1;L;WT60;Waschtisch;1;4711;2000", "J;N;WT60;2;L;WT60;Waschtisch;1;0815;3000"}, File.ReadAllLines(l_Jumbo).Skip(1))
+    End Sub
+
+End Class
