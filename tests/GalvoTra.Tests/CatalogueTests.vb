@@ -179,8 +179,9 @@ Public Class CatalogueTests
             Using l_Reporter As New GalvoTra.MITETOR_Reporter
                 Assert.Equal({"L-4711", "31.12.2030"}, {Field(Of Label)(l_Reporter, "m_LicenseNo").Text, Field(Of Label)(l_Reporter, "m_ExpirationDate").Text})
                 Dim l_Shops As ListView = Field(Of ListView)(l_Reporter, "m_Shops")
-                Assert.Equal(1, l_Shops.Items.Count)
-                Assert.Equal("100001", l_Shops.Items(0).SubItems(9).Text)
+                ' IDS shops only, each with its IDS-Connect-ID
+                Assert.All(l_Shops.Items.Cast(Of ListViewItem), Sub(s) Assert.Equal("IDS", s.SubItems(2).Text))
+                Assert.Contains("100001", l_Shops.Items.Cast(Of ListViewItem).Select(Function(s) s.SubItems(9).Text))
                 Assert.Equal({"999999", "4000000000017"}, {Field(Of ListView)(l_Reporter, "m_ResearchData").Items(0).Text, Field(Of ListView)(l_Reporter, "m_ResearchData").Items(0).SubItems(2).Text})
             End Using
         Finally
