@@ -75,7 +75,6 @@ End Class
 ''' Catalogue screens: the price comparison, the reference table with its scanner upload, the
 ''' reporter and the licence and update check at start.
 ''' </summary>
-<Collection("Settings")>
 Public Class CatalogueTests
 
     Private Shared Function FreePort() As Integer

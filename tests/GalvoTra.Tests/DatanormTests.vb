@@ -8,7 +8,6 @@ Imports Xunit
 ''' (Jumbos) priced through Preiskalkulation and written as DATANORM files that the store reads
 ''' back, and the Jumbo file of the order list.
 ''' </summary>
-<Collection("Settings")>
 Public Class DatanormTests
 
     <Fact>
