@@ -30,7 +30,11 @@ Public Class TransmitTests
         File.WriteAllText(Path.Combine(m_Home, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" >> """ & m_Home & "/geoeffnet.txt""" & vbLf)
         Process.Start("chmod", "+x """ & Path.Combine(m_Home, "xdg-open") & """").WaitForExit()
         Environment.SetEnvironmentVariable("PATH", m_Home & ":" & Environment.GetEnvironmentVariable("PATH"))
-        ' Several transfers announce their result through the main window, Application.OpenForms(0)
+        ' Several transfers announce their result through the main window, Application.OpenForms(0);
+        ' forms left open by other tests (Mono's print dialogs) would stand before it.
+        For Each l_Form As Form In Application.OpenForms.Cast(Of Form).ToList()
+            l_Form.Dispose()
+        Next
         m_MainForm = New GalvoTra.MainForm
         m_MainForm.Show()
 
