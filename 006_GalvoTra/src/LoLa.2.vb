@@ -240,13 +240,14 @@ Partial Public Class LoLa
                         ' CREATE ran earlier, so the table is then left empty, not with the old
                         ' data.
                         Using tr = sqlConnect2DB.BeginTransaction
+                            ' LeiLa keeps a discount as a fraction (0,2 = 20 %), LoLa in percent.
                             For Each row As DataRow In LeiLaData.Rows
                                 Dim itemNr As Integer = Convert.ToInt32(row("HKZ")) + 800000
                                 LoLaSQL = $"REPLACE INTO {p_LeiLaTableName} " &
                                            $"Values({itemNr}, " &
                                            $"'{row("RabNr").ToString.Replace("'", "''")}', " &
                                            $"'{row("Beschreibung").ToString.Replace("'", "´")}', " &
-                                           $"{Replace(row("Rabatt").ToString, ",", ".")}, " &
+                                           $"{(CDbl(row("Rabatt")) * 100).ToString(Globalization.CultureInfo.InvariantCulture)}, " &
                                            $"{1}," &
                                            "datetime('now'), " & ' created
                                            "datetime('2001-01-01'), " & 'modified

@@ -38,7 +38,7 @@ Public Class LoLaTests
         Dim l_LeiLa As New MitetorLeiLa.LeiLa("", True)
         For Each l_Sql As String In {"INSERT INTO Lieferanten (ID, Name, Kürzel) VALUES (1, 'Elektro Nord', 'ELE');",
                                      "INSERT INTO ArtikelBasis (Nr, Lieferant, Bezeichnung, Mengeneinheit, Preis, Rab) VALUES ('4711', 1, 'Kabel NYM 3x1,5', 'm', 12.5, 'R1');",
-                                     "INSERT INTO Rabattgruppen (HKZ, RabNr, Rabatt, Beschreibung) VALUES (1, 'R1', 20, 'Kabel');",
+                                     "INSERT INTO Rabattgruppen (HKZ, RabNr, Rabatt, Beschreibung) VALUES (1, 'R1', 0.2, 'Kabel');",
                                      "INSERT INTO Lagerorte (LONr, Lagerort) VALUES (1, 'Halle');",
                                      "INSERT INTO Bestaende (LONr, ArtikelNr, Menge, Lagerplatz, GHNr) VALUES (1, '4711', 2.5, 'A1', 1);"}
             Assert.True(l_LeiLa.RunSQL(l_Sql), l_Sql)
