@@ -16,10 +16,16 @@ for dir in tests/*/; do
   name=$(basename "$dir")
   dll="$dir/bin/Debug/net48/$name.dll"
   [ -f "$dll" ] || { echo "$name: nicht gebaut"; failed=$((failed + 1)); continue; }
-  home=$(mktemp -d)   # eigene Registry (Mono: $HOME/.mono/registry) je Testlauf
-  out=$(HOME="$home" timeout 1500 $RUN mono "$XUNIT" "$dll" 2>&1)
-  echo "$out" | grep -v "Could not set X locale"
-  line=$(echo "$out" | grep -E "^\s*$name\s+Total:" | tail -1)
+  # Eigene Registry (Mono: $HOME/.mono/registry) je Testlauf; ein Lauf, der nach 10 Minuten
+  # noch hängt, wird beendet und einmal wiederholt.
+  for try in 1 2; do
+    home=$(mktemp -d)
+    out=$(HOME="$home" $RUN timeout 600 mono "$XUNIT" "$dll" 2>&1)
+    echo "$out" | grep -v "Could not set X locale"
+    line=$(echo "$out" | grep -E "^\s*$name\s+Total:" | tail -1)
+    rm -rf "$home"
+    [ -n "$line" ] && break
+  done
   if [ -z "$line" ]; then
     echo "$name: kein Ergebnis"; failed=$((failed + 1)); continue
   fi
@@ -29,7 +35,6 @@ for dir in tests/*/; do
   skipped=$(echo "$line" | sed -E 's/.*Skipped: ([0-9]+).*/\1/')
   passed=$((passed + total - fails - skipped))
   failed=$((failed + fails + errors))
-  rm -rf "$home"
 done
 echo "$passed passed, $failed failed"
 [ "$failed" -eq 0 ]
