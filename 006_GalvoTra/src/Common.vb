@@ -1102,6 +1102,19 @@ Public Module Common
 
 #Region "Dialoge-Konfiguration"
 
+  ''' <summary>
+  ''' Kopie einer Listenzeile mit ihren Texten, Häkchen und Farben. Monos ListViewItem.Clone behält
+  ''' die Unterelemente der Vorlage, deren Texte dann in keiner Zeile der neuen Liste erscheinen.
+  ''' </summary>
+  Public Function CopyListViewItem(p_Item As ListViewItem) As ListViewItem
+    Dim l_Copy As New ListViewItem(p_Item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text).ToArray, p_Item.ImageIndex)
+    l_Copy.Checked = p_Item.Checked
+    l_Copy.BackColor = p_Item.BackColor
+    l_Copy.ForeColor = p_Item.ForeColor
+    l_Copy.Tag = p_Item.Tag
+    Return l_Copy
+  End Function
+
   Public Sub LaunchFile(p_Filename As String)
     'startet eine Datei mit dem zugehörigen Programm
 

@@ -492,12 +492,12 @@ Partial Public Class m_Auftragsliste
             If rowx.SubItems(2).Text = rootGH Then
                 RootIndex = GetRootIndex(rowx)
                 If RootIndex <> rowx.Index Then
-                    ' The arrow is moved before cloning, so each clone carries its new text to the
+                    ' The arrow is moved before copying, so each copy carries its new text to the
                     ' other index.
                     m_Preview.Items(RootIndex).SubItems(0).Text = "--> " & m_Preview.Items(RootIndex).SubItems(0).Text
                     rowx.SubItems(0).Text = Replace(rowx.SubItems(0).Text, "--> ", "")
-                    m_Preview.Items(rowx.Index) = DirectCast(m_Preview.Items(RootIndex).Clone, Global.System.Windows.Forms.ListViewItem)
-                    m_Preview.Items(RootIndex) = DirectCast(rowx.Clone, Global.System.Windows.Forms.ListViewItem)
+                    m_Preview.Items(rowx.Index) = CopyListViewItem(m_Preview.Items(RootIndex))
+                    m_Preview.Items(RootIndex) = CopyListViewItem(rowx)
                 End If
             End If
         Next
@@ -568,9 +568,9 @@ Partial Public Class m_Auftragsliste
         preview = c.Import()
 
         For Each item As ListViewItem In preview.Items
-            ' Each item is cloned, because a ListViewItem can belong to only one ListView, and Add
+            ' Each item is copied, because a ListViewItem can belong to only one ListView, and Add
             ' rejects an item owned by another list.
-            m_Preview.Items.Add(item.Clone)
+            m_Preview.Items.Add(CopyListViewItem(item))
         Next
     End Sub
 
@@ -622,7 +622,7 @@ Partial Public Class m_Auftragsliste
 
         For Each item As ListViewItem In preview.Items
             Status.PerformStep("Importiere '" & outFilename & "'...", 1)
-            m_Preview.Items.Add(item.Clone)
+            m_Preview.Items.Add(CopyListViewItem(item))
         Next
         Status.Hide()
         Status.Dispose()

@@ -518,7 +518,7 @@ Partial Public Class m_Auftragsliste
         ' Moves the rows still buffered after the last page flush.
         If m_BackgroundListView.Items.Count > 0 Then
             For Each oListViewItem In m_BackgroundListView.Items
-                m_Preview.Items.Add(oListViewItem.Clone)
+                m_Preview.Items.Add(CopyListViewItem(oListViewItem))
             Next
         End If
 
@@ -586,7 +586,7 @@ Partial Public Class m_Auftragsliste
             If m_BackgroundRowsPerPage > 1 Then
                 If e.ProgressPercentage Mod m_BackgroundRowsPerPage = 0 Then
                     For Each oItem In m_BackgroundListView.Items
-                        m_Preview.Items.Add(oItem.Clone)
+                        m_Preview.Items.Add(CopyListViewItem(oItem))
                     Next
                     FormatPreview()
                     m_BackgroundListView.Items.Clear()
@@ -594,7 +594,7 @@ Partial Public Class m_Auftragsliste
             Else
                 If e.ProgressPercentage Mod 25 = 0 Then
                     For Each oItem In m_BackgroundListView.Items
-                        m_Preview.Items.Add(oItem.Clone)
+                        m_Preview.Items.Add(CopyListViewItem(oItem))
                     Next
                     FormatPreview()
                     m_BackgroundListView.Items.Clear()
