@@ -10,7 +10,7 @@ Public Class CSVFile
     Private m_Filename As String
 
     Public Sub New(ByVal p_Filename As String)
-        m_Filename = FindPath(p_Filename)
+        m_Filename = p_Filename
     End Sub
 
     ''' <summary>
@@ -120,23 +120,5 @@ Public Class CSVFile
             Next
         End Using
     End Sub
-
-    ''' <summary>
-    ''' Aufrufer schreiben den Namen teils in Großbuchstaben (z.B. aus "auftrag.ugs" wird
-    ''' "AUFTRAG.CSV"); auf Dateisystemen mit Groß-/Kleinschreibung wird der Ordner gesucht, dessen
-    ''' Name ohne Rücksicht darauf passt.
-    ''' </summary>
-    Private Shared Function FindPath(ByVal p_Path As String) As String
-        p_Path = p_Path.Replace("\"c, Path.DirectorySeparatorChar)
-        Dim l_Folder As String = Path.GetDirectoryName(p_Path)
-        If String.IsNullOrEmpty(l_Folder) OrElse Directory.Exists(l_Folder) Then Return p_Path
-        l_Folder = FindPath(l_Folder)
-        If Not Directory.Exists(l_Folder) AndAlso Directory.Exists(Path.GetDirectoryName(l_Folder)) Then
-            For Each l_Entry As String In Directory.GetDirectories(Path.GetDirectoryName(l_Folder))
-                If String.Equals(Path.GetFileName(l_Entry), Path.GetFileName(l_Folder), StringComparison.OrdinalIgnoreCase) Then l_Folder = l_Entry
-            Next
-        End If
-        Return Path.Combine(l_Folder, Path.GetFileName(p_Path))
-    End Function
 End Class
 End Namespace

@@ -17,6 +17,15 @@ Friend Class ExcelFile
 
 	Private m_DlgStatus As StatusForm
 
+	''' <summary>
+	''' The CSV file beside the workbook when no Excel is found: its name upper-cased with ".CSV" for
+	''' ".XLSX", in the workbook's folder as it is spelled (file systems may tell case apart).
+	''' </summary>
+	Private Function CsvFilename() As String
+		Dim l_Workbook As String = m_Filename.Replace("\"c, System.IO.Path.DirectorySeparatorChar)
+		Return System.IO.Path.Combine(System.IO.Path.GetDirectoryName(l_Workbook), Replace(System.IO.Path.GetFileName(l_Workbook).ToUpper, ".XLSX", ".CSV"))
+	End Function
+
 	Sub New(ByVal p_Filename As String)
 
 		m_Filename = p_Filename
@@ -60,8 +69,8 @@ Friend Class ExcelFile
 																										   "Datenexport...")
 			If l_Anwort = MsgBoxResult.Ok Then
 
-				' The whole name is upper-cased, and a name without ".XLSX" is used unchanged.
-				Dim l_File As New CSVFile(Replace(m_Filename.ToUpper, ".XLSX", ".CSV"))
+				' The file name is upper-cased, and a name without ".XLSX" is used unchanged.
+				Dim l_File As New CSVFile(CsvFilename())
 
 				l_File.ExportPreisspiegel(p_Positionen)
 
@@ -169,7 +178,7 @@ Friend Class ExcelFile
 																										   "Datenexport...")
 			If l_Anwort = MsgBoxResult.Ok Then
 
-				Dim l_File As New CSVFile(Replace(m_Filename.ToUpper, ".XLSX", ".CSV"))
+				Dim l_File As New CSVFile(CsvFilename())
 
 				l_File.ExportPreisspiegel(p_Positionen)
 
@@ -246,7 +255,7 @@ Friend Class ExcelFile
 																										   "Datenexport...")
 			If l_Anwort = MsgBoxResult.Ok Then
 
-				Dim l_File As New CSVFile(Replace(m_Filename.ToUpper, ".XLSX", ".CSV"))
+				Dim l_File As New CSVFile(CsvFilename())
 
 				l_File.ExportPreisspiegel(p_Positionen)
 
