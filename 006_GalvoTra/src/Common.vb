@@ -1115,15 +1115,22 @@ Public Module Common
     Return l_Copy
   End Function
 
+  ''' <summary>
+  ''' Startangaben, die eine Datei oder Adresse mit dem zugehörigen Programm öffnen; unter Linux
+  ''' (Mono) über xdg-open, denn Monos Shell-Start öffnet weder Dokumente noch Adressen.
+  ''' </summary>
+  Public Function ShellStartInfo(p_Filename As String) As ProcessStartInfo
+    If Environment.OSVersion.Platform = PlatformID.Unix Then Return New ProcessStartInfo("xdg-open", """" & p_Filename.Replace("\", "/") & """")
+    Return New ProcessStartInfo(p_Filename)
+  End Function
+
   Public Sub LaunchFile(p_Filename As String)
     'startet eine Datei mit dem zugehörigen Programm
 
     Try
       Dim prgLaunchFile As New Process()
       ' Übergeben der benötigten Startparameter
-      Dim prgStartInfo As New ProcessStartInfo(p_Filename)
-      ' Unter Linux (Mono) öffnet xdg-open Dateien und Adressen mit dem zugehörigen Programm.
-      If Environment.OSVersion.Platform = PlatformID.Unix Then prgStartInfo = New ProcessStartInfo("xdg-open", """" & p_Filename.Replace("\", "/") & """")
+      Dim prgStartInfo As ProcessStartInfo = ShellStartInfo(p_Filename)
       ' normalen Ablauf definieren
       prgStartInfo.UseShellExecute = True
       prgStartInfo.WindowStyle = ProcessWindowStyle.Normal

@@ -110,9 +110,7 @@ Public Class EasyScanFile
 
         Try
             Dim p As Process = New Process()
-            Dim info As ProcessStartInfo = New ProcessStartInfo(m_Filename)
-            ' Unter Linux (Mono) öffnet xdg-open die Datei mit dem zugehörigen Programm.
-            If Environment.OSVersion.Platform = PlatformID.Unix Then info = New ProcessStartInfo("xdg-open", """" & m_Filename.Replace("\", "/") & """")
+            Dim info As ProcessStartInfo = ShellStartInfo(m_Filename)
             ' Shell execute opens the HTML file with whatever program is associated with it.
             info.UseShellExecute = True
             info.WindowStyle = ProcessWindowStyle.Normal
@@ -184,9 +182,7 @@ Public Class EasyScanFile
 
         Try
             Dim p As Process = New Process()
-            Dim info As ProcessStartInfo = New ProcessStartInfo(m_Filename)
-            ' Unter Linux (Mono) öffnet xdg-open die Datei mit dem zugehörigen Programm.
-            If Environment.OSVersion.Platform = PlatformID.Unix Then info = New ProcessStartInfo("xdg-open", """" & m_Filename.Replace("\", "/") & """")
+            Dim info As ProcessStartInfo = ShellStartInfo(m_Filename)
             info.UseShellExecute = True
             info.WindowStyle = ProcessWindowStyle.Normal
             p.StartInfo = info
