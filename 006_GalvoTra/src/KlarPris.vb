@@ -74,7 +74,7 @@ Partial Public Class KlarPris
     End Function
 
     Private Function GetOrderFiles() As List(Of String)
-        Dim l_UGSHome As String = Common.GetRegKeyValue("Allgemein", "UGSHome", "C:" & "\" & "UGS")
+        Dim l_UGSHome As String = Common.GetRegKeyValue("Allgemein", "UGSHome", "C:\UGS")
         Dim l_Files As New List(Of String)
         If Directory.Exists(l_UGSHome) Then
             l_Files.AddRange(Directory.GetFiles(l_UGSHome, "*.ugs"))
