@@ -632,7 +632,8 @@ Public Class Jumbos
 		strFilenameOrg = Path.GetExtension(Datanorm.GetFilename())
 		strFilenameOrg = Mid(strFilenameOrg, 2)		
 		dim cnt As Integer = Convert.ToInt64(strFilenameOrg) + 1
-		strFilenameNew = Replace(Datanorm.GetFilename(), strFilenameOrg, $"{cnt.ToString("D3"),3}")	' <-- alle VBA-Versionen können 'sowas' nicht...
+		' Only the extension is counted up: a "001" elsewhere in the path stays as it is.
+		strFilenameNew = Path.ChangeExtension(Datanorm.GetFilename(), cnt.ToString("D3"))
 
         FileCopy(Datanorm.GetFilename(), strFilenameNew)
 

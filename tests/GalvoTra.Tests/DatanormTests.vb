@@ -47,7 +47,9 @@ Public Class DatanormTests
         Dim l_Store As MitetorLeiLa.LeiLa = NewStockStore()
         l_Store.RunSQL("INSERT INTO Preiskalkulation (Faktor, [Preis von], [Preis bis]) VALUES (2, 0, 2);")
         l_Store.RunSQL("INSERT INTO Preiskalkulation (Faktor, [Preis von], [Preis bis]) VALUES (1.5, 2, 10);")
-        Dim l_Folder As String = GetRegKeyValue("Allgemein", "UGSHome", "")
+        ' A "001" in the folder's name must stay when DATANORM.001 becomes DATANORM.002
+        Dim l_Folder As String = Path.Combine(GetRegKeyValue("Allgemein", "UGSHome", ""), "Sets001")
+        Directory.CreateDirectory(l_Folder)
         Using l_Jumbos As New GalvoTra.Jumbos
             l_Jumbos.Show()
             Dim l_Jumbo As DataGridView = Field(Of DataGridView)(l_Jumbos, "m_Jumbo")
