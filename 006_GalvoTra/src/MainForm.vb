@@ -228,7 +228,10 @@ Public Partial Class MainForm
         For Each l_RemoteFile As String In l_Ftp.GetFiles()
             Dim l_DeliveryNote As String = l_Ftp.DownloadFTP(l_RemoteFile, l_Server.DestDirectory, False)
             If String.IsNullOrEmpty(l_DeliveryNote) Then Continue For
-            Dim l_Booking As New Booking("Wareneingang", l_DeliveryNote)
+            ' Booking liest den Lieferschein aus dem UGS-Ordner.
+            Dim l_ToBook As String = IO.Path.Combine(GetRegKeyValue("Allgemein", "UGSHome", "C:\UGS"), IO.Path.GetFileName(l_DeliveryNote))
+            If IO.Path.GetFullPath(l_ToBook) <> IO.Path.GetFullPath(l_DeliveryNote) Then IO.File.Copy(l_DeliveryNote, l_ToBook, True)
+            Dim l_Booking As New Booking("Wareneingang", l_ToBook)
             l_Booking.DirectBooking("Wareneingang", True)
             NotifyMe(String.Format("Lieferschein '{0}' als Wareneingang gebucht", IO.Path.GetFileName(l_DeliveryNote)), "", ToolTipIcon.Info, 300)
         Next

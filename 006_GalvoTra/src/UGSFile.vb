@@ -211,10 +211,10 @@ Public Class FTPFile
     End Sub
 
     Public Sub TransferAsUGS(ByVal p_ArticleCollection As ListView, ByVal p_FileToTransfer As String)
-        If FileExists(p_FileToTransfer, Date.MinValue) Then
-            File.Delete(p_FileToTransfer)
-        End If
         Dim t_UGSFile As New UGSFile(p_FileToTransfer)
+        If FileExists(t_UGSFile.GetPathAndFilename, Date.MinValue) Then
+            File.Delete(t_UGSFile.GetPathAndFilename)
+        End If
         ' The V record is written first, followed by one A record per checked row.
         t_UGSFile.Append(t_UGSFile.CreateUGS_V_Satz("FTP", "UPLOAD", ""))
         For Each t_Article As ListViewItem In p_ArticleCollection.CheckedItems
@@ -542,7 +542,8 @@ Public Class UGSFile
     ''' Schreibt den Kopf und die angehakten Positionen (Artikel-Nr., Menge, Großhändler).
     ''' </summary>
     Public Sub Save(ByVal p_Articles As ListView)
-        Dim l_Text As String = CreateUGS_V_Satz(GetKDNr, GetAuftragsNr, "")
+        Dim l_Lines As List(Of String) = Read()
+        Dim l_Text As String = CreateUGS_V_Satz(GetKDNr, GetAuftragsNr, If(l_Lines.Count = 0, "", Mid(l_Lines(0), 2 + 2 * c_Width).Trim))
         If GetKDNr.Length = 0 Then l_Text = CreateUGS_V_Satz(Path.GetFileNameWithoutExtension(m_Filename), "", "")
         For Each l_Item As ListViewItem In p_Articles.Items
             If Not l_Item.Checked Then Continue For
@@ -577,7 +578,7 @@ Public Class UGSFile
         Dim l_OldKDNr As String = GetKDNr()
         If l_Lines.Count = 0 Then l_Lines.Add("")
         l_Lines(0) = CreateUGS_V_Satz(p_KDNr, p_AuftragsNr, Mid(l_Lines(0), 2 + 2 * c_Width).Trim).TrimEnd
-        File.WriteAllLines(m_Filename, l_Lines)
+        File.WriteAllText(m_Filename, String.Join(vbCrLf, l_Lines) & vbCrLf)
         Dim l_NewFilename As String = Path.Combine(Path.GetDirectoryName(m_Filename), p_KDNr & Path.GetExtension(m_Filename))
         If p_KDNr.Length > 0 AndAlso Path.GetFileNameWithoutExtension(m_Filename) = l_OldKDNr AndAlso Not File.Exists(l_NewFilename) Then
             File.Move(m_Filename, l_NewFilename)

@@ -199,15 +199,20 @@ Public Class BookingTests
         Assert.Equal(4.0, CDbl(l_Stock.Rows(0)("Menge")))
     End Sub
 
-    <Fact>
-    Public Sub DeliveryNotesFromTheServerAreBookedInOnce()
+    <Theory>
+    <InlineData("")>
+    <InlineData("Lieferscheine")>
+    Public Sub DeliveryNotesFromTheServerAreBookedInOnce(p_DestFolder As String)
         Dim l_Store As MitetorLeiLa.LeiLa = NewStockStore()
         Dim l_Server As String = Path.Combine(GetRegKeyValue("Allgemein", "UGSHome", ""), "Server")
+        Dim l_Dest As String = Path.Combine(GetRegKeyValue("Allgemein", "UGSHome", ""), p_DestFolder)
         Directory.CreateDirectory(l_Server)
+        Directory.CreateDirectory(l_Dest)
         File.Move(WriteOrder("LS-1.ugs", "GH", "4711;4", "0815;2"), Path.Combine(l_Server, "LS-1.ugs"))
+        File.Move(WriteOrder("LS-2.ugs", "GH", "4711;1"), Path.Combine(l_Server, "LS-2.ugs"))
         ' As the FtpServer dialog saves them, here for a folder in place of the FTP server
         For Each l_Setting As String() In {({"Server", l_Server}), ({"UserId", "lager"}), ({"Password", "geheim"}),
-                                           ({"DestDirectory", GetRegKeyValue("Allgemein", "UGSHome", "")}), ({"TransferMode", "LocalCopy"})}
+                                           ({"DestDirectory", l_Dest}), ({"TransferMode", "LocalCopy"})}
             SetRegKeyValue("System\Download", l_Setting(0), l_Setting(1))
         Next
         SetRegKeyValue("Allgemein", "NotifyMe", "Nein")
@@ -217,7 +222,7 @@ Public Class BookingTests
             Assert.Empty(AnswerMessages(Sub() l_MainForm.DownloadDeliveryNotes()))
         End Using
 
-        Assert.Equal(14, Stock(l_Store, "4711", 1))
+        Assert.Equal(15, Stock(l_Store, "4711", 1))
         Assert.Equal(2, Stock(l_Store, "0815", 1))
     End Sub
 

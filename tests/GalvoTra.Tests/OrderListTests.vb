@@ -168,6 +168,30 @@ Public Class OrderListTests
     End Sub
 
     <Fact>
+    Public Sub SavingAnOrderKeepsItsKommission()
+        Dim l_Order As UGSFile = New UGSFile("").Create("Baustelle", "A-1", False, "Bad OG", m_UGSHome)
+        l_Order.Append(l_Order.CreateUGS_A_Satz("GHN", "4711", 3))
+        Dim l_List As m_Auftragsliste = OpenList()
+        l_List.M_AuftraegeClicked(Nothing, Nothing)
+        WaitFor(Field(Of BackgroundWorker)(l_List, "backgroundWorker"))
+        AnswerMessages(Sub() l_List.FileSaveToolStripMenuItemClick(Nothing, Nothing))
+        Assert.Equal("Bad OG", Mid(l_Order.Read()(0), 72).Trim)
+    End Sub
+
+    <Fact>
+    Public Sub ChangedOrderDataKeepThePositionCount()
+        Order("Baustelle", {"GHN", "4711", 3}, {"GHS", "0815", 1})
+        Dim l_List As m_Auftragsliste = OpenList()
+        Using l_Answers As New DialogAnswers
+            l_Answers.Inputs.Enqueue({"K-9", "A-2"})
+            l_List.AuftragsdatenÄndernToolStripMenuItemClick(Nothing, Nothing)
+        End Using
+        l_List.GetFiles()
+        Dim l_Orders As ListView = Field(Of ListView)(l_List, "m_Auftraege")
+        Assert.Equal({"K-9.ugs", "2"}, {l_Orders.Items(0).SubItems(1).Text, l_Orders.Items(0).SubItems(2).Text})
+    End Sub
+
+    <Fact>
     Public Sub ArticleDetailsComeFromTheStoreWithTheirAlternatives()
         Dim l_Details As New Details("--> 4711", "2", "GHS", "", "", "")
         l_Details.RetrieveData(Nothing, Nothing)

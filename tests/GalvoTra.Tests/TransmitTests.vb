@@ -291,6 +291,27 @@ Public Class TransmitTests
     End Sub
 
     <Fact>
+    Public Sub FtpUgsSendsOnlyTheOrderAtHand()
+        Dim l_Port As Integer = FreePort()
+        Dim l_Remote As String = Path.Combine(m_Home, "ftp")
+        Directory.CreateDirectory(l_Remote)
+        Using l_Server As Process = StartServer(l_Port, String.Format("-m pyftpdlib -i 127.0.0.1 -p {0} -w -d ""{1}"" -u lafu -P geheim", l_Port, l_Remote))
+            Try
+                Dim l_Shop As ListViewItem = Shop("FTP (UGS)", "ftp://127.0.0.1:" & l_Port & "/", "", "FTP (Filetransfer)")
+                l_Shop.SubItems(3).Text = "lafu"
+                Transfer(l_Shop)
+                m_Articles.Items(1).Checked = False
+                Transfer(l_Shop)
+            Finally
+                l_Server.Kill()
+            End Try
+        End Using
+        Dim l_Sent As String() = File.ReadAllLines(Path.Combine(l_Remote, "GC.ugs"))
+        Assert.Equal(2, l_Sent.Length)
+        Assert.StartsWith("AGC        4001234567890", l_Sent(1))
+    End Sub
+
+    <Fact>
     Public Sub NexMartMailsTheOrderAsCsv()
         Dim l_Port As Integer = FreePort()
         Dim l_Mailbox As String = Path.Combine(m_Home, "mail")
