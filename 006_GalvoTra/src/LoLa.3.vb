@@ -324,7 +324,7 @@ Partial Public Class LoLa
     Private Sub SetActiveMenuItems()
         Dim _LoLaView As String
         Dim _TabPageView As String
-        For Each tabItem As TabPage In TabViewControl.TabPages
+        For Each tabItem As TabPage In TabViewControl.TabPages.Cast(Of TabPage).ToList()
             _LoLaView = m_LoLaView.ToString
             Try
                 ' A tab with no Tag throws here and is treated as "", so it is removed in every

@@ -63,12 +63,11 @@ Partial Public Class LoLa
         Dim m_MinId As String
         If CatalogueWholesaleFilterToolStripComboBox.SelectedIndex = 0 Then
             m_MinId = GetValueFromDataTable(ExecuteQuery("Select MIN(id) from Lieferanten Where id >= 800000;")).ToString
-            ' An empty MIN result falls back to id 800000. "Limit 1,100" skips the first row and
-            ' returns at most 100, that is rows 2 to 101.
-            m_SqlCommand = String.Format("{0} WHERE id={1} {2};", m_CatalogueSql.Text, IIf(m_MinId.Length, m_MinId, "800000"), "Limit 1,100")
+            ' An empty MIN result falls back to id 800000. "Limit 0,100" returns the first 100 rows.
+            m_SqlCommand = String.Format("{0} WHERE id={1} {2};", m_CatalogueSql.Text, IIf(m_MinId.Length, m_MinId, "800000"), "Limit 0,100")
         Else
             Dim m_IdValue As String = GetValueFromDataTable(ExecuteQuery(String.Format("Select id FROM Lieferanten Where Name='{0}';", Replace(Convert.ToString(CatalogueWholesaleFilterToolStripComboBox.SelectedItem), "'", "''"))))
-            m_SqlCommand = String.Format("{0} WHERE id={1} {2};", m_CatalogueSql.Text, m_IdValue, "Limit 1,100")
+            m_SqlCommand = String.Format("{0} WHERE id={1} {2};", m_CatalogueSql.Text, m_IdValue, "Limit 0,100")
         End If
         dgv_Catalogue.DataSource = ExecuteQuery(m_SqlCommand)
 

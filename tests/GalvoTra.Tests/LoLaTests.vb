@@ -32,12 +32,13 @@ Public Class LoLaTests
     End Sub
 
     ''' <summary>
-    ''' A LeiLa store with one supplier, one article (12,50 less 20 %) and 2,5 of it in stock.
+    ''' A LeiLa store with one supplier, three articles (the first 12,50 less 20 %) and 2,5 of the first in stock.
     ''' </summary>
     Private Shared Sub FillLeiLaStore()
         Dim l_LeiLa As New MitetorLeiLa.LeiLa("", True)
         For Each l_Sql As String In {"INSERT INTO Lieferanten (ID, Name, Kürzel) VALUES (1, 'Elektro Nord', 'ELE');",
-                                     "INSERT INTO ArtikelBasis (Nr, Lieferant, Bezeichnung, Mengeneinheit, Preis, Rab) VALUES ('4711', 1, 'Kabel NYM 3x1,5', 'm', 12.5, 'R1');",
+                                     "INSERT INTO ArtikelBasis (Nr, Lieferant, Bezeichnung, Mengeneinheit, Preis, Rab) VALUES ('4711', 1, 'Kabel NYM 3x1,5', 'm', 12.5, 'R1'), " &
+                                     "('4712', 1, 'Kabel NYM 3x2,5', 'm', 18, 'R1'), ('4713', 1, 'Kabel NYM 5x1,5', 'm', 21, 'R1');",
                                      "INSERT INTO Rabattgruppen (HKZ, RabNr, Rabatt, Beschreibung) VALUES (1, 'R1', 0.2, 'Kabel');",
                                      "INSERT INTO Lagerorte (LONr, Lagerort) VALUES (1, 'Halle');",
                                      "INSERT INTO Bestaende (LONr, ArtikelNr, Menge, Lagerplatz, GHNr) VALUES (1, '4711', 2.5, 'A1', 1);"}
@@ -60,6 +61,34 @@ Public Class LoLaTests
     Private Shared Function Field(Of T)(p_Form As Object, p_Name As String) As T
         Return CType(p_Form.GetType().GetField(p_Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(p_Form), T)
     End Function
+
+    <Theory>
+    <InlineData(GalvoTra.LoLa.LoLaView.Catalogue)>
+    <InlineData(GalvoTra.LoLa.LoLaView.Datanorm)>
+    <InlineData(GalvoTra.LoLa.LoLaView.Administration)>
+    Public Sub EachViewShowsOnlyItsOwnTabsAndCloses(p_View As GalvoTra.LoLa.LoLaView)
+        Dim l_LoLa As New GalvoTra.LoLa(p_View)
+        l_LoLa.Show()
+        Assert.Equal({p_View.ToString}, Field(Of TabControl)(l_LoLa, "_TabViewControl").TabPages.Cast(Of TabPage).Select(Function(t) t.Tag.ToString).Distinct())
+        ' The Administration view closes: it holds no Datanorm fields that an empty store leaves empty
+        If p_View <> GalvoTra.LoLa.LoLaView.Administration Then Return
+        Assert.Empty(AnswerMessages(Sub() l_LoLa.Close(), "OK"))
+        Assert.True(l_LoLa.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub SupplierViewShowsEveryArticleOfTheSupplier()
+        FillLeiLaStore()
+        Using l_LoLa As New GalvoTra.LoLa(GalvoTra.LoLa.LoLaView.Catalogue)
+            l_LoLa.Show()
+            Dim l_Filter As ToolStripComboBox = Field(Of ToolStripComboBox)(l_LoLa, "_CatalogueWholesaleFilterToolStripComboBox")
+            For Each l_Catalogue As String In {"Elektro Nord", "<Alle Kataloge>"}
+                l_Filter.SelectedItem = l_Catalogue
+                Dim l_Shown As DataTable = CType(Field(Of DataGridView)(l_LoLa, "dgv_Catalogue").DataSource, DataTable)
+                Assert.Equal({"4711", "4712", "4713"}, l_Shown.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Artikelnummer"))).OrderBy(Function(n) n))
+            Next
+        End Using
+    End Sub
 
     <Fact>
     Public Sub DatanormViewAddsASupplierAndReadsItsDatanormFiles()

@@ -51,16 +51,21 @@ Public Class StartTests
         Assert.Equal(l_Store, New MitetorLeiLa.LeiLa("", False).GetLeiLaPath)
     End Sub
 
-    <Fact>
-    Public Sub ShopAssistantListsTheTemplatesOfTheServiceServer()
+    ''' <summary>The licence and service stand-in on a free port, registered as the library's server.</summary>
+    Private Shared Function ServiceServer() As LicenseServer.LicenseServer
         Dim l_Listener As New TcpListener(IPAddress.Loopback, 0)
         l_Listener.Start()
         Dim l_Port As Integer = CType(l_Listener.LocalEndpoint, IPEndPoint).Port
         l_Listener.Stop()
-        Dim l_Server As New LicenseServer.LicenseServer(l_Port)
-        l_Server.Start()
+        ServiceServer = New LicenseServer.LicenseServer(l_Port)
+        ServiceServer.Start()
+        GalvoTra.Common.SetProductRegKeyValue("LicenseManager", "System", "ServerURL", ServiceServer.BaseURL)
+    End Function
+
+    <Fact>
+    Public Sub ShopAssistantListsTheTemplatesOfTheServiceServer()
+        Dim l_Server As LicenseServer.LicenseServer = ServiceServer()
         Try
-            GalvoTra.Common.SetProductRegKeyValue("LicenseManager", "System", "ServerURL", l_Server.BaseURL)
             Using l_Assistant As New GalvoTra.ShopAssistent()
                 Dim l_Names As New List(Of String)
                 For Each l_Item As ListViewItem In Field(Of ListView)(l_Assistant, "m_Shops").Items
@@ -69,6 +74,39 @@ Public Class StartTests
                 Assert.Contains("<Musterhandel Elektro>", l_Names)
                 Assert.Contains("<Lieferant per Fax>", l_Names)
             End Using
+        Finally
+            GalvoTra.Common.DeleteProductRegKey("LicenseManager", "System")
+            l_Server.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub HelpAndRemoteSupportOpenTheAddressesOfTheServiceServer()
+        Dim l_Server As LicenseServer.LicenseServer = ServiceServer()
+        ' xdg-open is a script that records what it is given
+        Dim l_Bin As String = TempFolder()
+        File.WriteAllText(Path.Combine(l_Bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" > """ & l_Bin & "/geoeffnet.txt""" & vbLf)
+        Process.Start("chmod", "+x """ & Path.Combine(l_Bin, "xdg-open") & """").WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", l_Bin & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Dim l_Help As String = Nothing
+        Try
+            Using l_MainForm As New GalvoTra.MainForm, l_Closer As New Timer With {.Interval = 100}
+                AddHandler l_Closer.Tick, Sub()
+                                              For Each l_Form As GalvoTra.Advertise In Application.OpenForms.OfType(Of GalvoTra.Advertise).ToList()
+                                                  l_Help = Field(Of LinkLabel)(l_Form, "m_Address").Text
+                                                  l_Form.Close()
+                                              Next
+                                          End Sub
+                l_Closer.Start()
+                l_MainForm.ShowHelp(Nothing, Nothing)
+                l_MainForm.LaunchRemoteSupport(Nothing, Nothing)
+            End Using
+            Assert.Equal(l_Server.BaseURL & "/hilfe/index.html", l_Help)
+            For l_Try As Integer = 1 To 50
+                If File.Exists(Path.Combine(l_Bin, "geoeffnet.txt")) Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.Equal(l_Server.BaseURL & "/fernwartung/index.html", File.ReadAllText(Path.Combine(l_Bin, "geoeffnet.txt")).Trim)
         Finally
             GalvoTra.Common.DeleteProductRegKey("LicenseManager", "System")
             l_Server.Stop()
