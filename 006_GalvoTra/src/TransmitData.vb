@@ -169,8 +169,9 @@ Public Class TransmitData
     LogMessage("Auftrag übertragen an Händlerkürzel: " + p_HKZ, "")
 
     Dim Lieferant As ListViewItem = New ListViewItem
-    ' FindItemWithText returns the first item whose text or subitem text begins with p_HKZ.
-    Lieferant = m_Actions.FindItemWithText(p_HKZ, True, 0)
+    ' FindItemWithText returns the first item whose text or subitem text begins with p_HKZ. With no
+    ' shop at all there is none (Mono throws on an empty list instead of answering Nothing).
+    If m_Actions.Items.Count = 0 Then Lieferant = Nothing Else Lieferant = m_Actions.FindItemWithText(p_HKZ, True, 0)
     If Not IsNothing(Lieferant) Then
       ' We found a shop which have to deliver articles
       LogMessage("Auftrag übertragen an Shop des Lieferanten : " + Lieferant.SubItems(0).Text, "")

@@ -333,4 +333,15 @@ Public Class OrderListTests
         Assert.Equal(Path.GetFileNameWithoutExtension(l_Order.GetFilename) & ".DAT", Path.GetFileName(l_Archived))
         Assert.Equal(Path.GetFileName(l_Archived), New RestoreDatenDat().GetMostRecentFile)
     End Sub
+
+    <Fact>
+    Public Sub ArticleDeepLinkWithoutAnyShopReturnsToTheOrderList()
+        Order("Baustelle", {"GHN", "4711", 3})
+        DeleteRegKey("Shops")
+        Dim l_List As m_Auftragsliste = OpenList()
+        Dim l_Preview As ListView = Field(Of ListView)(l_List, "m_Preview")
+        l_Preview.Items.Add(Row("4711", "3,000", "GHN", "Kupferrohr", "2,25 €", "6,75 €")).Checked = True
+        Field(Of ToolStripButton)(l_List, "ArticleDeepLink").PerformClick()
+        Assert.Equal(1, l_Preview.CheckedItems.Count)
+    End Sub
 End Class
