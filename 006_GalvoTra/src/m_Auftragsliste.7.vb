@@ -20,6 +20,12 @@ Partial Public Class m_Auftragsliste
 			Case Keys.F3 'Suche
 				SearchArtikel()
 				Return True
+			Case Keys.F7
+				GotoPreviousArticleClick(Nothing, Nothing)
+				Return True
+			Case Keys.F8
+				GotoNextArticleClick(Nothing, Nothing)
+				Return True
 			Case Keys.Delete
 				If m_Auftraege.Focused Then FileDeleteToolStripMenuItemClick(Nothing, Nothing)
 				If m_Preview.Focused Then ItemDeleteToolStripMenuItemClick(Nothing, Nothing)
