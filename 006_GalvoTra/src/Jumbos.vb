@@ -80,6 +80,9 @@ Public Class Jumbos
 			m_Components.Rows.Clear()
 			Exit Sub
 		End If
+		' A real jumbo row is current: its components can be edited (Mono raises neither
+		' RowValidated nor Leave of the jumbo grid when a row is chosen).
+		m_Components.Enabled = True
 		
 		' Reselecting the jumbo that is already loaded does nothing. This also makes the second
 		' call in PreiseBerechnen return early once the selection change has loaded the row.

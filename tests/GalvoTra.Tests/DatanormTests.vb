@@ -100,4 +100,26 @@ Public Class DatanormTests
         Assert.Equal({"J;N;WT60;1;L;WT60;Waschtisch;1;4711;2000", "J;N;WT60;2;L;WT60;Waschtisch;1;0815;3000"}, File.ReadAllLines(l_Jumbo).Skip(1))
     End Sub
 
+    <Fact>
+    Public Sub LoadedJumbosComponentAmountIsEditedAndSaved()
+        NewStockStore()
+        Dim l_File As String = Path.Combine(GetRegKeyValue("Allgemein", "UGSHome", ""), "JUMBO.600")
+        File.WriteAllLines(l_File, {"V 151226Jumbo", "J;N;WT60;1;L;WT60;Waschtisch;1;4711;2000", "J;N;BD01;2;L;BD01;Bad;1;0815;3000"})
+        Using l_Jumbos As New GalvoTra.Jumbos, l_Answers As New DialogAnswers With {.FilePath = l_File}
+            l_Jumbos.Show()
+            Field(Of ToolStripMenuItem)(l_Jumbos, "FileOpenToolStripMenuItem").PerformClick()
+            ' The second jumbo chosen as a click on its row does
+            Dim l_Jumbo As DataGridView = Field(Of DataGridView)(l_Jumbos, "m_Jumbo")
+            l_Jumbo.CurrentCell = l_Jumbo.Rows(1).Cells(0)
+            Dim l_Components As DataGridView = Field(Of DataGridView)(l_Jumbos, "m_Components")
+            Assert.True(l_Components.Enabled)
+            l_Components.CurrentCell = l_Components.Rows(0).Cells(1)
+            l_Components.BeginEdit(True)
+            l_Components.EditingControl.Text = "5"
+            l_Components.EndEdit()
+            Field(Of ToolStripMenuItem)(l_Jumbos, "speichernToolStripMenuItem").PerformClick()
+        End Using
+        Assert.Equal("J;N;BD01;2;L;BD01;Bad;1;0815;5000", File.ReadAllLines(l_File)(2))
+    End Sub
+
 End Class
