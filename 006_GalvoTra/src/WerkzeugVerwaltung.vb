@@ -342,6 +342,20 @@ Namespace GalvoTra
             End If
         End Sub
 
+        ''' <summary>
+        ''' Entf in the tools grid goes through WerkzeugeUserDeletingRow for each selected row, as
+        ''' the grid does on Windows (Mono's grid deletes the rows without raising UserDeletingRow).
+        ''' </summary>
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
+            If keyData <> Keys.Delete OrElse msg.HWnd <> m_Werkzeuge.Handle Then Return MyBase.ProcessCmdKey(msg, keyData)
+            For Each l_Row As DataGridViewRow In m_Werkzeuge.SelectedRows.Cast(Of DataGridViewRow).ToList
+                Dim l_Deleting As New DataGridViewRowCancelEventArgs(l_Row)
+                WerkzeugeUserDeletingRow(m_Werkzeuge, l_Deleting)
+                If Not l_Deleting.Cancel Then CType(l_Row.DataBoundItem, DataRowView).Delete()
+            Next
+            Return True
+        End Function
+
         ' Tool-Suche
         Public Sub SearchFilterTextChanged(sender As Object, e As EventArgs)
             SearchTool(sender.Text)

@@ -260,4 +260,18 @@ Public Class WerkzeugTests
             End Sub)
         Assert.Equal(3, l_Count)
     End Sub
+
+    <Fact>
+    Public Sub EntfOnAToolAsksAndDeletesItOnlyOnYes()
+        AddTool("BM01", "Bohrmaschine", "Lager")
+        m_Tools.SearchTool("")
+        Grid.Rows(0).Selected = True
+        Dim l_Entf As Action = Sub() Grid.PreProcessMessage(Message.Create(Grid.Handle, &H100, New IntPtr(Keys.Delete), IntPtr.Zero))
+        Assert.Contains("wirklich gelöscht werden?", Assert.Single(AnswerMessages(l_Entf, "No")))
+        Assert.NotEmpty(Tool("BM01"))
+        Assert.Equal(1, Grid.Rows.Count)
+        AnswerMessages(l_Entf, "Yes")
+        Assert.Empty(Tool("BM01"))
+        Assert.Equal(0, Grid.Rows.Count)
+    End Sub
 End Class
