@@ -152,9 +152,9 @@ Public Class Net0
             End If
 
             Dim comportarray As Int32
-            ' Drops the first three characters, so "COM3" gives 3 and "COM12" gives 12. A
-            ' non-numeric rest makes Convert throw, which lands in the Catch below.
-            Dim splitcomport = Mid(ComPort, 4)
+            ' The trailing number of the name, so "COM3" gives 3 and "/dev/ttyS0" gives 0. A name
+            ' without one makes Convert throw, which lands in the Catch below.
+            Dim splitcomport = Regex.Match(ComPort, "\d+$").Value
 
             comportarray = Convert.ToInt32(splitcomport)
             m_NetoCtl.COMport = comportarray

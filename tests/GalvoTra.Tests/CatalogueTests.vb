@@ -124,7 +124,8 @@ Public Class CatalogueTests
         Directory.CreateDirectory(l_Scanner)
         Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\BelreRio\NetO-Geraet").SetValue("Speicher", l_Scanner)
         SetRegKeyValue("System\NetO", "UseNetO", "Ja")
-        SetRegKeyValue("System\NetO", "Comport", "COM1")
+        ' The port as the settings offer it on Linux
+        SetRegKeyValue("System\NetO", "Comport", "/dev/ttyS0")
         ' As the settings' list offers it, with a trailing space
         SetRegKeyValue("System\NetO", "Protocol", "Litelink ")
         Dim l_Csv As String = Path.Combine(l_Home, "referenzen.csv")
@@ -155,6 +156,7 @@ Public Class CatalogueTests
                 l_Answers.MessageAnswer = "OK"
                 l_Table.UploadToScanner(Nothing, Nothing)
                 Assert.Equal({"300;Muffe"}, File.ReadAllLines(Path.Combine(l_Scanner, "artikel.db")))
+                Assert.Equal("Ja", GetRegKeyValue("System\NetO", "UseNetO", ""))
             End Using
             Assert.Equal("liteLink", Field(Of Object)(New GalvoTra.Net0, "m_NetoCtl").IrDADevice.ToString())
         Finally
