@@ -801,7 +801,6 @@ Public Class KlarPrisApi
     Dim l_foundItems As DataRow()
     Dim l_foundItem As DataRow()
     Dim l_Value As Double
-    Dim l_iC As Integer
 
     ' The invariant culture writes the old amount with a decimal point, which the DataTable filter
     ' syntax expects. Single quotes in the key are doubled.
@@ -821,9 +820,11 @@ Public Class KlarPrisApi
         p_OldValue = 1
       End If
 
-      For l_iC = 3 To l_foundItem(0).ItemArray.GetUpperBound(0) - 1
-        l_Value = CDbl(l_foundItem(0).Item(l_iC))
-        l_foundItem(0).Item(l_iC) = l_Value / p_OldValue * p_NewValue
+      ' Only the totals follow the amount, in the columns named after the wholesalers; unit prices
+      ' and numbers stay.
+      For Each l_Wholesaler As DataRow In m_Wholesalers.Rows
+        l_Value = CDbl(l_foundItem(0).Item(l_Wholesaler("Name")))
+        l_foundItem(0).Item(l_Wholesaler("Name")) = l_Value / p_OldValue * p_NewValue
       Next
 
       Return True
