@@ -26,6 +26,8 @@ Partial Class KlarPrisApi
     '
     'm_ResultDataGridView
     '
+    ' No new row: Mono's bound grid puts one into the cache when DeleteItem removes a row.
+    Me.m_ResultDataGridView.AllowUserToAddRows = False
     Me.m_ResultDataGridView.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
     Me.m_ResultDataGridView.Location = New System.Drawing.Point(12, 12)
     Me.m_ResultDataGridView.Name = "m_ResultDataGridView"
