@@ -17,12 +17,18 @@ Partial Class KlarPris
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Me.m_SplitContainer = New System.Windows.Forms.SplitContainer()
         Me.m_Orders = New System.Windows.Forms.DataGridView()
         Me.m_Positions = New System.Windows.Forms.DataGridView()
         Me.m_StatusStrip = New System.Windows.Forms.StatusStrip()
         Me.m_StatusLabel = New System.Windows.Forms.ToolStripStatusLabel()
         Me.m_ProgressBar = New System.Windows.Forms.ToolStripProgressBar()
+        Me.m_PositionsMenu = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.m_ChangeAmount = New System.Windows.Forms.ToolStripMenuItem()
+        Me.m_DeletePosition = New System.Windows.Forms.ToolStripMenuItem()
+        Me.m_SplitOrder = New System.Windows.Forms.ToolStripMenuItem()
+        Me.m_ExcelExport = New System.Windows.Forms.ToolStripMenuItem()
         CType(Me.m_SplitContainer, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.m_SplitContainer.Panel1.SuspendLayout()
         Me.m_SplitContainer.Panel2.SuspendLayout()
@@ -30,6 +36,7 @@ Partial Class KlarPris
         CType(Me.m_Orders, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.m_Positions, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.m_StatusStrip.SuspendLayout()
+        Me.m_PositionsMenu.SuspendLayout()
         Me.SuspendLayout()
         '
         'm_SplitContainer
@@ -64,13 +71,48 @@ Partial Class KlarPris
         Me.m_Positions.AllowUserToDeleteRows = False
         Me.m_Positions.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.m_Positions.ColumnHeadersHeight = 36
+        Me.m_Positions.ContextMenuStrip = Me.m_PositionsMenu
         Me.m_Positions.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
         Me.m_Positions.Dock = System.Windows.Forms.DockStyle.Fill
         Me.m_Positions.Name = "m_Positions"
+        Me.m_Positions.MultiSelect = False
         Me.m_Positions.ReadOnly = True
+        Me.m_Positions.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         AddHandler Me.m_Positions.CellDoubleClick, AddressOf Me.PositionDoubleClick
+        AddHandler Me.m_Positions.KeyDown, AddressOf Me.PositionsKeyDown
         Me.m_Positions.RowHeadersVisible = False
         Me.m_Positions.TabIndex = 1
+        '
+        'm_PositionsMenu
+        '
+        Me.m_PositionsMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.m_ChangeAmount, Me.m_DeletePosition, Me.m_SplitOrder, Me.m_ExcelExport})
+        Me.m_PositionsMenu.Name = "m_PositionsMenu"
+        '
+        'm_ChangeAmount
+        '
+        Me.m_ChangeAmount.Name = "m_ChangeAmount"
+        Me.m_ChangeAmount.ShortcutKeyDisplayString = "F2"
+        Me.m_ChangeAmount.Text = "&Menge ändern"
+        AddHandler Me.m_ChangeAmount.Click, AddressOf Me.ChangeAmountClick
+        '
+        'm_DeletePosition
+        '
+        Me.m_DeletePosition.Name = "m_DeletePosition"
+        Me.m_DeletePosition.ShortcutKeyDisplayString = "Entf"
+        Me.m_DeletePosition.Text = "Position &löschen"
+        AddHandler Me.m_DeletePosition.Click, AddressOf Me.DeletePositionClick
+        '
+        'm_SplitOrder
+        '
+        Me.m_SplitOrder.Name = "m_SplitOrder"
+        Me.m_SplitOrder.Text = "Nach &Großhändler trennen"
+        AddHandler Me.m_SplitOrder.Click, AddressOf Me.SplitOrderClick
+        '
+        'm_ExcelExport
+        '
+        Me.m_ExcelExport.Name = "m_ExcelExport"
+        Me.m_ExcelExport.Text = "&Excel-Export"
+        AddHandler Me.m_ExcelExport.Click, AddressOf Me.ExcelExportClick
         '
         'm_StatusStrip
         '
@@ -108,6 +150,7 @@ Partial Class KlarPris
         CType(Me.m_Positions, System.ComponentModel.ISupportInitialize).EndInit()
         Me.m_StatusStrip.ResumeLayout(False)
         Me.m_StatusStrip.PerformLayout()
+        Me.m_PositionsMenu.ResumeLayout(False)
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -118,5 +161,10 @@ Partial Class KlarPris
     Private m_StatusStrip As System.Windows.Forms.StatusStrip
     Private m_StatusLabel As System.Windows.Forms.ToolStripStatusLabel
     Private m_ProgressBar As System.Windows.Forms.ToolStripProgressBar
+    Private m_PositionsMenu As System.Windows.Forms.ContextMenuStrip
+    Private m_ChangeAmount As System.Windows.Forms.ToolStripMenuItem
+    Private m_DeletePosition As System.Windows.Forms.ToolStripMenuItem
+    Private m_SplitOrder As System.Windows.Forms.ToolStripMenuItem
+    Private m_ExcelExport As System.Windows.Forms.ToolStripMenuItem
 End Class
 End Namespace

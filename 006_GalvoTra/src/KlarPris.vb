@@ -15,6 +15,9 @@ Partial Public Class KlarPris
     Private m_ApiRoot As String
     Private m_ErrorHandler As ErrorHandlerCallBack
     Private m_ReportProgress As ReportProgressCallBack
+    ' The order shown and its prices; the menu of the positions works on them.
+    Private m_Filename As String
+    Private m_Api As KlarPrisApi
 
     ''' <summary>
     ''' p_ApiRoot is the price service's address; the setting System\KlarPris\ApiRoot replaces it.
@@ -61,7 +64,7 @@ Partial Public Class KlarPris
     ''' </summary>
     Public Function GetActiveOrderById(ByVal p_FileId As Integer) As DataGridView
         Dim l_Grid As DataGridView = NewGrid()
-        If Not FillPositions(p_FileId, l_Grid) Then
+        If Not FillPositions(Me(p_FileId), l_Grid) Then
             Return Nothing
         End If
         Return l_Grid
@@ -95,32 +98,44 @@ Partial Public Class KlarPris
             Dim l_Info As New FileInfo(l_File)
             ' The first record is the V record, every further one a position.
             Dim l_Positions As Integer = Math.Max(New UGSFile(l_File).Read().Count - 1, 0)
-            p_Grid.Rows.Add(l_Info.Name, l_Info.LastWriteTime.ToShortDateString & " " & l_Info.LastWriteTime.ToLongTimeString, l_Positions.ToString, l_File)
+            ' The row gets its cells before it is added: Mono selects a row added with values before
+            ' it sets them, and OrdersSelectionChanged reads the row's file.
+            Dim l_Row As New DataGridViewRow
+            l_Row.CreateCells(p_Grid, l_Info.Name, l_Info.LastWriteTime.ToShortDateString & " " & l_Info.LastWriteTime.ToLongTimeString, l_Positions.ToString, l_File)
+            p_Grid.Rows.Add(l_Row)
         Next
     End Sub
 
     ''' <summary>
-    ''' Looks up every position of the order with the price service and shows KlarPrisValues.
-    ''' The header of each wholesaler's total column reads "Gesamt---" and its name.
+    ''' Looks up every position of the order file with the price service and shows them; the
+    ''' window keeps the order and its KlarPrisApi.
     ''' </summary>
-    Private Function FillPositions(ByVal p_FileId As Integer, ByVal p_Grid As DataGridView) As Boolean
-        Dim l_Filename As String = Me(p_FileId)
-        If l_Filename.Length = 0 OrElse Not File.Exists(l_Filename) Then
+    Private Function FillPositions(ByVal p_Filename As String, ByVal p_Grid As DataGridView) As Boolean
+        If Not File.Exists(p_Filename) Then
             Return False
         End If
 
-        Dim l_Order As New UGSFile(l_Filename)
+        Dim l_Order As New UGSFile(p_Filename)
         Dim l_Records As List(Of String) = l_Order.Read()
-        Dim l_Api As KlarPrisApi = CreateApi()
+        m_Filename = p_Filename
+        m_Api = CreateApi()
 
         m_ReportProgress("Init", Math.Max(l_Records.Count - 1, 1))
         For l_iC As Integer = 1 To l_Records.Count - 1
-            l_Api.SearchProducts(l_Order.GetArtikelNr(l_Records(l_iC)), l_Order.GetMenge(l_Records(l_iC)))
+            m_Api.SearchProducts(l_Order.GetArtikelNr(l_Records(l_iC)), l_Order.GetMenge(l_Records(l_iC)))
             m_ReportProgress("PerformStep", l_iC)
         Next
         m_ReportProgress("Close", 0)
+        ShowPositions(p_Grid)
+        Return True
+    End Function
 
-        Dim l_Values As DataTable = l_Api.KlarPrisValues
+    ''' <summary>
+    ''' Shows KlarPrisValues. The header of each wholesaler's total column reads "Gesamt---" and
+    ''' its name.
+    ''' </summary>
+    Private Sub ShowPositions(ByVal p_Grid As DataGridView)
+        Dim l_Values As DataTable = m_Api.KlarPrisValues
         p_Grid.Rows.Clear()
         p_Grid.Columns.Clear()
         For Each l_Column As DataColumn In l_Values.Columns
@@ -138,8 +153,7 @@ Partial Public Class KlarPris
         For Each l_Row As DataRow In l_Values.Rows
             p_Grid.Rows.Add(l_Row.ItemArray)
         Next
-        Return True
-    End Function
+    End Sub
 
     ''' <summary>
     ''' The service as the options ask for it: LoLa's usage mode when LoLa is used, else KlarPris
@@ -191,7 +205,7 @@ Partial Public Class KlarPris
             Return
         End If
         Cursor = Cursors.WaitCursor
-        FillPositions(m_Orders.CurrentRow.Index, m_Positions)
+        FillPositions(CStr(m_Orders.CurrentRow.Cells("Datei").Value), m_Positions)
         m_Positions.AutoResizeColumns()
         Cursor = Cursors.Default
     End Sub
@@ -201,9 +215,64 @@ Partial Public Class KlarPris
     ''' </summary>
     Public Sub PositionDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
         If e.RowIndex < 0 Then Return
-        Using l_Details As New KlarPrisArtikelDetails(CStr(m_Positions.Rows(e.RowIndex).Cells("Nr").Value))
+        Dim l_Row As DataGridViewRow = m_Positions.Rows(e.RowIndex)
+        ' The row's wholesaler is the one that SplitOrder gives the position to; its columns are
+        ' <id>_NetPrice, name, <id>_Nr and <id>_ListPrice.
+        Dim l_Wholesaler As String = m_Api.GetArticleWholesaler(l_Row.Cells("Nr").Value)
+        For Each l_Column As DataGridViewColumn In m_Positions.Columns
+            Dim l_Id As String = Split(l_Column.Name, "_")(0)
+            If l_Column.Name = l_Id & "_NetPrice" AndAlso Replace(m_Api(CInt(l_Id)), " ", "-") = l_Wholesaler Then
+                Using l_Details As New KlarPrisArtikelDetails(CInt(l_Id), m_Api(CInt(l_Id)), CStr(l_Row.Cells("Nr").Value), CStr(l_Row.Cells("Kurztext").Value), CDbl(l_Row.Cells(l_Column.Index).Value), CDbl(l_Row.Cells(l_Id & "_ListPrice").Value))
+                    l_Details.ShowDialog()
+                End Using
+                Return
+            End If
+        Next
+        Using l_Details As New KlarPrisArtikelDetails(CStr(l_Row.Cells("Nr").Value))
             l_Details.ShowDialog()
         End Using
+    End Sub
+
+    Public Sub ChangeAmountClick(ByVal sender As Object, ByVal e As EventArgs)
+        If m_Positions.CurrentRow Is Nothing Then Return
+        Dim l_Row As DataGridViewRow = m_Positions.CurrentRow
+        Dim l_Amount As String = InputBox("Neue Menge für Artikel " & CStr(l_Row.Cells("Nr").Value) & ":", "Menge ändern", CStr(l_Row.Cells("Menge").Value))
+        If IsNumeric(l_Amount) AndAlso m_Api.UpdateAmount(CStr(l_Row.Cells("Nr").Value), CDbl(l_Amount), CDbl(l_Row.Cells("Menge").Value)) Then
+            ShowPositions(m_Positions)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' F2 and Entf as in the menu (Mono leaves the shortcut keys of a context menu unused).
+    ''' </summary>
+    Public Sub PositionsKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+        If e.KeyCode = Keys.F2 Then ChangeAmountClick(sender, e)
+        If e.KeyCode = Keys.Delete Then DeletePositionClick(sender, e)
+    End Sub
+
+    Public Sub DeletePositionClick(ByVal sender As Object, ByVal e As EventArgs)
+        If m_Positions.CurrentRow Is Nothing Then Return
+        If m_Api.DeleteItem(CInt(m_Positions.CurrentRow.Cells("Pos").Value)) Then
+            ShowPositions(m_Positions)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' One order file per wholesaler beside the order (UGSFile.Split), then the orders listed anew.
+    ''' </summary>
+    Public Sub SplitOrderClick(ByVal sender As Object, ByVal e As EventArgs)
+        If m_Api Is Nothing Then Return
+        m_Api.SplitOrder(New UGSFile(m_Filename))
+        FillOrders(m_Orders)
+    End Sub
+
+    ''' <summary>
+    ''' The positions as shown into the workbook beside the order (its name with .xlsx).
+    ''' </summary>
+    Public Sub ExcelExportClick(ByVal sender As Object, ByVal e As EventArgs)
+        If m_Api Is Nothing Then Return
+        Dim l_Excel As New ExcelFile(Path.ChangeExtension(m_Filename, ".xlsx"))
+        l_Excel.ExportDatagridview(m_Positions, m_Api.DataCacheColumnsFormat())
     End Sub
 
 End Class
