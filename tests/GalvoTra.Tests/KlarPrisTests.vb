@@ -2,6 +2,7 @@ Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Windows.Forms
+Imports ClosedXML.Excel
 Imports GalvoTra
 Imports Xunit
 
@@ -109,6 +110,128 @@ Public Class KlarPrisTests
         Assert.Equal("7512345", l_Values.Rows(1)("Nr"))
         Assert.Equal(3990.0, CDbl(l_Values.Rows(1)("Sanitär West")), 6)
         Assert.Equal({10.0, 20.0, 30.0}, l_Values.Rows.Cast(Of DataRow).Select(Function(p_Row) CDbl(p_Row("Pos"))))
+    End Sub
+
+    ''' <summary>
+    ''' Lagerfuchs → Aufträge with LeiLa off: m_Auftragsliste.ShowDialog opens the KlarPris window
+    ''' on the order "Baustelle" (100200 × 6 from Haustechnik Süd, 200500 × 1 and 7512345 × 2 from
+    ''' Sanitär West, by their numbers); p_Steps runs on its positions once the row is clicked.
+    ''' </summary>
+    Private Sub InOrderWindow(ByVal p_Steps As Action(Of KlarPris, DataGridView))
+        Dim l_Order As UGSFile = New UGSFile("").Create("Baustelle", "B-2", False, "", m_Orders)
+        l_Order.Append(l_Order.CreateUGS_A_Satz("", "100200", 6) & l_Order.CreateUGS_A_Satz("", "200500", 1) & l_Order.CreateUGS_A_Satz("", "7512345", 2))
+        Common.SetRegKeyValue("Allgemein", "MITETOR-LeiLaVerwenden", "Nein")
+        Dim l_Error As Exception = Nothing
+        Using l_Timer As New Timer With {.Interval = 100}
+            AddHandler l_Timer.Tick,
+                Sub()
+                    Dim l_Window As KlarPris = Application.OpenForms.OfType(Of KlarPris).FirstOrDefault
+                    If l_Window Is Nothing OrElse Not l_Window.Visible Then Return
+                    l_Timer.Stop()
+                    Try
+                        Dim l_Orders As DataGridView = Field(Of DataGridView)(l_Window, "m_Orders")
+                        l_Orders.CurrentCell = l_Orders(0, 1)
+                        l_Orders.CurrentCell = l_Orders(0, 0)
+                        p_Steps(l_Window, Field(Of DataGridView)(l_Window, "m_Positions"))
+                    Catch ex As Exception
+                        l_Error = ex
+                    End Try
+                    l_Window.Close()
+                End Sub
+            l_Timer.Start()
+            Call New m_Auftragsliste().ShowDialog()
+        End Using
+        If l_Error IsNot Nothing Then Throw New Exception(l_Error.Message, l_Error)
+    End Sub
+
+    ''' <summary>The item of the positions' context menu, clicked on the row p_Row.</summary>
+    Private Shared Sub MenuClick(ByVal p_Window As KlarPris, ByVal p_Positions As DataGridView, ByVal p_Row As Integer, ByVal p_Item As String)
+        p_Positions.CurrentCell = p_Positions(3, p_Row)
+        Field(Of ToolStripMenuItem)(p_Window, p_Item).PerformClick()
+    End Sub
+
+    Private Shared Function Column(ByVal p_Grid As DataGridView, ByVal p_Column As String) As Object()
+        Return p_Grid.Rows.Cast(Of DataGridViewRow).Select(Function(p_Row) p_Row.Cells(p_Column).Value).ToArray
+    End Function
+
+    <Fact>
+    Public Sub ChangedAmountScalesTheTotalsPerWholesaler()
+        InOrderWindow(
+            Sub(p_Window, p_Positions)
+                WerkzeugTests.WithDialog(Of Form)(Sub() MenuClick(p_Window, p_Positions, 0, "m_ChangeAmount"),
+                    Sub(p_Input)
+                        p_Input.Controls.OfType(Of TextBox).First.Text = "10"
+                        p_Input.Controls.OfType(Of Button).First(Function(p_Button) p_Button.Text = "OK").PerformClick()
+                    End Sub)
+                Assert.Equal(10.0, CDbl(Cell(p_Positions, 0, "Menge")))
+                Assert.Equal(79.5, CDbl(Cell(p_Positions, 0, "Elektro-Großhandel Nord")), 6)
+                Assert.Equal(71.0, CDbl(Cell(p_Positions, 0, "Haustechnik Süd")), 6)
+                Assert.Equal(7.95, CDbl(Cell(p_Positions, 0, "11_NetPrice")), 6)
+                Assert.Equal(5.4, CDbl(Cell(p_Positions, 1, "Sanitär West")), 6)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DeletedPositionLeavesTheGridAndTheTotals()
+        InOrderWindow(
+            Sub(p_Window, p_Positions)
+                MenuClick(p_Window, p_Positions, 1, "m_DeletePosition")
+                Assert.Equal({"100200", "7512345"}, Column(p_Positions, "Nr"))
+                Assert.Equal(3990.0, Column(p_Positions, "Sanitär West").Sum(Function(p_Total) CDbl(p_Total)), 6)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SplitWritesOneOrderPerWholesalerAndListsThem()
+        InOrderWindow(
+            Sub(p_Window, p_Positions)
+                MenuClick(p_Window, p_Positions, 0, "m_SplitOrder")
+                Assert.Equal({"Baustelle.ugs", "Baustelle_Haustechnik-Süd.ugs", "Baustelle_Sanitär-West.ugs", "Kunde4711.ugs"}, Column(Field(Of DataGridView)(p_Window, "m_Orders"), "Auftrag"))
+                Dim l_South As String() = File.ReadAllLines(Path.Combine(m_Orders, "Baustelle_Haustechnik-Süd.ugs"))
+                Dim l_West As String() = File.ReadAllLines(Path.Combine(m_Orders, "Baustelle_Sanitär-West.ugs"))
+                Assert.Equal(2, l_South.Length)
+                Assert.Matches("100200 +6\.000$", l_South(1))
+                Assert.Equal(3, l_West.Length)
+                Assert.Matches("200500 +1\.000$", l_West(1))
+                Assert.Matches("7512345 +2\.000$", l_West(2))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ExcelExportWritesThePositionsWithPricesAsNumbers()
+        InOrderWindow(Sub(p_Window, p_Positions) MenuClick(p_Window, p_Positions, 0, "m_ExcelExport"))
+        Using l_Book As New XLWorkbook(Path.Combine(m_Orders, "Baustelle.xlsx"))
+            Dim l_Sheet As IXLWorksheet = l_Book.Worksheet(1)
+            Assert.Equal({"Nr", "100200", "200500", "7512345"}, {1, 2, 3, 4}.Select(Function(p_Row) l_Sheet.Cell(p_Row, 4).GetText()))
+            Assert.Equal("11_NetPrice", l_Sheet.Cell(1, 8).GetText())
+            Assert.Equal(7.95, l_Sheet.Cell(2, 8).GetDouble(), 6)
+            Assert.Equal(47.7, l_Sheet.Cell(2, 9).GetDouble(), 6)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickShowsTheRowsWholesalerWithItsPrices()
+        Dim l_Shown As String() = Nothing
+        InOrderWindow(
+            Sub(p_Window, p_Positions)
+                WerkzeugTests.WithDialog(Of KlarPrisArtikelDetails)(Sub() p_Window.PositionDoubleClick(p_Positions, New DataGridViewCellEventArgs(3, 0)),
+                    Sub(p_Details)
+                        l_Shown = {Field(Of Label)(p_Details, "lbl_Lieferant").Text, Field(Of TextBox)(p_Details, "m_Netto").Text, Field(Of TextBox)(p_Details, "m_Brutto").Text}
+                        p_Details.Close()
+                    End Sub)
+            End Sub)
+        Assert.Equal({"Haustechnik Süd", "7,10 €", "12,40 €"}, l_Shown)
+    End Sub
+
+    <Fact>
+    Public Sub AnOrderAddedMeanwhileDoesNotChangeWhatARowShows()
+        InOrderWindow(
+            Sub(p_Window, p_Positions)
+                File.Copy(Path.Combine(m_Orders, "Baustelle.ugs"), Path.Combine(m_Orders, "Aaa.ugs"))
+                Dim l_Orders As DataGridView = Field(Of DataGridView)(p_Window, "m_Orders")
+                l_Orders.CurrentCell = l_Orders(0, 1)
+                Assert.Equal({"100200", "200500", "999999X"}, Column(p_Positions, "Nr"))
+            End Sub)
     End Sub
 
 End Class
