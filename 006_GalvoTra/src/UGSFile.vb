@@ -527,7 +527,8 @@ Public Class UGSFile
 
     Public Function CreateUGS_A_Satz(ByVal p_HKZ As String, ByVal p_ArtikelNr As String, ByVal p_Menge As Double) As String
         If p_ArtikelNr.StartsWith("--> ") Then p_ArtikelNr = p_ArtikelNr.Substring(4)
-        Return "A" & p_HKZ.PadRight(c_HkzWidth) & p_ArtikelNr.PadRight(c_Width) &
+        ' The HKZ field has its fixed width also for a longer name (KlarPrisApi.SplitOrder gives wholesaler names).
+        Return "A" & Left(p_HKZ, c_HkzWidth).PadRight(c_HkzWidth) & p_ArtikelNr.PadRight(c_Width) &
             p_Menge.ToString("0.000", Globalization.CultureInfo.InvariantCulture).PadLeft(c_MengeWidth) & vbCrLf
     End Function
 

@@ -187,13 +187,13 @@ Public Class KlarPrisTests
             Sub(p_Window, p_Positions)
                 MenuClick(p_Window, p_Positions, 0, "m_SplitOrder")
                 Assert.Equal({"Baustelle.ugs", "Baustelle_Haustechnik-Süd.ugs", "Baustelle_Sanitär-West.ugs", "Kunde4711.ugs"}, Column(Field(Of DataGridView)(p_Window, "m_Orders"), "Auftrag"))
-                Dim l_South As String() = File.ReadAllLines(Path.Combine(m_Orders, "Baustelle_Haustechnik-Süd.ugs"))
-                Dim l_West As String() = File.ReadAllLines(Path.Combine(m_Orders, "Baustelle_Sanitär-West.ugs"))
-                Assert.Equal(2, l_South.Length)
-                Assert.Matches("100200 +6\.000$", l_South(1))
-                Assert.Equal(3, l_West.Length)
-                Assert.Matches("200500 +1\.000$", l_West(1))
-                Assert.Matches("7512345 +2\.000$", l_West(2))
+                ' Read back as the order list reads them: article number and amount of each A record
+                Dim l_Positions As Func(Of String, String()) = Function(p_Name)
+                                                                   Dim l_Order As New UGSFile(Path.Combine(m_Orders, p_Name))
+                                                                   Return l_Order.Read().Skip(1).Select(Function(p_Line) l_Order.GetArtikelNr(p_Line) & " x " & l_Order.GetMenge(p_Line)).ToArray
+                                                               End Function
+                Assert.Equal({"100200 x 6"}, l_Positions("Baustelle_Haustechnik-Süd.ugs"))
+                Assert.Equal({"200500 x 1", "7512345 x 2"}, l_Positions("Baustelle_Sanitär-West.ugs"))
             End Sub)
     End Sub
 
