@@ -82,6 +82,26 @@ Friend Module StockTestData
         End Using
         Return l_Texts
     End Function
+
+    ''' <summary>
+    ''' Files and addresses that the program opens (xdg-open) are recorded: xdg-open becomes a
+    ''' script in p_Folder that appends its argument to p_Folder/geoeffnet.txt.
+    ''' </summary>
+    Sub RecordOpenedFiles(p_Folder As String)
+        File.WriteAllText(Path.Combine(p_Folder, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" >> """ & p_Folder & "/geoeffnet.txt""" & vbLf)
+        Process.Start("chmod", "+x """ & Path.Combine(p_Folder, "xdg-open") & """").WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", p_Folder & ":" & Environment.GetEnvironmentVariable("PATH"))
+    End Sub
+
+    ''' <summary>What RecordOpenedFiles recorded, once there is something (at most 5 s).</summary>
+    Function Opened(p_Folder As String) As String
+        Dim l_File As String = Path.Combine(p_Folder, "geoeffnet.txt")
+        For l_Try As Integer = 1 To 50
+            If File.Exists(l_File) Then Return File.ReadAllText(l_File).Trim
+            Threading.Thread.Sleep(100)
+        Next
+        Return ""
+    End Function
 End Module
 
 ''' <summary>

@@ -83,11 +83,8 @@ Public Class StartTests
     <Fact>
     Public Sub HelpAndRemoteSupportOpenTheAddressesOfTheServiceServer()
         Dim l_Server As LicenseServer.LicenseServer = ServiceServer()
-        ' xdg-open is a script that records what it is given
         Dim l_Bin As String = TempFolder()
-        File.WriteAllText(Path.Combine(l_Bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" > """ & l_Bin & "/geoeffnet.txt""" & vbLf)
-        Process.Start("chmod", "+x """ & Path.Combine(l_Bin, "xdg-open") & """").WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", l_Bin & ":" & Environment.GetEnvironmentVariable("PATH"))
+        RecordOpenedFiles(l_Bin)
         Dim l_Help As String = Nothing
         Try
             Using l_MainForm As New GalvoTra.MainForm, l_Closer As New Timer With {.Interval = 100}
@@ -102,11 +99,7 @@ Public Class StartTests
                 l_MainForm.LaunchRemoteSupport(Nothing, Nothing)
             End Using
             Assert.Equal(l_Server.BaseURL & "/hilfe/index.html", l_Help)
-            For l_Try As Integer = 1 To 50
-                If File.Exists(Path.Combine(l_Bin, "geoeffnet.txt")) Then Exit For
-                Threading.Thread.Sleep(100)
-            Next
-            Assert.Equal(l_Server.BaseURL & "/fernwartung/index.html", File.ReadAllText(Path.Combine(l_Bin, "geoeffnet.txt")).Trim)
+            Assert.Equal(l_Server.BaseURL & "/fernwartung/index.html", Opened(l_Bin))
         Finally
             GalvoTra.Common.DeleteProductRegKey("LicenseManager", "System")
             l_Server.Stop()

@@ -27,9 +27,7 @@ Public Class TransmitTests
         SetRegKeyValue("Allgemein", "UseLaFu", "Nein")
         SetRegKeyValue("Allgemein", "NotifyMe", "Nein")
         ' Opened documents are recorded by a stand-in for xdg-open
-        File.WriteAllText(Path.Combine(m_Home, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" >> """ & m_Home & "/geoeffnet.txt""" & vbLf)
-        Process.Start("chmod", "+x """ & Path.Combine(m_Home, "xdg-open") & """").WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", m_Home & ":" & Environment.GetEnvironmentVariable("PATH"))
+        RecordOpenedFiles(m_Home)
         ' Several transfers announce their result through the main window, Application.OpenForms(0);
         ' forms left open by other tests (Mono's print dialogs) would stand before it.
         For Each l_Form As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -96,15 +94,6 @@ Public Class TransmitTests
         Return File.ReadAllText(Path.Combine(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData, p_Name))
     End Function
 
-    Private Function Opened() As String
-        Dim l_File As String = Path.Combine(m_Home, "geoeffnet.txt")
-        For l_Try As Integer = 1 To 50
-            If File.Exists(l_File) Then Return File.ReadAllText(l_File).Trim
-            Threading.Thread.Sleep(100)
-        Next
-        Return ""
-    End Function
-
     Private Shared Function FreePort() As Integer
         Dim l_Listener As New Sockets.TcpListener(IPAddress.Loopback, 0)
         l_Listener.Start()
@@ -150,7 +139,7 @@ Public Class TransmitTests
         Assert.Contains("<ArtNo>ABC-123</ArtNo>", l_Form)
         Assert.DoesNotContain("NICHT-BESTELLT", l_Form)
         Assert.DoesNotContain("[MITETOR-", l_Form)
-        Assert.EndsWith("GC.html", Opened())
+        Assert.EndsWith("GC.html", Opened(m_Home))
         ' Unknown login: the directory refuses, the shop's own address stays
         SetRegKeyValue(l_Shop.Text, "IDS-Connect-ID", "999999")
         Transfer(l_Shop)
@@ -172,7 +161,7 @@ Public Class TransmitTests
         If p_Variant = "FAX mit Preisen" Then Assert.Contains("Summe netto: 14,00 EUR", l_Fax)
         Assert.DoesNotContain("[MITETOR-", l_Fax)
         Assert.True(File.Exists(Path.Combine(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData, "fax.css")))
-        Assert.EndsWith("GC.html", Opened())
+        Assert.EndsWith("GC.html", Opened(m_Home))
     End Sub
 
     <Theory>
@@ -187,7 +176,7 @@ Public Class TransmitTests
         Assert.Contains("action=""https://shop.example/bestellung""", l_Form)
         Assert.DoesNotContain("NICHT-BESTELLT", l_Form)
         Assert.DoesNotContain("[MITETOR-", l_Form)
-        Assert.EndsWith("GC.html", Opened())
+        Assert.EndsWith("GC.html", Opened(m_Home))
     End Sub
 
     <Fact>
