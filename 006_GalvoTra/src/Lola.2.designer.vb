@@ -379,6 +379,8 @@ Partial Class LoLa
 		Me.CatalogueFilterStripTextBox.Name = "CatalogueFilterStripTextBox"
 		Me.CatalogueFilterStripTextBox.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
 		Me.CatalogueFilterStripTextBox.Size = New System.Drawing.Size(100, 25)
+		' Mono lays a tool strip text box out at its text's width; the designed width stays.
+		Me.CatalogueFilterStripTextBox.TextBox.MinimumSize = New System.Drawing.Size(100, 0)
 		Me.CatalogueFilterStripTextBox.ToolTipText = "Suchen"
 		AddHandler Me.CatalogueFilterStripTextBox.KeyDown, AddressOf Me.CatalogueSearch_KeyDown
 		'
@@ -680,6 +682,8 @@ Partial Class LoLa
 		Me.DatanormFilterStripTextBox.Name = "DatanormFilterStripTextBox"
 		Me.DatanormFilterStripTextBox.Overflow = System.Windows.Forms.ToolStripItemOverflow.Never
 		Me.DatanormFilterStripTextBox.Size = New System.Drawing.Size(100, 25)
+		' Mono lays a tool strip text box out at its text's width; the designed width stays.
+		Me.DatanormFilterStripTextBox.TextBox.MinimumSize = New System.Drawing.Size(100, 0)
 		AddHandler Me.DatanormFilterStripTextBox.KeyDown, AddressOf Me.DatanormFilterStripTextBox_KeyDown
 		'
 		'DatanormSearchToolStripButton

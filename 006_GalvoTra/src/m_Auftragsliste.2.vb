@@ -816,6 +816,8 @@ Partial Public Class m_Auftragsliste
 		Me.m_QuickArticleInfo.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
 		Me.m_QuickArticleInfo.Name = "m_QuickArticleInfo"
 		Me.m_QuickArticleInfo.Size = New System.Drawing.Size(100, 25)
+		' Mono lays a tool strip text box out at its text's width; the designed width stays.
+		Me.m_QuickArticleInfo.TextBox.MinimumSize = New System.Drawing.Size(100, 0)
 		AddHandler Me.m_QuickArticleInfo.KeyDown, New System.Windows.Forms.KeyEventHandler(AddressOf Me.QuickArticleInfoKeyDown)
 		' 
 		' m_Total

@@ -37,7 +37,7 @@ Partial Public Class m_Auftragsliste
         ' Saving needs exactly one selected order, as the preview belongs to a single file.
         If m_Auftraege.SelectedItems.Count = 1 Then
             If MsgBox("Es werden jeweils nur die markierten Positionen gespeichert." & vbCrLf & vbCrLf & "Wollen Sie fortfahren?", vbQuestion + vbYesNo, "Datei speichern") = vbYes Then
-                file = New UGSFile(m_CurFileInUse)
+                file = New UGSFile(m_UGSHome & "\" & m_CurFileInUse)
                 file.Save(m_Preview)
                 ' The modified flag is cleared only when the user confirmed and the file was
                 ' saved.
@@ -254,7 +254,7 @@ Partial Public Class m_Auftragsliste
 
         ' Zuerst alle Artikel eines Großhändlers in einer eigenen Liste ablegen, dann übertragen
         ' mit der folgenden Zeile läßt sich die List der Artikel jedes Auftrages nach den Adressaten der Bestellung filtern
-        listOfArticles = New ListView()
+        listOfArticles = New ListView() With {.CheckBoxes = True}
         ArticlesPerKunde = GetListOfGH()
 
         ' One transfer per wholesaler, grouped by the text in column 2 of the checked preview

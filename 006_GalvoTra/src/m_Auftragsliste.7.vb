@@ -208,7 +208,7 @@ Partial Public Class m_Auftragsliste
 			MsgBox("Kein Auftrag ausgewählt. Bearbeitung wird abgebrochen!", MsgBoxStyle.Information)
 			Exit Sub
 		End If
-		Dim ltmpFile As New UGSFile(m_Auftraege.FocusedItem.SubItems(1).Text)
+		Dim ltmpFile As New UGSFile(m_UGSHome & "\" & m_Auftraege.FocusedItem.SubItems(1).Text)
 
 		Dim ip As New MITETORInputBox("Geben Sie eine Auftrags-Nr und ggfs. eine Kommission ein. " & vbNewLine _
 								  & vbNewLine _
@@ -222,8 +222,12 @@ Partial Public Class m_Auftragsliste
 
 		ltmpFile.ModifyJobParameter(ip.GetValue(1, True), ip.GetValue(2, True))
 
-		' The order data can change the file name, so the list shows the name the file has
-		' afterwards.
+		' The order data can change the file name, so the list and the open order show the name
+		' the file has afterwards.
+		If m_CurFileInUse = m_Auftraege.FocusedItem.SubItems(1).Text Then
+			m_CurFileInUse = ltmpFile.GetFilename
+			Me.Text = "MITETOR-Lagerfuchs Ver. " & Me.GetType.Assembly.GetName.Version.ToString & " - " & m_CurFileInUse
+		End If
 		m_Auftraege.FocusedItem.SubItems(1).Text = ltmpFile.GetFilename
 
 	End Sub
@@ -411,7 +415,7 @@ Partial Public Class m_Auftragsliste
 		' Checked articles are grouped by the wholesaler in column 2. One transfer runs for each
 		' wholesaler that has at least one checked article.
 		Dim l_Tobedone As New TransmitData(m_UGSHome & "\" & M_Auftraege.FocusedItem.SubItems(1).Text, m_Preview, True)
-		Dim tmpList As New ListView
+		Dim tmpList As New ListView With {.CheckBoxes = True}
 		For Each j As String In GetListOfGH()
 
 			tmpList.Items.Clear()

@@ -63,7 +63,7 @@ Public Class OrderListTests
     ''' <summary>
     ''' The order list with its first order chosen.
     ''' </summary>
-    Private Shared Function OpenList() As m_Auftragsliste
+    Friend Shared Function OpenList() As m_Auftragsliste
         OpenList = New m_Auftragsliste
         Dim l_Orders As ListView = Field(Of ListView)(OpenList, "m_Auftraege")
         ' Mono keeps a selection only once the lists have their window handles
@@ -189,6 +189,63 @@ Public Class OrderListTests
         l_List.GetFiles()
         Dim l_Orders As ListView = Field(Of ListView)(l_List, "m_Auftraege")
         Assert.Equal({"K-9.ugs", "2"}, {l_Orders.Items(0).SubItems(1).Text, l_Orders.Items(0).SubItems(2).Text})
+    End Sub
+
+    <Fact>
+    Public Sub OrderDataChangedInASubfolderRenameTheOrderThatIsThenSaved()
+        Dim l_Lager2 As String = Path.Combine(m_UGSHome, "Lager2")
+        Directory.CreateDirectory(l_Lager2)
+        Dim l_Order As UGSFile = New UGSFile("").Create("K1", "A-1", False, "", l_Lager2)
+        l_Order.Append(l_Order.CreateUGS_A_Satz("GHN", "4711", 3))
+        Order("Baustelle", {"GHN", "0815", 1})
+        Dim l_List As m_Auftragsliste = OpenList()
+        Dim l_Folders As ToolStripComboBox = Field(Of ToolStripComboBox)(l_List, "FileDirectoryLookupLocation")
+        l_Folders.ComboBox.SelectedItem = l_Folders.Items.Cast(Of String).Single(Function(f) f.EndsWith("Lager2"))
+        Dim l_Orders As ListView = Field(Of ListView)(l_List, "m_Auftraege")
+        l_Orders.Items(0).Selected = True
+        l_Orders.Items(0).Focused = True
+        l_List.M_AuftraegeClicked(Nothing, Nothing)
+        WaitFor(Field(Of BackgroundWorker)(l_List, "backgroundWorker"))
+        Using l_Answers As New DialogAnswers
+            l_Answers.Inputs.Enqueue({"K777", "A-7777"})
+            l_List.AuftragsdatenÄndernToolStripMenuItemClick(Nothing, Nothing)
+        End Using
+        Dim l_Preview As ListView = Field(Of ListView)(l_List, "m_Preview")
+        l_Preview.Items.Add(Row("0815", "2,000", "GHN", "Pressfitting", "0,90 €", "1,80 €")).Checked = True
+        AnswerMessages(Sub() l_List.FileSaveToolStripMenuItemClick(Nothing, Nothing))
+
+        Assert.Equal({"K777.ugs"}, Directory.GetFiles(l_Lager2).Select(Function(f) Path.GetFileName(f)))
+        Assert.Equal({"Baustelle.ugs"}, Directory.GetFiles(m_UGSHome).Select(Function(f) Path.GetFileName(f)))
+        Dim l_Saved As New UGSFile(Path.Combine(l_Lager2, "K777.ugs"))
+        Assert.Equal({"K777", "A-7777"}, {l_Saved.GetKDNr, l_Saved.GetAuftragsNr})
+        Assert.Equal({"4711", "0815"}, l_Saved.Read().Skip(1).Select(Function(l) l_Saved.GetArtikelNr(l)))
+    End Sub
+
+    <Fact>
+    Public Sub QuickInfoShowsATypedArticleOrSaysItIsNotFound()
+        Order("Baustelle", {"GHN", "4711", 3})
+        Dim l_List As m_Auftragsliste = OpenList()
+        l_List.Show()
+        Dim l_Box As ToolStripTextBox = Field(Of ToolStripTextBox)(l_List, "m_QuickArticleInfo")
+        ' A box without width takes no click and no typing
+        Assert.Equal(100, l_Box.Width)
+        Dim l_Seen As New List(Of String)
+        Using l_Timer As New Timer With {.Interval = 100}
+            AddHandler l_Timer.Tick,
+                Sub()
+                    For Each l_Form As Form In Application.OpenForms.Cast(Of Form).ToList()
+                        If TypeOf l_Form Is Details Then l_Seen.Add(CType(l_Form, Details).GetKurztext) : l_Form.Close()
+                        If l_Form.GetType().Name = "MessageBoxForm" Then l_Seen.Add(Field(Of String)(l_Form, "msgbox_text")) : l_Form.Close()
+                    Next
+                End Sub
+            l_Timer.Start()
+            For Each l_Nr As String In {"0815", "9999"}
+                l_Box.Text = l_Nr
+                Invoke(l_Box.TextBox, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+            Next
+        End Using
+        l_List.Close()
+        Assert.Equal({"Pressfitting", "'9999' - wurde nicht gefunden!"}, l_Seen)
     End Sub
 
     <Fact>

@@ -301,6 +301,38 @@ Public Class TransmitTests
     End Sub
 
     <Fact>
+    Public Sub DirectOrderHandsEachWholesalerItsCheckedPositions()
+        Dim l_Port As Integer = FreePort()
+        Dim l_Remote As String = Path.Combine(m_Home, "ftp")
+        Directory.CreateDirectory(l_Remote)
+        SetRegKeyValue("Shops", "TotalShops", "1")
+        SetRegKeyValue("Shops", "1", "Großhandel FTP")
+        For Each l_Setting As String() In {({"HKZ", "GC"}), ({"Datenformat", "FTP (UGS)"}), ({"OnlineID", "lafu"}), ({"OnlinePW", "geheim"}),
+                                           ({"ShopURL", "ftp://127.0.0.1:" & l_Port & "/"}), ({"UmwandlungsTyp", "FTP (Filetransfer)"})}
+            SetRegKeyValue("Großhandel FTP", l_Setting(0), l_Setting(1))
+        Next
+        Dim l_List As GalvoTra.m_Auftragsliste = OrderListTests.OpenList()
+        Dim l_Preview As ListView = Field(Of ListView)(l_List, "m_Preview")
+        For Each l_Row As ListViewItem In m_Articles.Items
+            l_Preview.Items.Add(CType(l_Row.Clone(), ListViewItem))
+        Next
+        l_Preview.Items.Add(New ListViewItem({"0815", "1,000", "GX", "anderer Großhändler", "1,00 €", "1,00 €"})).Checked = True
+        Using l_Server As Process = StartServer(l_Port, String.Format("-m pyftpdlib -i 127.0.0.1 -p {0} -w -d ""{1}"" -u lafu -P geheim", l_Port, l_Remote))
+            Try
+                l_List.ItemTransferToolStripMenuItemClick(Nothing, Nothing)
+            Finally
+                l_Server.Kill()
+                ' Every settings key besides the four sections counts as a shop
+                GalvoTra.Common.DeleteRegKey("Großhandel FTP")
+            End Try
+        End Using
+        Dim l_Sent As String() = File.ReadAllLines(Path.Combine(l_Remote, "GC.ugs"))
+        Assert.Equal(3, l_Sent.Length)
+        Assert.StartsWith("AGC        4001234567890", l_Sent(1))
+        Assert.StartsWith("AGC        ABC-123", l_Sent(2))
+    End Sub
+
+    <Fact>
     Public Sub NexMartMailsTheOrderAsCsv()
         Dim l_Port As Integer = FreePort()
         Dim l_Mailbox As String = Path.Combine(m_Home, "mail")
