@@ -399,12 +399,13 @@ Partial Public Class m_Auftragsliste
 
 	Public Sub QuickArticleInfoKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
 		If e.KeyData = Keys.Enter Or e.KeyData = Keys.Enter Then
-			Dim l_Details As New Details(sender.ToString, "1", "", "", "", "")
+			' The box's own text: Mono's ToolStripTextBox.ToString does not follow typed text.
+			Dim l_Details As New Details(m_QuickArticleInfo.Text, "1", "", "", "", "")
 
 			l_Details.RetrieveData(Nothing, Nothing)
 			' A supplier short code of "??" means the article was not found.
 			If l_Details.GetLieferantKuerzel = "??" Then
-				MsgBox(String.Format("'{0}' - wurde nicht gefunden!", sender), MsgBoxStyle.Information, "MITETOR-Lagerfuchs - Schnellauskunft")
+				MsgBox(String.Format("'{0}' - wurde nicht gefunden!", m_QuickArticleInfo.Text), MsgBoxStyle.Information, "MITETOR-Lagerfuchs - Schnellauskunft")
 			Else
 				l_Details.ShowDialog()
 			End If

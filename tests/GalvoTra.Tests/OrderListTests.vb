@@ -240,7 +240,8 @@ Public Class OrderListTests
                 End Sub
             l_Timer.Start()
             For Each l_Nr As String In {"0815", "9999"}
-                l_Box.Text = l_Nr
+                ' As typed into the box
+                l_Box.TextBox.Text = l_Nr
                 Invoke(l_Box.TextBox, "OnKeyDown", New KeyEventArgs(Keys.Enter))
             Next
         End Using
