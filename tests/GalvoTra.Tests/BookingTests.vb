@@ -54,6 +54,13 @@ Friend Module StockTestData
         Return CType(p_Object.GetType().GetField(p_Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(p_Object), T)
     End Function
 
+    Function FreePort() As Integer
+        Dim l_Listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l_Listener.Start()
+        FreePort = CType(l_Listener.LocalEndpoint, Net.IPEndPoint).Port
+        l_Listener.Stop()
+    End Function
+
     Sub WaitFor(p_Worker As BackgroundWorker)
         While p_Worker.IsBusy
             Application.DoEvents()

@@ -1,6 +1,4 @@
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
 Imports System.Windows.Forms
 Imports GalvoTra.Common
 Imports Xunit
@@ -76,13 +74,6 @@ End Class
 ''' reporter and the licence and update check at start.
 ''' </summary>
 Public Class CatalogueTests
-
-    Private Shared Function FreePort() As Integer
-        Dim l_Listener As New TcpListener(IPAddress.Loopback, 0)
-        l_Listener.Start()
-        FreePort = CType(l_Listener.LocalEndpoint, IPEndPoint).Port
-        l_Listener.Stop()
-    End Function
 
     ''' <summary>The order list's positions: Nr, Menge, HKZ, Kurztext, EK, Summe, EAN.</summary>
     Private Shared Function Positions(ParamArray p_Rows As String()()) As ListView

@@ -94,11 +94,9 @@ Public Class TransmitTests
         Return File.ReadAllText(Path.Combine(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData, p_Name))
     End Function
 
-    Private Shared Function FreePort() As Integer
-        Dim l_Listener As New Sockets.TcpListener(IPAddress.Loopback, 0)
-        l_Listener.Start()
-        FreePort = CType(l_Listener.LocalEndpoint, IPEndPoint).Port
-        l_Listener.Stop()
+    ''' <summary>pyftpdlib on 127.0.0.1:p_Port, user lafu/geheim, writing into p_Folder.</summary>
+    Private Shared Function FtpArguments(p_Port As Integer, p_Folder As String) As String
+        Return String.Format("-m pyftpdlib -i 127.0.0.1 -p {0} -w -d ""{1}"" -u lafu -P geheim", p_Port, p_Folder)
     End Function
 
     ''' <summary>Starts one of Debian's Python servers (pyftpdlib, aiosmtpd) on 127.0.0.1 and waits for its port.</summary>
@@ -264,7 +262,7 @@ Public Class TransmitTests
         File.WriteAllText(Path.Combine(m_Home, "NetOArchive", "DATEN.DAT"), "Scanner-Inhalt")
         SetRegKeyValue("Allgemein", "ScanndyTXT", Path.Combine(m_Home, "DATEN.DAT"))
         SetRegKeyValue("Großhandel " & p_Format, "UGL_KundenNr", "12345")
-        Using l_Server As Process = StartServer(l_Port, String.Format("-m pyftpdlib -i 127.0.0.1 -p {0} -w -d ""{1}"" -u lafu -P geheim", l_Port, l_Remote))
+        Using l_Server As Process = StartServer(l_Port, FtpArguments(l_Port, l_Remote))
             Try
                 Dim l_Shop As ListViewItem = Shop(p_Format, "ftp://127.0.0.1:" & l_Port & "/", Template("UGLTemplate.txt"), "FTP (Filetransfer)")
                 l_Shop.SubItems(3).Text = "lafu"
@@ -284,7 +282,7 @@ Public Class TransmitTests
         Dim l_Port As Integer = FreePort()
         Dim l_Remote As String = Path.Combine(m_Home, "ftp")
         Directory.CreateDirectory(l_Remote)
-        Using l_Server As Process = StartServer(l_Port, String.Format("-m pyftpdlib -i 127.0.0.1 -p {0} -w -d ""{1}"" -u lafu -P geheim", l_Port, l_Remote))
+        Using l_Server As Process = StartServer(l_Port, FtpArguments(l_Port, l_Remote))
             Try
                 Dim l_Shop As ListViewItem = Shop("FTP (UGS)", "ftp://127.0.0.1:" & l_Port & "/", "", "FTP (Filetransfer)")
                 l_Shop.SubItems(3).Text = "lafu"
@@ -317,7 +315,7 @@ Public Class TransmitTests
             l_Preview.Items.Add(CType(l_Row.Clone(), ListViewItem))
         Next
         l_Preview.Items.Add(New ListViewItem({"0815", "1,000", "GX", "anderer Großhändler", "1,00 €", "1,00 €"})).Checked = True
-        Using l_Server As Process = StartServer(l_Port, String.Format("-m pyftpdlib -i 127.0.0.1 -p {0} -w -d ""{1}"" -u lafu -P geheim", l_Port, l_Remote))
+        Using l_Server As Process = StartServer(l_Port, FtpArguments(l_Port, l_Remote))
             Try
                 l_List.ItemTransferToolStripMenuItemClick(Nothing, Nothing)
             Finally
