@@ -147,7 +147,6 @@ Partial Class Booking
         '
         'Cancel
         '
-        Me.Cancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Cancel.ForeColor = System.Drawing.SystemColors.ActiveCaptionText
         Me.Cancel.Location = New System.Drawing.Point(415, 528)
         Me.Cancel.Name = "Cancel"

@@ -98,7 +98,6 @@ Partial Class ImportExportConverter
         '
         'm_OK
         '
-        Me.m_OK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.m_OK.Location = New System.Drawing.Point(264, 160)
         Me.m_OK.Name = "m_OK"
         Me.m_OK.Size = New System.Drawing.Size(75, 23)

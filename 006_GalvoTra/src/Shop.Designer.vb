@@ -239,7 +239,6 @@ Partial Class Shop
         '
         'Save
         '
-        Me.Save.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Save.Location = New System.Drawing.Point(123, 361)
         Me.Save.Name = "Save"
         Me.Save.Size = New System.Drawing.Size(149, 23)
@@ -250,7 +249,6 @@ Partial Class Shop
         '
         'Cancel
         '
-        Me.Cancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Cancel.Location = New System.Drawing.Point(344, 361)
         Me.Cancel.Name = "Cancel"
         Me.Cancel.Size = New System.Drawing.Size(149, 23)

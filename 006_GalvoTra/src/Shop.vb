@@ -203,6 +203,9 @@ Public Class Shop
                     SetRegKeyValue(m_GH.Text, "UGL_BestellNr", "0")
                 End If
             End If
+
+            ' Closes the dialog; its callers take the shop on OK.
+            Me.DialogResult = DialogResult.OK
         End If
 
     End Sub
@@ -346,9 +349,9 @@ Public Class Shop
     '####################################################################################################
     Private Sub Shop_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
-        ' Closing is allowed only after a successful save or a confirmed cancel. The Save button
-        ' closes through its DialogResult, so a rejected duplicate name leaves m_ShopSaved False
-        ' and keeps the dialog open.
+        ' Closing is allowed only after a successful save or a confirmed cancel. SaveClick and
+        ' CancelClick close through the form's DialogResult only then, so a rejected duplicate
+        ' name leaves m_ShopSaved False and keeps the dialog open.
         If m_ShopSaved Then
             e.Cancel = False
         Else
@@ -377,8 +380,9 @@ Public Class Shop
                                "Trotzdem beenden?", _
                                "Hinweis", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
 
-                ' Only unblocks closing; nothing is written to the settings.
+                ' Unblocks closing and closes; nothing is written to the settings.
                 m_ShopSaved = True
+                Me.DialogResult = DialogResult.Cancel
 
             Else
                 ' Answering No keeps FormClosing cancelling, so the dialog stays open.

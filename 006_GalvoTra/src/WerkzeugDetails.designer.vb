@@ -115,7 +115,6 @@ Partial Class WerkzeugDetails
         '
         'm_OK
         '
-        Me.m_OK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.m_OK.Location = New System.Drawing.Point(139, 188)
         Me.m_OK.Name = "m_OK"
         Me.m_OK.Size = New System.Drawing.Size(92, 23)

@@ -164,8 +164,7 @@ Public Class WerkzeugDetails
 
         If t_Warning.Length > 0 Then
             MsgBox(t_Warning, MsgBoxStyle.Critical)
-            ' m_OK carries DialogResult.OK, so the form would close anyway; None keeps it open for
-            ' correction.
+            ' Only the Else branch closes the form, so None keeps it open for correction.
             DialogResult = Windows.Forms.DialogResult.None
         Else
             'Close
