@@ -164,7 +164,7 @@ Public Class WerkzeugDetails
 
         If t_Warning.Length > 0 Then
             MsgBox(t_Warning, MsgBoxStyle.Critical)
-            ' Only the Else branch closes the form, so None keeps it open for correction.
+            ' The form stays open for correction; only the Else branch closes it.
             DialogResult = Windows.Forms.DialogResult.None
         Else
             'Close
