@@ -58,9 +58,10 @@ Public Class Shop
             m_Template.Text = p_Shop.SubItems(7).Text
             m_TransferType.Text = p_Shop.SubItems(8).Text
 
-            ' Set the flags according to the selected Shop
+            ' Set the flags according to the selected Shop: one not saved yet (the Shop-Assistent's
+            ' templates) is new, so saving lists it under its name as typed
 
-            m_IsNew = False
+            m_IsNew = Not Exists()
             m_ShopSaved = False
 
             ' The stored ID is loaded so a later save writes it back unchanged.

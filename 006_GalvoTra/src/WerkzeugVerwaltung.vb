@@ -375,6 +375,8 @@ Namespace GalvoTra
 
             Dim Filter As String = String.Format("Nr like '*{0}*'", SqlText(Common.UmlauteNormalisieren(p_StringToSearch).ToUpper))
 
+            ' No current cell first: Mono's Columns.Clear fails on a cell left in edit mode
+            m_Werkzeuge.CurrentCell = Nothing
             m_Werkzeuge.Columns.Clear()
             m_Werkzeuge.Refresh()
             Dim DTab As DataTable = MetaExecuteSqlQuery(Sql)

@@ -81,6 +81,35 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub AShopMadeByTheShopAssistantKeepsItsNameOnceInTheSettingsListAndItsTemplatesVorlage()
+        Dim l_Server As LicenseServer.LicenseServer = ServiceServer()
+        Try
+            Using l_Assistant As New GalvoTra.ShopAssistent()
+                ' Chosen as LieferantSelect does: a copy of the template under the typed name in "Meine Lieferanten"
+                Dim l_Shops As ListView = Field(Of ListView)(l_Assistant, "m_Shops")
+                Dim l_Chosen As ListViewItem = CType(l_Shops.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "<Lieferant per Fax>").Clone, ListViewItem)
+                l_Chosen.Text = "Fax Sued"
+                l_Chosen.Group = l_Shops.Groups(l_Assistant.GetGroup("100) Meine Lieferanten"))
+                l_Shops.Items.Add(l_Chosen)
+                WerkzeugTests.WithDialog(Of GalvoTra.Shop)(Sub() l_Assistant.M_OKClick(Nothing, Nothing),
+                    Sub(d) Field(Of Button)(d, "Save").PerformClick())
+            End Using
+            Using l_Options As New GalvoTra.Options()
+                Dim l_Listed As ListViewItem = l_Options.GetShops().Items.Cast(Of ListViewItem).Single(Function(i) i.Text.ToLower = "fax sued")
+                Assert.Equal("Fax Sued", l_Listed.Text)
+                ' The template names the fax page that the project ships
+                Assert.EndsWith("\Templates\FAX-mit-Preisen.html", l_Listed.SubItems(7).Text)
+                Using l_Delete As New GalvoTra.Shop(l_Listed)
+                    l_Delete.Delete()
+                End Using
+            End Using
+        Finally
+            GalvoTra.Common.DeleteProductRegKey("LicenseManager", "System")
+            l_Server.Stop()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub HelpAndRemoteSupportOpenTheAddressesOfTheServiceServer()
         Dim l_Server As LicenseServer.LicenseServer = ServiceServer()
         Dim l_Bin As String = TempFolder()

@@ -144,6 +144,34 @@ Public Class WerkzeugTests
         Assert.NotEmpty(Tool("LEIT"))
     End Sub
 
+    ''' <summary>Bearbeiten → Werkzeug on the second listed tool, whose cell the user's click left in edit mode.</summary>
+    Private Sub EditSecondRow(p_Search As String, p_Change As Action(Of GalvoTra.WerkzeugDetails))
+        Field(Of TextBox)(m_Tools, "m_SearchFilter").Text = p_Search
+        Grid.CurrentCell = Grid.Rows(1).Cells(0)
+        Grid.BeginEdit(True)
+        Application.DoEvents()
+        WithDialog(Of GalvoTra.WerkzeugDetails)(Sub() m_Tools.ModifyTool(Nothing, Nothing),
+            Sub(d)
+                p_Change(d)
+                d.OKClick(Nothing, Nothing)
+            End Sub)
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub ATwiceEditedToolInTheShownListShowsEachChange()
+        AddTool("BM01", "Bohrmaschine", "Lager")
+        AddTool("BM02", "Bohrhammer", "Lager")
+        AddTool("LEIT", "Leiter", "Lager")
+        For Each l_Search As String In {"BM", ""}
+            EditSecondRow(l_Search, Sub(d) d.Bestand = l_Search.Length.ToString)
+            Assert.Equal(l_Search.Length.ToString, Grid.Rows(1).Cells(6).Value.ToString)
+            EditSecondRow(l_Search, Sub(d) d.Standort = "Halle " & l_Search.Length)
+            Assert.Equal({"BM02", "HALLE-" & l_Search.Length}, {Grid.Rows(1).Cells(0).Value.ToString, Grid.Rows(1).Cells(2).Value.ToString})
+            Assert.Equal(If(l_Search = "", 3, 2), Grid.Rows.Count)
+        Next
+    End Sub
+
     <Fact>
     Public Sub ScannerFileMovesToolsAndTakesConsumables()
         AddTool("BM01", "Bohrmaschine", "Lager", p_Min:="1", p_Stock:="1")
