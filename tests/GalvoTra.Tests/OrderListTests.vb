@@ -18,6 +18,21 @@ Public Class OrderListTests
 
     Private ReadOnly m_UGSHome As String = Path.Combine(Path.GetTempPath(), "OrderListTests-" & Guid.NewGuid().ToString("N"))
 
+    Shared Sub New()
+        ' Windows that tests leave open are finalized when the test domain unloads, after their
+        ' fonts: a tool-strip box then fails and the run ends without a result. Their tool-strip
+        ' items are therefore not finalized (Mono keeps each window with a handle in NativeWindow).
+        AddHandler AppDomain.CurrentDomain.DomainUnload,
+            Sub()
+                Dim l_Windows As Collections.Hashtable = CType(GetType(NativeWindow).GetField("window_collection", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), Collections.Hashtable)
+                For Each l_Strip As ToolStrip In l_Windows.Values.Cast(Of NativeWindow).Select(Function(w) Control.FromHandle(w.Handle)).OfType(Of ToolStrip).ToList
+                    For Each l_Item As ToolStripItem In l_Strip.Items
+                        GC.SuppressFinalize(l_Item)
+                    Next
+                Next
+            End Sub
+    End Sub
+
     Public Sub New()
         Directory.CreateDirectory(m_UGSHome)
         SetRegKeyValue("Allgemein", "UGSHome", m_UGSHome)
