@@ -1,6 +1,4 @@
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
@@ -51,88 +49,84 @@ Public Class StartTests
         Assert.Equal(l_Store, New MitetorLeiLa.LeiLa("", False).GetLeiLaPath)
     End Sub
 
-    ''' <summary>The licence and service stand-in on a free port, registered as the library's server.</summary>
-    Private Shared Function ServiceServer() As LicenseServer.LicenseServer
-        Dim l_Listener As New TcpListener(IPAddress.Loopback, 0)
-        l_Listener.Start()
-        Dim l_Port As Integer = CType(l_Listener.LocalEndpoint, IPEndPoint).Port
-        l_Listener.Stop()
-        ServiceServer = New LicenseServer.LicenseServer(l_Port)
-        ServiceServer.Start()
-        GalvoTra.Common.SetProductRegKeyValue("LicenseManager", "System", "ServerURL", ServiceServer.BaseURL)
-    End Function
-
-    <Fact>
-    Public Sub ShopAssistantListsTheTemplatesOfTheServiceServer()
-        Dim l_Server As LicenseServer.LicenseServer = ServiceServer()
+    ''' <summary>
+    ''' Runs p_Test with the licence and service stand-in on a free port, registered as the
+    ''' library's server; afterwards the server stops and the setting goes.
+    ''' </summary>
+    Private Shared Sub WithServiceServer(p_Test As Action(Of LicenseServer.LicenseServer))
+        Dim l_Server As New LicenseServer.LicenseServer(FreePort())
+        l_Server.Start()
+        GalvoTra.Common.SetProductRegKeyValue("LicenseManager", "System", "ServerURL", l_Server.BaseURL)
         Try
-            Using l_Assistant As New GalvoTra.ShopAssistent()
-                Dim l_Names As New List(Of String)
-                For Each l_Item As ListViewItem In Field(Of ListView)(l_Assistant, "m_Shops").Items
-                    l_Names.Add(l_Item.Text)
-                Next
-                Assert.Contains("<Musterhandel Elektro>", l_Names)
-                Assert.Contains("<Lieferant per Fax>", l_Names)
-            End Using
+            p_Test(l_Server)
         Finally
             GalvoTra.Common.DeleteProductRegKey("LicenseManager", "System")
             l_Server.Stop()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub ShopAssistantListsTheTemplatesOfTheServiceServer()
+        WithServiceServer(
+            Sub()
+                Using l_Assistant As New GalvoTra.ShopAssistent()
+                    Dim l_Names As New List(Of String)
+                    For Each l_Item As ListViewItem In Field(Of ListView)(l_Assistant, "m_Shops").Items
+                        l_Names.Add(l_Item.Text)
+                    Next
+                    Assert.Contains("<Musterhandel Elektro>", l_Names)
+                    Assert.Contains("<Lieferant per Fax>", l_Names)
+                End Using
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub AShopMadeByTheShopAssistantKeepsItsNameOnceInTheSettingsListAndItsTemplatesVorlage()
-        Dim l_Server As LicenseServer.LicenseServer = ServiceServer()
-        Try
-            Using l_Assistant As New GalvoTra.ShopAssistent()
-                ' Chosen as LieferantSelect does: a copy of the template under the typed name in "Meine Lieferanten"
-                Dim l_Shops As ListView = Field(Of ListView)(l_Assistant, "m_Shops")
-                Dim l_Chosen As ListViewItem = CType(l_Shops.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "<Lieferant per Fax>").Clone, ListViewItem)
-                l_Chosen.Text = "Fax Sued"
-                l_Chosen.Group = l_Shops.Groups(l_Assistant.GetGroup("100) Meine Lieferanten"))
-                l_Shops.Items.Add(l_Chosen)
-                WerkzeugTests.WithDialog(Of GalvoTra.Shop)(Sub() l_Assistant.M_OKClick(Nothing, Nothing),
-                    Sub(d) Field(Of Button)(d, "Save").PerformClick())
-            End Using
-            Using l_Options As New GalvoTra.Options()
-                Dim l_Listed As ListViewItem = l_Options.GetShops().Items.Cast(Of ListViewItem).Single(Function(i) i.Text.ToLower = "fax sued")
-                Assert.Equal("Fax Sued", l_Listed.Text)
-                ' The template names the fax page that the project ships
-                Assert.EndsWith("\Templates\FAX-mit-Preisen.html", l_Listed.SubItems(7).Text)
-                Using l_Delete As New GalvoTra.Shop(l_Listed)
-                    l_Delete.Delete()
+        WithServiceServer(
+            Sub()
+                Using l_Assistant As New GalvoTra.ShopAssistent()
+                    ' Chosen as LieferantSelect does: a copy of the template under the typed name in "Meine Lieferanten"
+                    Dim l_Shops As ListView = Field(Of ListView)(l_Assistant, "m_Shops")
+                    Dim l_Chosen As ListViewItem = CType(l_Shops.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "<Lieferant per Fax>").Clone, ListViewItem)
+                    l_Chosen.Text = "Fax Sued"
+                    l_Chosen.Group = l_Shops.Groups(l_Assistant.GetGroup("100) Meine Lieferanten"))
+                    l_Shops.Items.Add(l_Chosen)
+                    WerkzeugTests.WithDialog(Of GalvoTra.Shop)(Sub() l_Assistant.M_OKClick(Nothing, Nothing),
+                        Sub(d) Field(Of Button)(d, "Save").PerformClick())
                 End Using
-            End Using
-        Finally
-            GalvoTra.Common.DeleteProductRegKey("LicenseManager", "System")
-            l_Server.Stop()
-        End Try
+                Using l_Options As New GalvoTra.Options()
+                    Dim l_Listed As ListViewItem = l_Options.GetShops().Items.Cast(Of ListViewItem).Single(Function(i) i.Text.ToLower = "fax sued")
+                    Assert.Equal("Fax Sued", l_Listed.Text)
+                    ' The template names the fax page that the project ships
+                    Assert.EndsWith("\Templates\FAX-mit-Preisen.html", l_Listed.SubItems(7).Text)
+                    Using l_Delete As New GalvoTra.Shop(l_Listed)
+                        l_Delete.Delete()
+                    End Using
+                End Using
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub HelpAndRemoteSupportOpenTheAddressesOfTheServiceServer()
-        Dim l_Server As LicenseServer.LicenseServer = ServiceServer()
         Dim l_Bin As String = TempFolder()
         RecordOpenedFiles(l_Bin)
         Dim l_Help As String = Nothing
-        Try
-            Using l_MainForm As New GalvoTra.MainForm, l_Closer As New Timer With {.Interval = 100}
-                AddHandler l_Closer.Tick, Sub()
-                                              For Each l_Form As GalvoTra.Advertise In Application.OpenForms.OfType(Of GalvoTra.Advertise).ToList()
-                                                  l_Help = Field(Of LinkLabel)(l_Form, "m_Address").Text
-                                                  l_Form.Close()
-                                              Next
-                                          End Sub
-                l_Closer.Start()
-                l_MainForm.ShowHelp(Nothing, Nothing)
-                l_MainForm.LaunchRemoteSupport(Nothing, Nothing)
-            End Using
-            Assert.Equal(l_Server.BaseURL & "/hilfe/index.html", l_Help)
-            Assert.Equal(l_Server.BaseURL & "/fernwartung/index.html", Opened(l_Bin))
-        Finally
-            GalvoTra.Common.DeleteProductRegKey("LicenseManager", "System")
-            l_Server.Stop()
-        End Try
+        WithServiceServer(
+            Sub(p_Server)
+                Using l_MainForm As New GalvoTra.MainForm, l_Closer As New Timer With {.Interval = 100}
+                    AddHandler l_Closer.Tick, Sub()
+                                                  For Each l_Form As GalvoTra.Advertise In Application.OpenForms.OfType(Of GalvoTra.Advertise).ToList()
+                                                      l_Help = Field(Of LinkLabel)(l_Form, "m_Address").Text
+                                                      l_Form.Close()
+                                                  Next
+                                              End Sub
+                    l_Closer.Start()
+                    l_MainForm.ShowHelp(Nothing, Nothing)
+                    l_MainForm.LaunchRemoteSupport(Nothing, Nothing)
+                End Using
+                Assert.Equal(p_Server.BaseURL & "/hilfe/index.html", l_Help)
+                Assert.Equal(p_Server.BaseURL & "/fernwartung/index.html", Opened(l_Bin))
+            End Sub)
     End Sub
 
     <Fact>
