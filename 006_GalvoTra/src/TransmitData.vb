@@ -43,11 +43,13 @@ Public Class TransmitData
     Dim l_Shops As Options = New Options()
     Dim l_ShopList As ListView = l_Shops.GetShops
 
-    For i = 0 To l_ShopList.Items.Count - 1
-      ' Items are cloned because a ListViewItem can belong to only one ListView, and adding the
-      ' originals would throw.
-      m_Actions.Items.Add(l_ShopList.Items(i).Clone)
-    Next
+    ' The items are moved out of the throw-away list, since a ListViewItem belongs to one ListView
+    ' (Mono draws a clone's sub-items at the places of the item it was cloned from).
+    Do While l_ShopList.Items.Count > 0
+      Dim l_Shop As ListViewItem = l_ShopList.Items(0)
+      l_ShopList.Items.Remove(l_Shop)
+      m_Actions.Items.Add(l_Shop)
+    Loop
     ' Add any initialization after the InitializeComponent() call.
     m_ArticleList = p_ArticleList
     m_IsTaskListModified = False
@@ -69,9 +71,11 @@ Public Class TransmitData
     Dim l_Shops As Options = New Options()
     Dim l_ShopList As ListView = l_Shops.GetShops
 
-    For i = 0 To l_ShopList.Items.Count - 1
-      m_Actions.Items.Add(l_ShopList.Items(i).Clone)
-    Next
+    Do While l_ShopList.Items.Count > 0
+      Dim l_Shop As ListViewItem = l_ShopList.Items(0)
+      l_ShopList.Items.Remove(l_Shop)
+      m_Actions.Items.Add(l_Shop)
+    Loop
     Dim l_ArticleDetails As String
     Dim l_ArticleData As List(Of String) = New List(Of String)
     l_ArticleData = m_UGSFile.Read
@@ -437,8 +441,12 @@ Public Class TransmitData
       ' Focusing the first action of the ascending list lets OK start without a click, since
       ' OKClick does nothing without a focused item.
       If m_Actions.Items.Count > 0 Then
-        m_Actions.FocusedItem = m_Actions.Items(0)
-        m_Actions.Items(0).Selected = True
+        ' Once the dialog is loaded: Mono sorts the list and takes a focused item only when it has
+        ' its window, and a window made before would lose the column headers.
+        AddHandler Load, Sub()
+                           m_Actions.FocusedItem = m_Actions.Items(0)
+                           m_Actions.Items(0).Selected = True
+                         End Sub
       End If
 
       MyBase.ShowDialog()

@@ -406,6 +406,37 @@ Public Class TransmitTests
     End Sub
 
     <Fact>
+    Public Sub ActionDialogShowsEachShopOnItsOwnRowAndStartsWithTheFirstByName()
+        ' Only these three shops, listed in another order than by name
+        GalvoTra.Common.ReorgShops()
+        For l_Index As Integer = 1 To CInt(GetRegKeyValue("Shops", "TotalShops", "0"))
+            GalvoTra.Common.DeleteRegKey(GetRegKeyValue("Shops", l_Index.ToString, ""))
+        Next
+        SetRegKeyValue("Shops", "TotalShops", "3")
+        For Each l_Entry As String() In {New String() {"1", "Fax Schulz", "FAX"}, New String() {"2", "Zentral Nord", "CSV"}, New String() {"3", "Bad Meier", "UGS"}}
+            SetRegKeyValue("Shops", l_Entry(0), l_Entry(1))
+            SetRegKeyValue(l_Entry(1), "Datenformat", l_Entry(2))
+        Next
+        Dim l_Rows As New List(Of String)
+        Using l_Closer As New Timer With {.Interval = 300}
+            AddHandler l_Closer.Tick,
+                Sub()
+                    Dim l_Dialog As GalvoTra.TransmitData = Application.OpenForms.OfType(Of GalvoTra.TransmitData).FirstOrDefault
+                    If l_Dialog Is Nothing Then Exit Sub
+                    Dim l_Actions As ListView = Field(Of ListView)(l_Dialog, "m_Actions")
+                    l_Rows.Add(l_Actions.FocusedItem.Text & " / " & String.Join(", ", l_Actions.SelectedItems.Cast(Of ListViewItem).Select(Function(i) i.Text)))
+                    For Each l_Item As ListViewItem In l_Actions.Items
+                        l_Rows.Add(l_Item.Text & " " & l_Item.SubItems(2).Text & If(l_Item.SubItems(2).Bounds.Y = l_Item.Bounds.Y, "", " off its row"))
+                    Next
+                    l_Dialog.Close()
+                End Sub
+            l_Closer.Start()
+            Call New GalvoTra.TransmitData(m_Order, m_Articles, False).ShowDialog()
+        End Using
+        Assert.Equal({"Bad Meier / Bad Meier", "Bad Meier UGS", "Fax Schulz FAX", "Zentral Nord CSV"}, l_Rows)
+    End Sub
+
+    <Fact>
     Public Sub KlarPrisSetupRegistersAnIdsConnectShop()
         Dim l_Setup As New GalvoTra.KlarPrisSetup
         Field(Of TextBox)(l_Setup, "m_Login").Text = "ich@betrieb.example"
