@@ -68,8 +68,13 @@ namespace GalvoTra
 			string path = m_UGSHome + "\\" + m_Auftraege.SelectedItems[0].SubItems[1].Text;
 			string extension = Path.GetExtension(path);
 			// The extension is cut off and put back after the suffix, e.g. "A.ugs" becomes
-			// "A_Kopie.ugs". File.Copy throws if that copy already exists.
+			// "A_Kopie.ugs". An existing copy is not overwritten.
 			string destFileName = Strings.Mid(path, 1, path.Length - extension.Length) + "_Kopie" + extension;
+			if (File.Exists(destFileName))
+			{
+				Interaction.MsgBox(Path.GetFileName(destFileName) + " existiert bereits.", MsgBoxStyle.Critical, "Kopieren...");
+				return;
+			}
 			File.Copy(path, destFileName);
 			GetFiles();
 		}
@@ -315,6 +320,10 @@ namespace GalvoTra
 		}
 		public void AuftraegeVollständigAnzeigenContextMenuStripClick(object sender, EventArgs e)
 		{
+			while (backgroundWorker.IsBusy)
+			{
+				Application.DoEvents();
+			}
 			m_Preview.Items.Clear();
 			BackgroundWorkerArguments backgroundWorkerArguments = new BackgroundWorkerArguments();
 			backgroundWorkerArguments.Filename = m_UGSHome + "\\" + m_Auftraege.FocusedItem.SubItems[1].Text;
