@@ -156,8 +156,12 @@ Partial Public Class m_Auftragsliste
         job = m_UGSHome & "\" & m_Auftraege.SelectedItems.Item(0).SubItems(1).Text
         Extension = Path.GetExtension(job)
         ' The suffix goes before the extension, e.g. "Auftrag.ugs" becomes "Auftrag_Kopie.ugs";
-        ' File.Copy throws if that copy already exists.
+        ' An existing copy is not overwritten.
         Newjob = Mid(job, 1, job.Length - Extension.Length) & "_Kopie" & Extension
+        If System.IO.File.Exists(Newjob) Then
+            MsgBox(Path.GetFileName(Newjob) & " existiert bereits.", MsgBoxStyle.Critical, "Kopieren...")
+            Exit Sub
+        End If
         System.IO.File.Copy(job, Newjob)
         GetFiles()
     End Sub
@@ -386,6 +390,9 @@ Partial Public Class m_Auftragsliste
 
     Sub AuftraegeVollständigAnzeigenContextMenuStripClick(ByVal sender As Object, ByVal e As System.EventArgs)
 
+        While backgroundWorker.IsBusy
+            Application.DoEvents()
+        End While
         m_Preview.Items.Clear()
         Dim args As New BackgroundWorkerArguments()
         args.Filename = m_UGSHome & "\" & m_Auftraege.FocusedItem.SubItems(1).Text

@@ -123,6 +123,8 @@ Public Class OrderListTests
         Dim l_Baustelle As ListViewItem = l_Orders.FindItemWithText("Baustelle.ugs", True, 0)
         l_Baustelle.Selected = True
         l_Baustelle.Focused = True
+        ' A second copy of the same order leaves the first copy as it is
+        Assert.Equal({"Baustelle_Kopie.ugs existiert bereits."}, AnswerMessages(Sub() l_List.FileCopyToolStripMenuItemClick(Nothing, Nothing)))
         Dim l_Preview As ListView = Field(Of ListView)(l_List, "m_Preview")
         l_Preview.Items.Add(Row("4711", "3,000", "GHN", "Kupferrohr", "2,25 €", "6,75 €"))
         l_Preview.Items.Add(Row("--> 4711", "3,000", "GHS", "Kupferrohr Stange", "1,80 €", "5,40 €"))
@@ -188,7 +190,10 @@ Public Class OrderListTests
         l_Order.Append(l_Order.CreateUGS_A_Satz("GHN", "4711", 3))
         Dim l_List As m_Auftragsliste = OpenList()
         l_List.M_AuftraegeClicked(Nothing, Nothing)
+        ' Vollständig anzeigen while the preview still loads
+        l_List.AuftraegeVollständigAnzeigenContextMenuStripClick(Nothing, Nothing)
         WaitFor(Field(Of BackgroundWorker)(l_List, "backgroundWorker"))
+        Assert.Equal({"4711", "--> 4711"}, Field(Of ListView)(l_List, "m_Preview").Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
         AnswerMessages(Sub() l_List.FileSaveToolStripMenuItemClick(Nothing, Nothing))
         Assert.Equal("Bad OG", Mid(l_Order.Read()(0), 72).Trim)
     End Sub
