@@ -14,18 +14,18 @@ Public Partial Class MainForm
 		
 		Me.m_Title.Text = "Contoso-Lagerfuchs - Hinweis"
 
-        Dim temp As String() = Environment.GetCommandLineArgs()
+        Dim l_Args As String() = Environment.GetCommandLineArgs()
         Dim i As Integer
-        ' Stops one short of the last index so temp(i + 1) always exists; a flag given as the last
+        ' Stops one short of the last index so l_Args(i + 1) always exists; a flag given as the last
         ' argument is ignored.
-        For i = 0 To (temp.GetUpperBound(0) - 1)
-            Dim parameter As String = temp(i)
+        For i = 0 To (l_Args.GetUpperBound(0) - 1)
+            Dim parameter As String = l_Args(i)
             If parameter = "-url" Then
-                m_Url = temp(i + 1)
+                m_Url = l_Args(i + 1)
             Else If parameter = "-title" Then
-                m_Title.Text = temp(i + 1)
+                m_Title.Text = l_Args(i + 1)
             Else If parameter = "-timeout" Then
-                m_Timeout = Convert.ToInt64(temp(i + 1))
+                m_Timeout = Convert.ToInt64(l_Args(i + 1))
             End If
         Next
 

@@ -663,15 +663,15 @@ Public Module Common
     Dim rootDir() As String
     Dim currDir As String
     Dim lsList As List(Of String)
-    Dim p_RD As String
+    Dim l_RootDirectory As String
 
     ' The trailing backslash makes the split below end in an empty segment, which is skipped.
-    p_RD = IIf(p_RootDirectory.EndsWith("\"), p_RootDirectory, p_RootDirectory & "\")
+    l_RootDirectory = IIf(p_RootDirectory.EndsWith("\"), p_RootDirectory, p_RootDirectory & "\")
     lsList = New List(Of String)
     ' Both calls throw if the folder does not exist.
-    Files = Directory.GetFiles(p_RD)
-    Directories = Directory.GetDirectories(p_RD)
-    rootDir = p_RD.Split(CType("\", Char()))
+    Files = Directory.GetFiles(l_RootDirectory)
+    Directories = Directory.GetDirectories(l_RootDirectory)
+    rootDir = l_RootDirectory.Split(CType("\", Char()))
     currDir = ""
 
     ' The list starts with every ancestor of the root: "C:\UGS\Daten" gives "C:\", "C:\UGS\" and

@@ -671,7 +671,7 @@ Public Class Jumbos
 	
 	Public Function GetArticleDetails(p_ArtikelNo As String) As DataGridViewRow
 		' Without a new-entry row, so the cloned columns (sized to their cells) meet only full rows.
-		Dim Adet As New DataGridView With {.AllowUserToAddRows = False}
+		Dim l_Grid As New DataGridView With {.AllowUserToAddRows = False}
 		
 		' Die Komponenten selektieren:
 		Dim sqlStatement as String = _
@@ -708,9 +708,9 @@ Public Class Jumbos
 		
 		' The columns are cloned from the component grid so that cell indices match when
 		' CopyComponent copies by index. Cell 1 (quantity) starts at 0.
-		Adet.Columns.AddRange(dispNr.Clone, dispAmount.Clone, dispEK.Clone, dispFaktor.Clone, dispVK.Clone, dispText.Clone, dispGH.Clone)
-		Adet.Rows.Add(Lookup)
-		Return Adet.Rows(0)
+		l_Grid.Columns.AddRange(dispNr.Clone, dispAmount.Clone, dispEK.Clone, dispFaktor.Clone, dispVK.Clone, dispText.Clone, dispGH.Clone)
+		l_Grid.Rows.Add(Lookup)
+		Return l_Grid.Rows(0)
 	End Function
 	
 	Public Sub ComponentsCellValueChanged(sender As Object, e As DataGridViewCellEventArgs)

@@ -68,11 +68,11 @@ Partial Public Class LeiLaOrderHistory
     End Sub
 
     Sub Refresh(Optional p_LieferantenFilter As String = "")
-        Dim l_culL As CultureInfo = CultureInfo.CreateSpecificCulture("en-US")
+        Dim l_EnUS As CultureInfo = CultureInfo.CreateSpecificCulture("en-US")
         ' Date literals between # are read as month/day, so they are written in en-US order
         ' whatever the current culture is.
-        Dim l_StartDate As String = Me.m_StartDate.Value.ToString("MM/dd/yyy", l_culL)
-        Dim l_EndDate As String = Me.m_EndDate.Value.ToString("MM/dd/yyy", l_culL)
+        Dim l_StartDate As String = Me.m_StartDate.Value.ToString("MM/dd/yyy", l_EnUS)
+        Dim l_EndDate As String = Me.m_EndDate.Value.ToString("MM/dd/yyy", l_EnUS)
         Dim l_Bestellwert As Double = 0.0
 
         Dim l_SQL As String = Replace(Replace(Me.m_SQLTemplPos, "[StartDate]", l_StartDate), "[EndDate]", l_EndDate)

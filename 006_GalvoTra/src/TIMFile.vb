@@ -18,7 +18,7 @@ Public Class TIMFile
         Dim sNowTime As String
         Dim bolModeOCI As Boolean = True
         Dim tim_file As StreamWriter
-        Dim Allco As String = ""
+        Dim l_Content As String = ""
 
         If File.Exists(m_Filename) Then
             File.Delete(m_Filename)
@@ -30,18 +30,18 @@ Public Class TIMFile
         Dim sArticleNr As String
         Dim item As ListViewItem
         Dim sFinalStock As String
-        Dim finaltim As String
+        Dim l_Line As String
         For Each item In p_ArticleCollection.CheckedItems
             Dim sguid As String
             sArticleNr = Strings.Replace(item.SubItems(0).Text, "--> ", "")
             sFinalStock = Strings.Replace(item.SubItems(1).Text, ",", ".")
             sFinalStock = Left$(sFinalStock, sFinalStock.Length - 2)
             sguid = Guid.NewGuid.ToString
-            finaltim = sguid & vbTab & vbTab & sArticleNr & vbTab & "1" & vbTab & vbTab & vbTab & vbTab & vbTab & sFinalStock & vbTab & vbTab & "001" & vbTab & sNow & vbTab & sNowTime & vbTab & vbTab & vbTab & vbTab & vbTab & vbCrLf
-            Allco = Allco + finaltim
+            l_Line = sguid & vbTab & vbTab & sArticleNr & vbTab & "1" & vbTab & vbTab & vbTab & vbTab & vbTab & sFinalStock & vbTab & vbTab & "001" & vbTab & sNow & vbTab & sNowTime & vbTab & vbTab & vbTab & vbTab & vbTab & vbCrLf
+            l_Content = l_Content + l_Line
         Next
         tim_file = New StreamWriter(m_Filename)
-        tim_file.Write(Allco)
+        tim_file.Write(l_Content)
         tim_file.Close()
 
     End Sub

@@ -80,11 +80,11 @@ Public Class EasyScanFile
         End If
 
         ' Bestellinhalt
-        Dim m_ShadowID As String
+        Dim l_Content As String
         Dim I As Integer
         Dim t_ArtNoStr As String
         Dim t_item As ListViewItem
-        m_ShadowID = ""
+        l_Content = ""
         For I = 0 To p_ArticleCollection.Items.Count - 1
             t_item = p_ArticleCollection.Items(I)
             If t_item.Checked Then
@@ -95,11 +95,11 @@ Public Class EasyScanFile
                     t_ArtNoStr = Mid(t_ArtNoStr, 5)
                 End If
                 t_ArtNoStr = "<input type=hidden name='EANCODE' value='" & t_ArtNoStr & "'>"
-                m_ShadowID = m_ShadowID & t_ArtNoStr & vbNewLine
+                l_Content = l_Content & t_ArtNoStr & vbNewLine
             End If
         Next
         ' With no checked rows the placeholder is replaced by an empty string.
-        ReplaceValue = Replace(UGSFileContent, "[MITETOR-UGS-Content]", m_ShadowID, , , CompareMethod.Binary)
+        ReplaceValue = Replace(UGSFileContent, "[MITETOR-UGS-Content]", l_Content, , , CompareMethod.Binary)
         If Not IsNothing(ReplaceValue) Then
             UGSFileContent = ReplaceValue
         End If
@@ -157,10 +157,10 @@ Public Class EasyScanFile
 
 
         ' Bestellinhalt
-        Dim m_ShadowID As String
+        Dim l_Content As String
         Dim ugs As New UGSFile("")
 
-        m_ShadowID = ugs.CreateUGS_V_Satz(ugs.GetKDNr, ugs.GetAuftragsNr, "")
+        l_Content = ugs.CreateUGS_V_Satz(ugs.GetKDNr, ugs.GetAuftragsNr, "")
         For Each t_item As ListViewItem In p_ArticleCollection.Items
             Dim t_line As String
             ' Every row is converted, but only checked rows are appended. A column 1 value that
@@ -168,10 +168,10 @@ Public Class EasyScanFile
             ' row.
             t_line = ugs.CreateUGS_A_Satz(t_item.SubItems(2).Text, t_item.SubItems(0).Text, Convert.ToDouble(t_item.SubItems(1).Text))
             If t_item.Checked Then
-                m_ShadowID = m_ShadowID & t_line
+                l_Content = l_Content & t_line
             End If
         Next
-        ReplaceValue = Replace(UGSFileContent, "[MITETOR-UGS-Content]", m_ShadowID, , , CompareMethod.Binary)
+        ReplaceValue = Replace(UGSFileContent, "[MITETOR-UGS-Content]", l_Content, , , CompareMethod.Binary)
         If Not IsNothing(ReplaceValue) Then
             UGSFileContent = ReplaceValue
         End If

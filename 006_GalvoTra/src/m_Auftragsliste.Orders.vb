@@ -412,16 +412,16 @@ Partial Public Class m_Auftragsliste
     ''' an empty preview gives "".
     ''' </summary>
     Private Function GetGHWidthMaxPositions() As String
-        Dim k As Integer
-        Dim tmp As Integer
+        Dim l_MaxPositions As Integer
+        Dim l_Positions As Integer
         Dim p_LongestGH As String
         p_LongestGH = ""
         Dim arrGH As New List(Of String)
         arrGH = GetListOfGH()
         For Each str As String In arrGH
-            tmp = GetNoOfPositions(str)
-            If k < tmp Then
-                k = tmp
+            l_Positions = GetNoOfPositions(str)
+            If l_MaxPositions < l_Positions Then
+                l_MaxPositions = l_Positions
                 p_LongestGH = str
             End If
         Next
