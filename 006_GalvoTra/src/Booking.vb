@@ -720,7 +720,7 @@ Partial Public Class Booking
 
             ' Progress 0 carries the whole list so the bar's Maximum is set before any row
             ' arrives.
-            Me.m_BackgroundWorkerPrepareData.ReportProgress(0, CType(l_Torvetix, Object))
+            Me.m_BackgroundWorkerPrepareData.ReportProgress(0, l_Torvetix)
 
             For Each l_Article In l_Torvetix.Items
                 l_ArtikelNr = l_Article.SubItems(0).Text
@@ -760,7 +760,7 @@ Partial Public Class Booking
                 End If
 
                 l_Innercount += 1
-                Me.m_BackgroundWorkerPrepareData.ReportProgress(l_Innercount, CType(l_NewArticle, Object))
+                Me.m_BackgroundWorkerPrepareData.ReportProgress(l_Innercount, l_NewArticle)
             Next
         Catch ex As Exception
             ' Errors are only logged. Rows already reported stay in the list, and
@@ -832,7 +832,7 @@ Partial Public Class Booking
             Dim l_MengeData As DataTable
             Dim l_Innercount As Integer = 0
 
-            Me.m_BackgroundWorkerUpdateData.ReportProgress(0, CType(l_Torvetix, Object))
+            Me.m_BackgroundWorkerUpdateData.ReportProgress(0, l_Torvetix)
 
             For Each l_Article In l_Torvetix.Items
 
@@ -857,7 +857,7 @@ Partial Public Class Booking
                 End If
 
                 l_Innercount += 1
-                Me.m_BackgroundWorkerUpdateData.ReportProgress(l_Innercount, CType(l_Article, Object))
+                Me.m_BackgroundWorkerUpdateData.ReportProgress(l_Innercount, l_Article)
             Next
         Catch ex As Exception
             LogMessage("Inventur-Initialisierung (Function: BackgroundWorkerPrepareDataDoWork)" & ex.Message & vbNewLine & ex.StackTrace, "")

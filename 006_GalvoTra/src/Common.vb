@@ -227,7 +227,7 @@ Public Module Common
     rkRegistry = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(strStartKey.TrimEnd("\"c), True)
     strAllSettings = GetRecursiveRegistry(rkRegistry)
 
-    LogMessage(String.Format("Registry-Values for '{0}':{1}{2}{1}", strStartKey.ToString, vbCrLf, strAllSettings))
+    LogMessage(String.Format("Registry-Values for '{0}':{1}{2}{1}", strStartKey, vbCrLf, strAllSettings))
 
     ' An OpenFileDialog serves as the save dialog, and CheckFileExists False lets a new name be
     ' typed. Cancel leaves FileName empty, which ends the backup.
@@ -684,11 +684,11 @@ Public Module Common
       End If
     Next
     For iDir = 0 To UBound(Directories, 1)
-      lsList.Add(Directories(iDir).ToString)
+      lsList.Add(Directories(iDir))
     Next
     If p_IncludeFiles = True Then
       For iFile = 0 To UBound(Files, 1)
-        lsList.Add(Files(iFile).ToString)
+        lsList.Add(Files(iFile))
       Next
     End If
     Return lsList

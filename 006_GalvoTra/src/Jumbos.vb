@@ -716,7 +716,6 @@ Public Class Jumbos
 	Public Sub ComponentsCellValueChanged(sender As Object, e As DataGridViewCellEventArgs)
 		If e.RowIndex < 0 Then Exit Sub
 		
-		Dim vcw As DataGridViewCell = CType(m_Components.Rows(e.RowIndex).Cells(e.ColumnIndex), DataGridViewCell)
 		
 		
 		' Cell-update
@@ -725,7 +724,7 @@ Public Class Jumbos
 			
 			Case 0	'Position
 				Dim lookUpRow As DataGridViewRow = GetArticleDetails(CType(m_Components.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, String))
-				CopyComponent(lookUpRow, CType(m_Components.Rows(e.RowIndex), DataGridViewRow))
+				CopyComponent(lookUpRow, m_Components.Rows(e.RowIndex))
 			
 			Case 1	'Menge
 				If m_Jumbo.CurrentRow.IsNewRow Then Exit Sub

@@ -413,7 +413,7 @@ Public Class KlarPrisApi
       l_DataRow(String.Format("{0}_ListPrice", l_unknownWholesalerID)) = 0.000001
       l_DataRow(Me.GetWholesalerName(l_unknownWholesalerID)) = 0.000001
       l_DataRow(String.Format("{0}_NetPrice", l_unknownWholesalerID)) = 0.000001
-      IsMember(l_unknownWholesalerID.ToString) = True
+      IsMember(l_unknownWholesalerID) = True
       Common.LogMessage(String.Format("KlarPrisApi/SearchProducts: Ergebnis zurückgeben."))
       m_DataCache.Rows.Add(l_DataRow)
     End If

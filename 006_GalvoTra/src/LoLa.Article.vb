@@ -92,8 +92,7 @@ Partial Public Class LoLa
                         Case "tb_ArticleVPE"
                             l_Control.Text = "STK"
                         Case "tb_ArticleBrutto", "tb_ArticleNetto"
-                            Dim l_DoubleDummy As Double = 0.0
-                            l_Control.Text = l_DoubleDummy.ToString("C")
+                            l_Control.Text = (0.0).ToString("C")
                         Case "tb_ArticleEan", "tb_ArticleWnr"
                             l_Control.Text = ""
                         Case Else

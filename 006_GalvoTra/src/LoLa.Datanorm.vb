@@ -389,10 +389,7 @@ Partial Public Class LoLa
     Public Function GetWholesalers() As System.Data.DataTable
         ' A supplier is listed only if it was created or modified after its deleted time.
         Dim sql As String = "SELECT * FROM Lieferanten WHERE max(created, modified, deleted) > deleted AND Typ='Lieferant';"
-        Dim wholesalers As New DataTable
-        wholesalers = ExecuteQuery(sql)
-
-        Return wholesalers
+        Return ExecuteQuery(sql)
     End Function
 
     Public Sub DisplayArticleDetails(sender As Object, e As EventArgs)

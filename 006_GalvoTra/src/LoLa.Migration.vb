@@ -16,9 +16,7 @@ Partial Public Class LoLa
     ''' </summary>
     Private Property DatabaseState As DbState
         Get
-            Dim result = GetSysInfo("General", "DatabaseState")
-            Dim s = result.ToString
-            Select Case s
+            Select Case GetSysInfo("General", "DatabaseState")
                 Case "Empty"
                     Return DbState.Empty
                 Case "Initialized"
@@ -53,14 +51,14 @@ Partial Public Class LoLa
                                                "Value    STRING, " &
                                                "PRIMARY KEY ( Category, SubKey));"
 
-                Dim rowcount = ExecuteNonQuery(sqlcmd)
+                ExecuteNonQuery(sqlcmd)
             End If
             Try
                 SetSysInfo("General", "DatabaseState", value.ToString)
             Catch ex As Exception
                 Common.LogMessage($"LoLa/Property Database (Set): Exception: {ex.Message}", "")
                 Dim sqlCMD = $"REPLACE INTO SysInfo Select 'General', 'DatabaseState', {value};"
-                Dim rowcount = ExecuteNonQuery(sqlCMD)
+                ExecuteNonQuery(sqlCMD)
             End Try
         End Set
     End Property
@@ -71,8 +69,7 @@ Partial Public Class LoLa
     Private Function GetSysInfo(p_Key As String, p_SubKey As String) As String
         Dim sqlcmd = $"SELECT Value FROM SysInfo WHERE Category = '{Replace(p_Key, "'", "''")}' AND SubKey = '{Replace(p_SubKey, "'", "''")}';"
         Dim dt = ExecuteQuery(sqlcmd)
-        Dim result = GetValueFromDataTable(dt).ToString()
-        Return result
+        Return GetValueFromDataTable(dt).ToString()
     End Function
 
     ''' <summary>
@@ -81,7 +78,7 @@ Partial Public Class LoLa
     ''' </summary>
     Private Sub SetSysInfo(p_Key As String, p_SubKey As String, p_Value As String)
         Dim sqlcmd = $"REPLACE INTO SysInfo Values('{Replace(p_Key, "'", "''")}', '{Replace(p_SubKey, "'", "''")}', '{Replace(p_Value, "'", "''")}');"
-        Dim rowcount = ExecuteNonQuery(sqlcmd)
+        ExecuteNonQuery(sqlcmd)
 
         Return
     End Sub

@@ -211,7 +211,7 @@ Public Class MitetorPrinter
                 ursprunksposition = CInt(PrintableArea.Right - myStringSize.Width)
             Case 3
                 'Zentriert auf definierten Text
-                ursprunksposition = CInt(CInt(m_LeftPos) + myStringSize.Width / 2)
+                ursprunksposition = CInt(m_LeftPos + myStringSize.Width / 2)
             Case Else
                 'linksbündig
                 ursprunksposition = m_LeftPos

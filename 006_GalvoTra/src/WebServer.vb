@@ -408,14 +408,11 @@ Public Class WebServer
     End Function
 
     Private Function SendFile(ByVal p_Filename As String) As String
-        Dim l_Content As String
         Dim l_Reader As StreamReader
 
         l_Reader = My.Computer.FileSystem.OpenTextFileReader(p_Filename)
 
-        l_Content = l_Reader.ReadToEnd()
-
-        Return l_Content
+        Return l_Reader.ReadToEnd()
     End Function
 
     Private Function ShowOrder(ByVal p_Filename As String, ByVal p_FileId As Integer, ByVal p_HookUrl As String) As String

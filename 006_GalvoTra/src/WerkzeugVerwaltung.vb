@@ -1337,9 +1337,7 @@ UpdateSearch:
 
             ' SQL-Anweisung bauen und abfeuern
             Where = String.Format("SELECT * FROM Werkzeuge WHERE {0}", Where)
-            Dim m_DTab As New DataTable
-            m_DTab = MetaExecuteSqlQuery(Where)
-            csvFile.WZVExport(m_DTab)
+            csvFile.WZVExport(MetaExecuteSqlQuery(Where))
         End Sub
 
         Public Sub ImportierenToolStripMenuItemClick(sender As Object, e As EventArgs)

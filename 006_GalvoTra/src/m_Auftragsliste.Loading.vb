@@ -471,8 +471,8 @@ Partial Public Class m_Auftragsliste
                         sDoGetMoreOrders = sArgument.RowsTotal - iLoop
                         sMissingQuestion = sDoGetMoreOrders < m_MaximalCountPositionsInPreview
                         sMessage = iLoop.ToString + " von insgesamt " + sArgument.RowsTotal.ToString + " Positionen wurden ermittelt." + vbCrLf + vbCrLf
-                        sMessage = sMessage & IIf(sMissingQuestion, "Wollen Sie die verbleibenden " + sDoGetMoreOrders.ToString + " laden?",
-                                                                    "Wollen Sie die nächsten " & m_MaximalCountPositionsInPreview & " der verbleibenden " & sDoGetMoreOrders.ToString & " ermitteln?")
+                        sMessage = sMessage & IIf(sMissingQuestion, "Wollen Sie die verbleibenden " + sDoGetMoreOrders + " laden?",
+                                                                    "Wollen Sie die nächsten " & m_MaximalCountPositionsInPreview & " der verbleibenden " & sDoGetMoreOrders & " ermitteln?")
 
                         If (sArgument.RowsTotal - iLoop) > 0 Then
                             ' Answering No ends the work without setting e.Cancel, so the

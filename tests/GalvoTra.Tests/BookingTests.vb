@@ -213,7 +213,7 @@ Public Class BookingTests
 
     <Fact>
     Public Sub InLoLaModeTheSuppliersShortCodeIsBookedAsItsNumber()
-        Dim l_Store As MitetorLeiLa.LeiLa = NewStockStore()
+        NewStockStore()
         SetRegKeyValue("Allgemein", "MITETOR-LeiLaVerwenden", "Nein")
         SetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UseLoLa", "Ja")
         Dim l_LoLa As New GalvoTra.LoLa(GalvoTra.LoLa.LoLaView.Invisible)

@@ -125,8 +125,7 @@ Public Class LoLaTests
         Using l_LoLa As New GalvoTra.LoLa(GalvoTra.LoLa.LoLaView.Catalogue)
             l_LoLa.Show()
             l_LoLa.CatalogueArticleNewClicked(Nothing, Nothing)
-            Dim l_Catalogues As ListBox = Field(Of ListBox)(l_LoLa, "tb_ArticleCatalogueId")
-            l_Catalogues.SelectedItem = "Elektro Nord"
+            Field(Of ListBox)(l_LoLa, "tb_ArticleCatalogueId").SelectedItem = "Elektro Nord"
             Field(Of TextBox)(l_LoLa, "tb_ArticleNo").Text = "0815"
             Field(Of TextBox)(l_LoLa, "tb_ArticleKurztext").Text = "Schalter"
             Field(Of TextBox)(l_LoLa, "tb_ArticleBrutto").Text = "4,00"

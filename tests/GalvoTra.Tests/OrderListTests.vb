@@ -230,8 +230,7 @@ Public Class OrderListTests
             l_Answers.Inputs.Enqueue({"K777", "A-7777"})
             l_List.AuftragsdatenÄndernToolStripMenuItemClick(Nothing, Nothing)
         End Using
-        Dim l_Preview As ListView = Field(Of ListView)(l_List, "m_Preview")
-        l_Preview.Items.Add(Row("0815", "2,000", "GHN", "Pressfitting", "0,90 €", "1,80 €")).Checked = True
+        Field(Of ListView)(l_List, "m_Preview").Items.Add(Row("0815", "2,000", "GHN", "Pressfitting", "0,90 €", "1,80 €")).Checked = True
         AnswerMessages(Sub() l_List.FileSaveToolStripMenuItemClick(Nothing, Nothing))
 
         Assert.Equal({"K777.ugs"}, Directory.GetFiles(l_Lager2).Select(Function(f) Path.GetFileName(f)))

@@ -73,7 +73,7 @@ Public Class StockTests
 
     <Fact>
     Public Sub LocationsShowStockAndValueAndExportToExcel()
-        Dim l_Store As MitetorLeiLa.LeiLa = NewStockStore()
+        NewStockStore()
         Using l_Locations As New GalvoTra.LeiLaLagerorte
             l_Locations.Show()
             Dim l_List As ListView = Field(Of ListView)(l_Locations, "m_Lagerorte")
