@@ -48,7 +48,7 @@ Public MustInherit Class StandInServer
         Try
             Answer(l_Context)
         Catch ex As Exception
-            l_Context.Response.StatusCode = 500
+            l_Context.Response.StatusCode = HttpStatusCode.InternalServerError
         End Try
         l_Context.Response.Close()
     End Sub

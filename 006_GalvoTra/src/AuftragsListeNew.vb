@@ -37,11 +37,11 @@ Public Class AuftragsListeNew
         ' Fields are padded to fixed widths, such as 17 characters for the article number, and
         ' separated by tabs; longer values are not cut. The output order (number, supplier, text,
         ' amounts) differs from the parameter order.
-        Dim Result As String = p_ArticleNo.PadRight(17) & Chr(9)
-        Result &= p_Deliverer.PadRight(4) & Chr(9)
-        Result &= p_ArticleText.PadRight(80) & Chr(9)
-        Result &= p_Amount.PadLeft(10) & Chr(9)
-        Result &= p_Netto.PadLeft(10) & Chr(9)
+        Dim Result As String = p_ArticleNo.PadRight(17) & ControlChars.Tab
+        Result &= p_Deliverer.PadRight(4) & ControlChars.Tab
+        Result &= p_ArticleText.PadRight(80) & ControlChars.Tab
+        Result &= p_Amount.PadLeft(10) & ControlChars.Tab
+        Result &= p_Netto.PadLeft(10) & ControlChars.Tab
         Result &= p_Total.PadLeft(10)
 
         Return (Result)

@@ -415,7 +415,7 @@ Class DatanormFile
                         l_TmpDatFileList = MitetorUnZipDatanorm(l_Filename, l_Path)
                         Call LogMessage("Function GetDatanormFiles: Anzahl Dateien im Archiv " & l_TmpDatFileList.Count, "")
                     Catch ex As Exception
-                        Call LogMessage("Error: GetDatanormFiles():" & ex.Message & Chr(13) & Chr(10) & If(ex.InnerException Is Nothing, "", ex.InnerException.Message) & Chr(13) & Chr(10) & ex.Source & Chr(13) & Chr(10) & ex.StackTrace & Chr(13) & Chr(10) & ex.TargetSite.Name, "")
+                        Call LogMessage("Error: GetDatanormFiles():" & ex.Message & vbCrLf & If(ex.InnerException Is Nothing, "", ex.InnerException.Message) & vbCrLf & ex.Source & vbCrLf & ex.StackTrace & vbCrLf & ex.TargetSite.Name, "")
                         ' Rethrown to the outer handler, which shows a message and returns the
                         ' files collected before the failing archive.
                         Throw

@@ -63,8 +63,8 @@ Public Class IDS_Connect
 					End If
 					
 				Catch l_exception as exception
-					MessageBox.Show("Fehler: " & Microsoft.VisualBasic.Chr(13) & Microsoft.VisualBasic.Chr(10)  & l_exception.Message, "Fehler", MessageBoxButtons.OK,MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
-					Common.LogMessage ("ERROR at Function 'AlleLieferantenMenutItemClick': " & l_exception.Message & Microsoft.VisualBasic.Chr(13) & Microsoft.VisualBasic.Chr(10) & l_exception.StackTrace,"")
+					MessageBox.Show("Fehler: " & vbCrLf  & l_exception.Message, "Fehler", MessageBoxButtons.OK,MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+					Common.LogMessage ("ERROR at Function 'AlleLieferantenMenutItemClick': " & l_exception.Message & vbCrLf & l_exception.StackTrace,"")
 				End Try
 			Next
 		Next

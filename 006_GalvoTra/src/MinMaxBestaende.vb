@@ -90,8 +90,8 @@ Public Partial Class MinMaxBestaende
 		With l_Content
 			' Lines are split on CR only; the LF left at the start of the next line is trimmed off
 			' the article number below.
-			l_Strings = .Split(Chr(13))
-			l_Delimiters = New Char() {Chr(13), Chr(10)}
+			l_Strings = .Split(ControlChars.Cr)
+			l_Delimiters = New Char() {ControlChars.Cr, ControlChars.Lf}
 		End With
 		
 		l_StatusForm = New StatusForm(l_Strings.GetUpperBound(0))

@@ -267,7 +267,7 @@ Namespace GalvoTra
         ''' </summary>
         Public Sub SearchFilterModified(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
             ' Enter searches from the top, as does leaving the field.
-            If e.KeyChar = ChrW(13) Then
+            If e.KeyChar = ControlChars.Cr Then
                 FindItem(sender, e)		' ab Position 0 suchen
             End If
         End Sub

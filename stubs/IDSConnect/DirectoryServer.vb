@@ -45,7 +45,7 @@ Public Class DirectoryServer
                 l_Context.Response.ContentType = IIf(l_Answer.StartsWith("<?xml"), "text/xml; charset=utf-8", "text/html; charset=utf-8")
                 l_Context.Response.OutputStream.Write(l_Bytes, 0, l_Bytes.Length)
             Catch ex As Exception
-                l_Context.Response.StatusCode = 500
+                l_Context.Response.StatusCode = HttpStatusCode.InternalServerError
                 Console.WriteLine(ex.Message)
             End Try
             l_Context.Response.Close()

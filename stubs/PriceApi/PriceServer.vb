@@ -34,7 +34,7 @@ Public Class PriceServer
                 End SyncLock
                 Send(p_Context, Response(l_Valid, If(l_Valid, SearchProducts(l_Query("searchText"), l_Query("wholesalers")), New List(Of String))))
             Case Else
-                p_Context.Response.StatusCode = 404
+                p_Context.Response.StatusCode = HttpStatusCode.NotFound
         End Select
     End Sub
 
