@@ -20,13 +20,13 @@ Partial Class Booking
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim MengeHeader As System.Windows.Forms.ColumnHeader
-        Dim MengeAlt As System.Windows.Forms.ColumnHeader
-        Dim MengeNeu As System.Windows.Forms.ColumnHeader
-        Dim Bezeichnung As System.Windows.Forms.ColumnHeader
-        Dim FertigerHeader As System.Windows.Forms.ColumnHeader
+        Dim SourceIdHeader As System.Windows.Forms.ColumnHeader
+        Dim SourceLagerHeader As System.Windows.Forms.ColumnHeader
+        Dim DestIdHeader As System.Windows.Forms.ColumnHeader
+        Dim BestandsNrHeader As System.Windows.Forms.ColumnHeader
+        Dim BeschreibungHeader As System.Windows.Forms.ColumnHeader
         Dim TorvetixIdIHeader As System.Windows.Forms.ColumnHeader
-        Dim FertigerHeader2 As System.Windows.Forms.ColumnHeader
+        Dim AenderungHeader As System.Windows.Forms.ColumnHeader
         Dim TorvetixIdIHeader2 As System.Windows.Forms.ColumnHeader
         Dim ZielLagerHeader As System.Windows.Forms.ColumnHeader
         Me.DestinationLabel = New System.Windows.Forms.Label
@@ -45,48 +45,48 @@ Partial Class Booking
         Me.m_BackgroundBooking = New System.ComponentModel.BackgroundWorker
         Me.m_SearchSource = New System.Windows.Forms.TextBox
         Me.m_SearchDest = New System.Windows.Forms.TextBox
-        MengeHeader = New System.Windows.Forms.ColumnHeader
-        MengeAlt = New System.Windows.Forms.ColumnHeader
-        MengeNeu = New System.Windows.Forms.ColumnHeader
-        Bezeichnung = New System.Windows.Forms.ColumnHeader
-        FertigerHeader = New System.Windows.Forms.ColumnHeader
+        SourceIdHeader = New System.Windows.Forms.ColumnHeader
+        SourceLagerHeader = New System.Windows.Forms.ColumnHeader
+        DestIdHeader = New System.Windows.Forms.ColumnHeader
+        BestandsNrHeader = New System.Windows.Forms.ColumnHeader
+        BeschreibungHeader = New System.Windows.Forms.ColumnHeader
         TorvetixIdIHeader = New System.Windows.Forms.ColumnHeader
-        FertigerHeader2 = New System.Windows.Forms.ColumnHeader
+        AenderungHeader = New System.Windows.Forms.ColumnHeader
         TorvetixIdIHeader2 = New System.Windows.Forms.ColumnHeader
         ZielLagerHeader = New System.Windows.Forms.ColumnHeader
         Me.SuspendLayout()
         '
-        'MengeHeader
+        'SourceIdHeader
         '
-        MengeHeader.Text = "ID"
-        MengeHeader.Width = 0
+        SourceIdHeader.Text = "ID"
+        SourceIdHeader.Width = 0
         '
-        'MengeAlt
+        'SourceLagerHeader
         '
-        MengeAlt.Text = "Entnahme-Lager"
-        MengeAlt.Width = 254
+        SourceLagerHeader.Text = "Entnahme-Lager"
+        SourceLagerHeader.Width = 254
         '
-        'MengeNeu
+        'DestIdHeader
         '
-        MengeNeu.Text = "ID"
-        MengeNeu.Width = 0
+        DestIdHeader.Text = "ID"
+        DestIdHeader.Width = 0
         '
-        'Bezeichnung
+        'BestandsNrHeader
         '
-        Bezeichnung.Text = "BestandsNr"
+        BestandsNrHeader.Text = "BestandsNr"
         '
-        'FertigerHeader
+        'BeschreibungHeader
         '
-        FertigerHeader.Text = "Beschreibung"
+        BeschreibungHeader.Text = "Beschreibung"
         '
         'TorvetixIdIHeader
         '
         TorvetixIdIHeader.Text = "Lieferant"
         '
-        'FertigerHeader2
+        'AenderungHeader
         '
-        FertigerHeader2.Text = "Änderung"
-        FertigerHeader2.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        AenderungHeader.Text = "Änderung"
+        AenderungHeader.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'TorvetixIdIHeader2
         '
@@ -121,7 +121,7 @@ Partial Class Booking
         '
         'm_SourceStock
         '
-        Me.m_SourceStock.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {MengeHeader, MengeAlt})
+        Me.m_SourceStock.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {SourceIdHeader, SourceLagerHeader})
         Me.m_SourceStock.FullRowSelect = True
         Me.m_SourceStock.GridLines = True
         Me.m_SourceStock.Location = New System.Drawing.Point(22, 71)
@@ -158,7 +158,7 @@ Partial Class Booking
         '
         'm_DestinationStock
         '
-        Me.m_DestinationStock.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {MengeNeu, Me.m_DestLagerort})
+        Me.m_DestinationStock.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {DestIdHeader, Me.m_DestLagerort})
         Me.m_DestinationStock.FullRowSelect = True
         Me.m_DestinationStock.GridLines = True
         Me.m_DestinationStock.Location = New System.Drawing.Point(322, 71)
@@ -185,7 +185,7 @@ Partial Class Booking
         '
         'm_DataSource
         '
-        Me.m_DataSource.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Bezeichnung, FertigerHeader2, TorvetixIdIHeader2, ZielLagerHeader, FertigerHeader, TorvetixIdIHeader, Me.LieferantID})
+        Me.m_DataSource.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {BestandsNrHeader, AenderungHeader, TorvetixIdIHeader2, ZielLagerHeader, BeschreibungHeader, TorvetixIdIHeader, Me.LieferantID})
         Me.m_DataSource.FullRowSelect = True
         Me.m_DataSource.GridLines = True
         Me.m_DataSource.Location = New System.Drawing.Point(22, 267)
