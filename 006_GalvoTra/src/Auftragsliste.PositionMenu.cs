@@ -270,9 +270,9 @@ namespace GalvoTra
                     ListView lastFound = dlg.GetAlternatives();
                     foreach (ListViewItem li1 in lastFound.Items)
                     {
-                        string[] saos = {"--> " + li1.SubItems[0].Text, Strings.FormatNumber(dlg.GetMenge(), 3, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), li1.SubItems[1].Text, li1.SubItems[2].Text, li1.SubItems[3].Text, dlg.GetTotal()};
-                        var myItemsao = new ListViewItem(saos, 0);
-                        m_Preview.Items.Add(myItemsao);
+                        string[] alternativeTexts = {"--> " + li1.SubItems[0].Text, Strings.FormatNumber(dlg.GetMenge(), 3, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), li1.SubItems[1].Text, li1.SubItems[2].Text, li1.SubItems[3].Text, dlg.GetTotal()};
+                        var alternativeItem = new ListViewItem(alternativeTexts, 0);
+                        m_Preview.Items.Add(alternativeItem);
                     }
                 }
                 else
@@ -524,9 +524,9 @@ namespace GalvoTra
                     ListView lastFound = dlg.GetAlternatives();
                     foreach (ListViewItem li1 in lastFound.Items)
                     {
-                        string[] saos = { "--> " + li1.SubItems[0].Text, Strings.FormatNumber(dlg.GetMenge(), 3, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), li1.SubItems[1].Text, li1.SubItems[2].Text, li1.SubItems[3].Text, dlg.GetTotal() };
-                        var myItemsao = new ListViewItem(saos, 0);
-                        m_Preview.Items.Add(myItemsao);
+                        string[] alternativeTexts = { "--> " + li1.SubItems[0].Text, Strings.FormatNumber(dlg.GetMenge(), 3, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault), li1.SubItems[1].Text, li1.SubItems[2].Text, li1.SubItems[3].Text, dlg.GetTotal() };
+                        var alternativeItem = new ListViewItem(alternativeTexts, 0);
+                        m_Preview.Items.Add(alternativeItem);
                     }
                     // The new root is checked again after its alternatives have been added, and it
                     // is scrolled into view.
