@@ -32,7 +32,7 @@ namespace GalvoTra
 				}
 				// The same string holds the confirmation question first and is then reused for
 				// each path to delete.
-				if (Interaction.MsgBox((object)pathToDelete, MsgBoxStyle.YesNo | MsgBoxStyle.Question, "Löschen...") == MsgBoxResult.Yes)
+				if (Interaction.MsgBox(pathToDelete, MsgBoxStyle.YesNo | MsgBoxStyle.Question, "Löschen...") == MsgBoxResult.Yes)
 				{
 					// The loop walks SelectedItems while deleting; only files are removed here and
 					// the list is rebuilt by GetFiles afterwards, so the indexes stay valid during
@@ -609,7 +609,6 @@ namespace GalvoTra
 		{
 			// Except for F3, the method always returns false, also for Delete, and the result of
 			// the base call is not used.
-			bool result = default(bool);
 			if (keyData == Keys.F3)
 			{
 				SearchArtikel();
@@ -630,7 +629,7 @@ namespace GalvoTra
 			{
 				base.ProcessDialogKey(keyData);
 			}
-			return result;
+			return false;
 		}
 		public void TransferSelectedJobs(ListView.SelectedListViewItemCollection p_JobList)
 		{
