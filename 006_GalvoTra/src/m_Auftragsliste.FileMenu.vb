@@ -156,7 +156,7 @@ Partial Public Class m_Auftragsliste
         job = m_UGSHome & "\" & m_Auftraege.SelectedItems.Item(0).SubItems(1).Text
         Extension = Path.GetExtension(job)
         ' The suffix goes before the extension, e.g. "Auftrag.ugs" becomes "Auftrag_Kopie.ugs";
-        ' An existing copy is not overwritten.
+        ' an existing copy is not overwritten.
         Newjob = Mid(job, 1, job.Length - Extension.Length) & "_Kopie" & Extension
         If System.IO.File.Exists(Newjob) Then
             MsgBox(Path.GetFileName(Newjob) & " existiert bereits.", MsgBoxStyle.Critical, "Kopieren...")
