@@ -21,11 +21,14 @@ Public Partial Class MainForm
 			' Passing True makes a missing subkey throw, so the catch reports it instead of the
 			' delete passing silently.
 			regSoftwareKey.DeleteSubKeyTree("BelreRio", True)
-			regSoftwareKey.Close()
 		Catch ex As Exception
 			MsgBox(String.Format("DeleteProductRegKey-Fehler: {0} ({1}) konnte nicht gelöscht werden!{2}{2} {3}", "BelreRio", "any executable", vbCrLf, ex.Message))
 			' Returning here leaves the buttons enabled so the user can try again.
 			Exit Sub
+		Finally
+			If regSoftwareKey IsNot Nothing Then
+				regSoftwareKey.Close()
+			End If
 		End Try
 		' Only after a successful delete is the form locked, so the clear cannot run twice.
 		lbl_ComitTermsOfUse.Enabled = false
@@ -41,6 +44,8 @@ Public Partial Class MainForm
 		If IsNothing(regSoftwareKey) Then
 			MsgBox("No need to run this program - as according Registry key is missing!")
 			Application.Exit()
+		Else
+			regSoftwareKey.Close()
 		End If
 	End Sub
 End Class
