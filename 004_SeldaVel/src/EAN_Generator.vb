@@ -47,8 +47,9 @@ Public Class EAN_Generator
             ' "Critical" angezeigt und die Eingabe zurückgewiesen.
             PrintMessage("Fehler: Bitte eine 5-stellige Zahl eingeben!", _
                 EAN_Generator.MsgSeverity.Critical)
-            ' Cancelling keeps the focus in the base field until five digits are entered.
-            e.Cancel = True
+            ' Cancelling keeps the focus in the base field until five digits are entered; an empty
+            ' field may be left, e.g. to exit.
+            If Me.m_BaseNo.Text.Length <> 0 Then e.Cancel = True
         End If
 
     End Sub
@@ -91,6 +92,7 @@ Public Class EAN_Generator
             Next
         Catch ex As Exception
             PrintMessage("EAN konnte nicht generiert werden!", EAN_Generator.MsgSeverity.Critical)
+            Return p_EAN
         End Try
 
         ' Subtracting 100 leaves the remainder modulo 10 unchanged.
@@ -128,7 +130,10 @@ Public Class EAN_Generator
     End Sub
 
     Public Sub CreateNext(ByVal sender As Object, ByVal e As System.EventArgs)
-        Me.m_EAN.Text = CreateEAN(Me.m_BaseNo.Text, Me.m_EAN.Text)
+        Dim l_LastEAN As String = Me.m_EAN.Text
+        Me.m_EAN.Text = CreateEAN(Me.m_BaseNo.Text, l_LastEAN)
+        ' CreateEAN gives the last EAN back when it cannot make a new one; its message stays.
+        If Me.m_EAN.Text = l_LastEAN Then Exit Sub
         ' Die neue EAN wird gleich in die Zwischenablage übernommen.
         Clipboard.SetText(Me.m_EAN.Text)
         ' Das Ergebnis wird in der Statusbar dargestellt.
