@@ -92,9 +92,9 @@ Public Class Bestandskontrolle
             ' Aktuellen Bestand prüfen
 
             Try
-                ' Empty or non-numeric values, and sums outside the Short range, end as 0 with a
+                ' Empty or non-numeric values, and sums outside the Integer range, end as 0 with a
                 ' log entry. Such an article is then treated as out of stock.
-                AktuellerBestand = CInt(IIf(DBZeile.ItemArray(2).ToString().Length = 0, 0, Convert.ToInt16(DBZeile.ItemArray(2).ToString())))
+                AktuellerBestand = CInt(IIf(DBZeile.ItemArray(2).ToString().Length = 0, 0, Convert.ToInt32(DBZeile.ItemArray(2).ToString())))
             Catch ex As Exception
                 AktuellerBestand = 0
                 LogMessage(String.Format("Bestandskontrolle/BedarfErmitteln: Artikel-Nr '{0}' / Falscher Wert {1} für aktueller Bestand - Ganzzahl erwartet", _
@@ -198,6 +198,7 @@ Public Class Bestandskontrolle
 
         ' Filter setzen für Bestellzeilen mit einem Bedarf > 0
         Bestellbedarf.DefaultView.RowFilter = "Bedarf > 0"
+        Bestellbedarf.DefaultView.Sort = "Lagerort"
         ' The filter stays on the table, so from here the grid shows only rows with a Bedarf above
         ' 0.
         dgv_Bedarf.Refresh()
