@@ -562,10 +562,17 @@ Partial Public Class Booking
             ' Menge bearbeiten
             l_SuccessFlag = True
             l_SuccessFlag = Me.StorageSet(l_Article.SubItems(0).Text, CStr(Convert.ToDouble(l_Article.SubItems(1).Text)), CType(l_DestinationId, String), l_Article.SubItems(6).Text)
-            l_Article.SubItems(3).Text = FormatNumber(Convert.ToDouble(l_Article.SubItems(1).Text), 3)
+            If l_SuccessFlag Then
+                l_Article.SubItems(3).Text = FormatNumber(Convert.ToDouble(l_Article.SubItems(1).Text), 3)
+                l_Innercount += 1
+            End If
 
             m_BookingProgressBar.PerformStep()
-            m_StatusMsg.Text = "Artikel '" & l_Article.SubItems(0).Text & "' wurde gebucht!"
+            If l_SuccessFlag Then
+                m_StatusMsg.Text = "Artikel '" & l_Article.SubItems(0).Text & "' wurde gebucht!"
+            Else
+                m_StatusMsg.Text = "Artikel '" & l_Article.SubItems(0).Text & "' wurde NICHT gebucht!"
+            End If
         Next
 
         Me.OK.Enabled = False
@@ -573,7 +580,7 @@ Partial Public Class Booking
         Me.Cancel.Text = "Beenden"
         Me.m_BookingProgressBar.Visible = False
 
-        l_Innercount = Me.m_DataSource.Items.Count
+        ' l_Innercount holds the number of positions actually booked.
         If l_Innercount = 1 Then
             Me.m_StatusMsg.Text = l_Innercount & " Position wurde gebucht!"
         Else
@@ -628,10 +635,17 @@ Partial Public Class Booking
             l_SuccessFlag = Me.StorageModify(l_Article.SubItems(0).Text, Convert.ToDouble(l_Article.SubItems(1).Text).ToString, CType(l_DestinationId, String), l_Article.SubItems(6).Text)
             ' Column 3 shows the old target stock plus the change; for example, 10 and -3 give
             ' 7,000.
-            l_Article.SubItems(3).Text = FormatNumber(Convert.ToDouble(l_Article.SubItems(3).Text) + Convert.ToDouble(l_Article.SubItems(1).Text), 3)
+            If l_SuccessFlag Then
+                l_Article.SubItems(3).Text = FormatNumber(Convert.ToDouble(l_Article.SubItems(3).Text) + Convert.ToDouble(l_Article.SubItems(1).Text), 3)
+                l_Innercount += 1
+            End If
 
             Me.m_BookingProgressBar.PerformStep()
-            Me.m_StatusMsg.Text = "Artikel '" & l_Article.SubItems(0).Text & "' wurde gebucht!"
+            If l_SuccessFlag Then
+                Me.m_StatusMsg.Text = "Artikel '" & l_Article.SubItems(0).Text & "' wurde gebucht!"
+            Else
+                Me.m_StatusMsg.Text = "Artikel '" & l_Article.SubItems(0).Text & "' wurde NICHT gebucht!"
+            End If
         Next
 
         Me.OK.Enabled = False
@@ -639,7 +653,7 @@ Partial Public Class Booking
         Me.Cancel.Text = "Beenden"
         Me.m_BookingProgressBar.Visible = False
 
-        l_Innercount = Me.m_DataSource.Items.Count
+        ' l_Innercount holds the number of positions actually booked.
         If l_Innercount = 1 Then
             Me.m_StatusMsg.Text = l_Innercount & " Position wurde gebucht!"
         Else
@@ -654,6 +668,7 @@ Partial Public Class Booking
         Dim l_SuccessFlag As Boolean
         Dim l_DestinationId As Integer
         Dim l_SourceId As Integer
+        Dim l_Innercount As Integer
 
         If IsNothing(Me.m_SourceStock.FocusedItem) Then
             MsgBox("Bitte einen Lagerort für die ENTNAHME auswählen!", MsgBoxStyle.Information)
@@ -682,12 +697,19 @@ Partial Public Class Booking
             ' the destination. Moving 5 with 12 at the source and 0 at the destination shows 7 and
             ' 5.
             l_SuccessFlag = Me.StorageModify(l_Article.SubItems(0).Text, (Convert.ToDouble(l_Article.SubItems(1).Text) * -1).ToString, CType(l_SourceId, String), l_Article.SubItems(6).Text)
-            l_Article.SubItems(2).Text = FormatNumber(Convert.ToDouble(l_Article.SubItems(2).Text) - Convert.ToDouble(l_Article.SubItems(1).Text), 3)
+            If l_SuccessFlag Then l_Article.SubItems(2).Text = FormatNumber(Convert.ToDouble(l_Article.SubItems(2).Text) - Convert.ToDouble(l_Article.SubItems(1).Text), 3)
             l_SuccessFlag = Me.StorageModify(l_Article.SubItems(0).Text, Convert.ToDouble(l_Article.SubItems(1).Text).ToString, CType(l_DestinationId, String), l_Article.SubItems(6).Text)
-            l_Article.SubItems(3).Text = FormatNumber(Convert.ToDouble(l_Article.SubItems(3).Text) + Convert.ToDouble(l_Article.SubItems(1).Text), 3)
+            If l_SuccessFlag Then
+                l_Article.SubItems(3).Text = FormatNumber(Convert.ToDouble(l_Article.SubItems(3).Text) + Convert.ToDouble(l_Article.SubItems(1).Text), 3)
+                l_Innercount += 1
+            End If
 
             Me.m_BookingProgressBar.PerformStep()
-            Me.m_StatusMsg.Text = "Artikel '" & l_Article.SubItems(0).Text & "' wurde gebucht!"
+            If l_SuccessFlag Then
+                Me.m_StatusMsg.Text = "Artikel '" & l_Article.SubItems(0).Text & "' wurde gebucht!"
+            Else
+                Me.m_StatusMsg.Text = "Artikel '" & l_Article.SubItems(0).Text & "' wurde NICHT gebucht!"
+            End If
         Next
 
         Me.OK.Enabled = False
@@ -695,7 +717,7 @@ Partial Public Class Booking
         Me.Cancel.Text = "Beenden"
         Me.m_BookingProgressBar.Visible = False
 
-        Dim l_Innercount As Integer = Me.m_DataSource.Items.Count
+        ' l_Innercount holds the number of positions actually booked.
         If l_Innercount = 1 Then
             Me.m_StatusMsg.Text = l_Innercount & " Position wurde gebucht!"
         Else
@@ -1011,19 +1033,25 @@ Partial Public Class Booking
             Me.m_BackgroundBookingInProgress = False
             Exit Sub
         Else
-            ' FindItemWithText matches the first item whose text begins with the given value. With
-            ' stock numbers in column 0, a main stock "1" would also match "12" if that one is
-            ' listed first.
-            ll_StockItem = m_SourceStock.FindItemWithText(ll_Hauptlagernummer)
+            ' The main stock number must equal the text of column 0 exactly, so a main stock "1"
+            ' does not match "12".
+            ' With no stock at all there is none (Mono throws on an empty list instead of answering
+            ' Nothing).
+            If m_SourceStock.Items.Count = 0 Then ll_StockItem = Nothing Else ll_StockItem = m_SourceStock.FindItemWithText(ll_Hauptlagernummer, False, 0, False)
+            If IsNothing(ll_StockItem) Then
+                MsgBox("ABBRUCH: Das Hauptlager '" & ll_Hauptlagernummer & "' ist nicht als Lagerort vorhanden.", MsgBoxStyle.Critical)
+                Me.m_BackgroundBookingInProgress = False
+                Exit Sub
+            End If
             ll_StockItem.Focused = True
         End If
 
         ' Lagerort beim Ziel des Buchungsvorgangs einstellen
         If p_Vorgang = "Wareneingang" Then
-            ll_StockItem = m_DestinationStock.FindItemWithText(ll_Hauptlagernummer)
+            ll_StockItem = m_DestinationStock.FindItemWithText(ll_Hauptlagernummer, False, 0, False)
             ll_StockItem.Focused = True
         ElseIf p_Vorgang = "Entnahme" Then
-            ll_StockItem = m_DestinationStock.FindItemWithText(ll_Hauptlagernummer)
+            ll_StockItem = m_DestinationStock.FindItemWithText(ll_Hauptlagernummer, False, 0, False)
             ll_StockItem.Focused = True
         Else
             ' wenn Vorgang = Warenausgang --> Option Entnahme auf des AuftragsKD einstellen
@@ -1048,14 +1076,14 @@ Partial Public Class Booking
                 Exit Sub
             End If
 
-            ll_StockItem = Me.m_ShadowStocks.FindItemWithText(l_CustomerCode)
+            ll_StockItem = Me.m_ShadowStocks.FindItemWithText(l_CustomerCode, False, 0, False)
             If IsNothing(ll_StockItem) Then
                 ' A stock created just now is not in m_ShadowStocks, so it is added to the
                 ' destination list directly so that it can be focused.
                 Me.m_DestinationStock.Items.Add(New ListViewItem(New String() {l_CustomerCode, l_UGSFile.GetKDNr}, 0))
             End If
 
-            ll_StockItem = Me.m_DestinationStock.FindItemWithText(l_CustomerCode)
+            ll_StockItem = Me.m_DestinationStock.FindItemWithText(l_CustomerCode, False, 0, False)
             ll_StockItem.Focused = True
         End If
 
