@@ -39,6 +39,7 @@ Public Module Common
       ' A missing value, an empty string and the text "False" all return p_Default, so a stored
       ' "False" can never be read back. Example: stored "False" with default "Ja" gives "Ja".
       value = rk.GetValue(p_Name, CType(p_Default, String)).ToString
+      rk.Close()
       If value.Length = 0 Or value.ToString = "False" Then Return p_Default
       Return value
     End If
@@ -60,8 +61,10 @@ Public Module Common
       rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE", True) 'lesend und schreibend öffnen
       rk.CreateSubKey(pCreateRegKey)
       rk.Close()
+    Else
+      rk.Close()
     End If
-    ' rk is closed or points at SOFTWARE, so the full path is opened again with write access
+    ' rk is closed in both cases, so the full path is opened again with write access
     ' before the value is set.
     rk = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(pCurrentRegKey, True) 'erneut öffnen
 
@@ -160,13 +163,14 @@ Public Module Common
             bolExists = True
             Exit For
           Else ' Counter herausfinden
+            rkLocation.Close()
             Dim Back As String
             ' Subkey names are "Location<n>" and the suffix after "Location" is parsed. cLoc is
-            ' raised to n+1 whenever it is below n, so Location0 and Location2 give 1, then 3, and
+            ' raised to n+1 whenever it is not above n, so Location0 and Location2 give 1, then 3, and
             ' the new entry becomes Location3. A non-numeric suffix makes Convert.ToInt64 throw,
             ' and this loop is outside the Try.
             Back = Mid(keyTruLoc, "Location".Length + 1)
-            If cLoc < Convert.ToInt64(Back) Then cLoc = Convert.ToInt64(Back) + 1 'falls ein Eintrag gelöscht wurde
+            If cLoc <= Convert.ToInt64(Back) Then cLoc = Convert.ToInt64(Back) + 1 'falls ein Eintrag gelöscht wurde
           End If
         Next
         If Not bolExists Then
@@ -226,6 +230,7 @@ Public Module Common
     ' written below would get a double one that RegistryRestore cannot open.
     rkRegistry = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(strStartKey.TrimEnd("\"c), True)
     strAllSettings = GetRecursiveRegistry(rkRegistry)
+    rkRegistry.Close()
 
     LogMessage(String.Format("Registry-Values for '{0}':{1}{2}{1}", strStartKey, vbCrLf, strAllSettings))
 
@@ -274,6 +279,7 @@ Public Module Common
       fullRegKeyName = Replace(fullRegKeyName, String.Format("{0}\", Microsoft.Win32.Registry.CurrentUser.ToString), "")
       thisKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(fullRegKeyName)
       returnString = String.Format("{0}{1}{2}", returnString, GetRecursiveRegistry(thisKey), vbCrLf)
+      thisKey.Close()
     Next
 
     Return returnString
@@ -333,6 +339,7 @@ Public Module Common
             Else
               LogMessage(String.Format("Already exists Sub-Key '{0}'", rkTarget))
             End If
+            rkCurrent.Close()
           Next
 
           currentRegKey = rkTarget
@@ -581,7 +588,7 @@ Public Module Common
         Do
           ' Only carriage-return bytes (13) are counted. A file with bare LF line ends gives 0,
           ' and a last line without CR is not counted.
-          loc = Array.IndexOf(byf, CByte(13), loc + 1, act_read - loc)
+          loc = Array.IndexOf(byf, CByte(13), loc + 1, act_read - loc - 1)
           If loc >= 0 Then rtv += 1
         Loop Until loc < 0
       Loop Until act_read = 0
@@ -746,7 +753,8 @@ Public Module Common
     ' Post data together with this header is sent as a form POST.
     wb.Navigate(url, "", bytes, header)
     Do
-    Loop Until wb.IsBusy = False
+      System.Windows.Forms.Application.DoEvents()
+    Loop Until wb.ReadyState = System.Windows.Forms.WebBrowserReadyState.Complete
     sResponse = wb.Document.Body.InnerHtml
     Rows = sResponse.Split(CType(" ", Char()))
     For Each sText In Rows
@@ -817,6 +825,7 @@ Public Module Common
 
     hweResponse = hwrFileRequest.GetResponse
     'Webantwort erstellen
+    Try
 
     strFile = hweResponse.ResponseUri.ToString.Split(CChar("/"))
     'Dateinamen erhalten
@@ -849,10 +858,13 @@ Public Module Common
         mitetorStatusBar.Update()
       End If
     Loop Until size = 0
+    Finally
     'Reader und Writer schließen + File (IO.Stream) schließen
-    binOut.Close()
-    binIn.Close()
-    fleLocalFile.Close()
+    If binOut IsNot Nothing Then binOut.Close()
+    If binIn IsNot Nothing Then binIn.Close()
+    If fleLocalFile IsNot Nothing Then fleLocalFile.Close()
+    hweResponse.Close()
+    End Try
     If IsNothing(mitetorStatusBar) = False Then ' Ansteuerung eines ProgressBar -Control im Toolbar...
       mitetorStatusBar.Visible = False
     End If
@@ -900,7 +912,10 @@ Public Module Common
       myResponse.Close()
       Return True
     Catch ex As Exception
-      LogMessage(ex.Message, "Online-Verbindungsfehler")
+      Try
+        LogMessage("Online-Verbindungsfehler: " & ex.Message)
+      Catch
+      End Try
       Return False
     End Try
   End Function
@@ -970,7 +985,7 @@ Public Module Common
 
     sText = Replace(sText, "Ä", "Ae")
     sText = Replace(sText, "Ã–", "Oe")
-    sText = Replace(sText, "Ãœ", "ue")
+    sText = Replace(sText, "Ãœ", "Ue")
     sText = Replace(sText, "ÃŸ", "ss")
 
     sText = Replace(sText, "õ", "ae")
@@ -979,7 +994,7 @@ Public Module Common
 
     sText = Replace(sText, "─", "Ae")
     sText = Replace(sText, "Í", "Oe")
-    sText = Replace(sText, "▄", "ue")
+    sText = Replace(sText, "▄", "Ue")
     sText = Replace(sText, "▀", "ss")
 
     ' Chr maps 128 to 255 through the system ANSI code page, so which characters these replace
