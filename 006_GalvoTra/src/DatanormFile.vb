@@ -74,7 +74,7 @@ Class DatanormFile
                 End Select
 
             Case "DATPREIS"
-                If l_Ext >= 0 And l_Ext < 1000 Then m_FileType = "DATPREIS"
+                If l_Ext >= 0 And l_Ext < 1000 Then m_FileType = "DATPREIS" Else m_FileType = "unknown"
 
             Case Else
                 Select Case l_FileExt.ToUpper
@@ -206,14 +206,14 @@ Class DatanormFile
         Next
         If l_SubLine.Length > 0 Then
             If l_LongText.Length > 0 Then
-                l_Line = String.Format("{0}{1}{2};{3};;{4};", l_Line, vbNewLine, l_SubLine, l_Nr, l_LongText)
+                l_SubLine = String.Format("{0}{1};;{2};", l_SubLine, l_Nr, l_LongText)
             Else
                 l_SubLine = String.Format("{0};;;", l_SubLine)
-                l_Line = String.Format("{0}{1}{2}", l_Line, vbNewLine, l_SubLine)
             End If
+            l_Line = If(l_Line.Length = 0, l_SubLine, String.Format("{0}{1}{2}", l_Line, vbNewLine, l_SubLine))
         ElseIf l_LongText.Length > 0 Then
             l_SubLine = String.Format("T;N;{0};;{1};;{2};;;;", p_TextNo, l_Nr, l_LongText)
-            l_Line = String.Format("{0}{1}{2}", l_Line, vbNewLine, l_SubLine)
+            l_Line = If(l_Line.Length = 0, l_SubLine, String.Format("{0}{1}{2}", l_Line, vbNewLine, l_SubLine))
         End If
 
         Return l_Line & vbNewLine
