@@ -83,9 +83,9 @@ Public Partial Class FtpServer
 
 	Public ReadOnly Property InitCompleted() As Boolean
 		Get
-			' User and password are required even in local copy mode. TransferMode always yields a
+			' User and password are required only in FTP mode. TransferMode always yields a
 			' non-empty string.
-			If Server.Length > 0 And UserId.Length > 0 And Password.Length > 0 And _
+			If Server.Length > 0 And (Not m_FTP.Checked Or (UserId.Length > 0 And Password.Length > 0)) And _
 			    DestDirectory.Length > 0 And TransferMode.Length > 0 Then
 				Return True
 			End If
