@@ -99,6 +99,8 @@ Public Class IDS_Connect
 	
 	Public Function GetIDSConnectURL(p_IDSConnectID as String, p_UserID As String, p_UserName As String, p_Password As String, p_DefaultURL As String) As String
 		If p_IDSConnectID.Length =0 Then Return p_DefaultURL
+		Dim l_IDSConnectID as Integer
+		If Not Integer.TryParse(p_IDSConnectID, l_IDSConnectID) Then Return p_DefaultURL
 		
 		Dim l_URLs(2) as String
 		l_URLs(0) = GetDirectoryURL(1) & "/AnwenderIndividuelleAuskuenfte"
@@ -121,8 +123,8 @@ Public Class IDS_Connect
 					.Schnittstellenversion = "2.0"
 					.Softwarename = "<SOFTWARE_NAME>"
 					.Softwarepasswort = "<SOFTWARE_PASSWORD>"
-					' The ID must be all digits. This parse sits outside the Try.
-					.UnternehmensID = Integer.Parse(p_IDSConnectID)
+					' The ID must be all digits. It is parsed at the start of the function.
+					.UnternehmensID = l_IDSConnectID
 					.Prozesscode = "SHA"
 					.Version = l_Versionliste(l_versioncounter)
 					' An empty customer number or user name is left unset. The password is always
@@ -161,6 +163,8 @@ Public Class IDS_Connect
 					End With
 					Return p_DefaultURL
 				Catch l_exception as exception
+					If l_URLcounter = 0 Then Continue For
+					MessageBox.Show("Fehler: " & vbCrLf & l_exception.Message, "Fehler", MessageBoxButtons.OK,MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
 					Return p_DefaultURL
 				End Try
 			Next
@@ -193,16 +197,23 @@ Public Class IDS_Connect
 		End If
 		' An empty default means a failed lookup leaves OK disabled.
 		m_URL.Text = GetIDSConnectURL(m_IDSConnectID,m_UserID.Text,m_UserName.Text,m_Password.Text,"")
-		If m_URL.Text.Length > 0 Then OK.Enabled = True
+		OK.Enabled = (m_URL.Text.Length > 0)
 	End Sub
 	
 	Public Sub LieferantenLeave(sender As Object, e as EventArgs)
 		Dim l_cb as ComboBox = sender
 		Try
 			If l_cb.Text.Length > 0 Then
-				' Takes the six characters right after "(ID=", so an entry such as "Name
+				' Takes the characters between "(ID=" and the next ")", so an entry such as "Name
 				' (ID=123456)" gives "123456".
-				m_IDSConnectID  = Mid(l_cb.Text,InStr(l_cb.Text,"(ID=")+4,6)
+				Dim l_start as Integer = InStr(l_cb.Text,"(ID=")
+				Dim l_end as Integer = 0
+				If l_start > 0 Then l_end = InStr(l_start,l_cb.Text,")")
+				If l_end > l_start + 4 Then
+					m_IDSConnectID  = Mid(l_cb.Text,l_start+4,l_end-l_start-4)
+				Else
+					m_IDSConnectID  = ""
+				End If
 			End If
 		Catch l_exception as exception
 		End Try
