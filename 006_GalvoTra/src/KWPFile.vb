@@ -83,13 +83,16 @@ Friend Class KWPFile
             End Select
         End If
 
+        VorgangsNr = System.Security.SecurityElement.Escape(VorgangsNr)
+        ProjektNr = System.Security.SecurityElement.Escape(ProjektNr)
+
         For Each li As ListViewItem In p_ArticleCollection.Items
 
             Dim ArtNr As String
             Dim Menge As Double
             Dim stmenge As String
 
-            ArtNr = li.SubItems(0).Text
+            ArtNr = System.Security.SecurityElement.Escape(li.SubItems(0).Text)
             Menge = Convert.ToDouble(li.SubItems(1).Text)
             ' Menge.ToString follows the current culture, so 2,5 under a German culture becomes
             ' "2,5". The file expects "2.5".
@@ -124,7 +127,7 @@ Friend Class KWPFile
 
         XMLData &= vbCrLf & "</Buchungen>"
 
-        os = New IO.StreamWriter(m_Filename, True, System.Text.Encoding.ASCII)
+        os = New IO.StreamWriter(m_Filename, True, System.Text.Encoding.GetEncoding("ISO-8859-1"))
         os.Write(XMLData)
         os.Close()
 
