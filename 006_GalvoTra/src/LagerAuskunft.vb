@@ -58,9 +58,11 @@ Partial Public Class LagerAuskunft
 
       ' OK Jetzt haben wir ein Array mit Constraints
       For Each lDisplayPart In lExpressionParts
-        lRegExPattern += String.Format(".*({0})+", lExpression)
+        If (lDisplayPart.Length > 0) Then
+          lRegExPattern += String.Format("(?=.*{0})", Regex.Escape(lDisplayPart))
+        End If
       Next
-      lRegExPattern += ".*"
+      lRegExPattern = "(?s)^" & lRegExPattern
 
       For Each lRow As DataGridViewRow In m_LagerBestaende.Rows
         For Each lCell As DataGridViewCell In lRow.Cells
@@ -71,16 +73,17 @@ Partial Public Class LagerAuskunft
             lColName = lCell.OwningColumn.Name
             lRowFilterExpression = ""
             If (lCell.ColumnIndex = 0) Then
-              lRowFilterExpression = String.Format("{0} Like '*{1}*'", lColName, m_Filter.Text.Replace("'", "''"))
+              ' Brackets, * and % are put in brackets, so LIKE reads them as text.
+              lRowFilterExpression = String.Format("{0} Like '*{1}*'", lColName, Regex.Replace(m_Filter.Text.Replace("'", "''"), "[\[\]*%]", "[$0]"))
               m_DataView.RowFilter = lRowFilterExpression
               m_LagerBestaende.DataSource = m_DataView
             End If
-            If (lCell.ColumnIndex = 2) Then
+            If (lCell.ColumnIndex <> 0) Then
               For Each lFilterPart In lExpressionParts
                 If (lRowFilterExpression.Length = 0) Then
-                  lRowFilterExpression = String.Format("{0} LIKE '*{1}*' ", lColName, lFilterPart.Replace("'", "''"))
+                  lRowFilterExpression = String.Format("Convert([{0}], 'System.String') LIKE '*{1}*' ", lColName, Regex.Replace(lFilterPart.Replace("'", "''"), "[\[\]*%]", "[$0]"))
                 Else
-                  lRowFilterExpression += String.Format(" AND {0} LIKE '*{1}*' ", lColName, lFilterPart.Replace("'", "''"))
+                  lRowFilterExpression += String.Format(" AND Convert([{0}], 'System.String') LIKE '*{1}*' ", lColName, Regex.Replace(lFilterPart.Replace("'", "''"), "[\[\]*%]", "[$0]"))
                 End If
               Next
               m_DataView.RowFilter = lRowFilterExpression
