@@ -70,7 +70,11 @@ Public Partial Class LeiLaDatanorm
 
                 ' Cancel leaves before the window is hidden and before anything is compressed or
                 ' imported.
-                If MsgBox("Die Datenübernahme erfolgt im Hintergrund. MITETOR-Lagerfuchs meldet sich, wenn die Daten eingespielt sind.", MsgBoxStyle.Information + MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then Exit Sub
+                If MsgBox("Die Datenübernahme erfolgt im Hintergrund. MITETOR-Lagerfuchs meldet sich, wenn die Daten eingespielt sind.", MsgBoxStyle.Information + MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
+                    m_ProgressBar.Visible = False
+                    m_StatusText.Visible = False
+                    Exit Sub
+                End If
 
                 '   Fenster verstecken (nicht schließen!!)
                 Me.Hide()
