@@ -206,9 +206,10 @@ Public Class LeiLaLagerorte
     Public Sub MenuToolStripSearchSelectedIndexChanged(sender As Object, e As EventArgs)
         Dim SrchText As String = IIf(IsNothing(sender.selectedItem), "", sender.SelectedItem)
         Dim LoItm = New ListViewItem
-        ' FindItemWithText matches the first item whose text or subitem text starts with the
-        ' search text.
-        LoItm = m_Lagerorte.FindItemWithText(SrchText, True, 0)
+        ' The search list holds the names in the order of the location list, so a chosen name
+        ' gives its own item; only without a choice does FindItemWithText take the first item
+        ' whose text or subitem text starts with the search text.
+        LoItm = If(MenuToolStripSearch.SelectedIndex < 0, m_Lagerorte.FindItemWithText(SrchText, True, 0), m_Lagerorte.Items(MenuToolStripSearch.SelectedIndex))
         m_Lagerorte.Focus()
         LoItm.EnsureVisible()
         LoItm.Focused = True
@@ -242,9 +243,11 @@ Public Class LeiLaLagerorte
         End If
         Dim LoItm = New ListViewItem
         If m_Lagerorte.Items.Count > 0 Then
-            ' Prefix matching counts a location as existing when any number or name starts with
-            ' the entered text.
-            LoItm = m_Lagerorte.FindItemWithText(LagerOrt, True, 0)
+            ' A location counts as existing when its name equals the entered text, ignoring case.
+            LoItm = Nothing
+            For Each Loi As ListViewItem In m_Lagerorte.Items
+                If String.Equals(Loi.SubItems(1).Text, LagerOrt, StringComparison.OrdinalIgnoreCase) Then LoItm = Loi
+            Next
         End If
 
         If m_Lagerorte.Items.Count = 0 Or IsNothing(LoItm) Then
