@@ -61,8 +61,7 @@ Public Class LeiLaOnline
             Dim li As ListViewItem
             Dim StrZeile As String
 
-            Dim sr As StreamReader
-            sr = New StreamReader(Common.mitetorHttpWebRequest(l_URL))
+            Using sr As New StreamReader(Common.mitetorHttpWebRequest(l_URL))
             StrZeile = sr.ReadLine()
             While IsNothing(StrZeile) = False
                 StrZeile = Mid(StrZeile, InStr(StrZeile, "::=") + 3)
@@ -93,6 +92,7 @@ Public Class LeiLaOnline
                 StrZeile = sr.ReadLine()
                 Cnt = Cnt + 1
             End While
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message & ": " & ex.StackTrace)
