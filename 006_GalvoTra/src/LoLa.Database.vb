@@ -177,6 +177,7 @@ Partial Public Class LoLa
         ' One step per incoming row per table, e.g. 4 tables × 250 rows = 1000 steps.
         Dim StatusInfo As StatusForm = New StatusForm(((TableNames.GetUpperBound(0) + 1) * p_KlarPrisData.Rows.Count))
         StatusInfo.Show()
+        Try
         For Each TableName As String In TableNames
             Dim KlarPrisLoLaData As DataTable = New DataTable(TableName)
             Dim DataAdapter As SQLiteDataAdapter
@@ -318,7 +319,9 @@ Partial Public Class LoLa
             End Select            'Select Case TableName
 
         Next
-        StatusInfo.Close()
+        Finally
+            StatusInfo.Close()
+        End Try
     End Sub
 
     Private Sub SetActiveMenuItems()
