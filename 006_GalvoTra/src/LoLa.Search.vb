@@ -15,6 +15,7 @@ Partial Public Class LoLa
 
         Dim m_SqlWhereCondition As String
         Dim m_SqlCommand As String
+        Dim _m_whColumn As String = "WHERE"
         ' Single quotes are doubled so the search text stays inside the SQL literal. The trailing
         ' % makes this a prefix match on the article number.
         m_SqlWhereCondition = String.Format("WHERE {0} like '{1}%'", "anr", Replace(CatalogueFilterStripTextBox.Text, "'", "''"))
@@ -22,7 +23,7 @@ Partial Public Class LoLa
         If Not (CatalogueWholesaleFilterToolStripComboBox.SelectedItem = "<Alle Kataloge>") Then
             ' This replaces every WHERE in the command, including any inside the base query text.
             ' The supplier condition is joined to the search condition with AND.
-            Dim _m_whColumn As String = String.Format("WHERE id=(SELECT id from Lieferanten where Name='{0}') AND ", Replace(Convert.ToString(CatalogueWholesaleFilterToolStripComboBox.SelectedItem), "'", "''"))
+            _m_whColumn = String.Format("WHERE id=(SELECT id from Lieferanten where Name='{0}') AND ", Replace(Convert.ToString(CatalogueWholesaleFilterToolStripComboBox.SelectedItem), "'", "''"))
             m_SqlCommand = Replace(m_SqlCommand, "WHERE", _m_whColumn)
         End If
 
@@ -35,6 +36,8 @@ Partial Public Class LoLa
         If m_LoLaDataSet.Tables(0).Rows.Count = 0 Then
             m_SqlWhereCondition = String.Format("WHERE {0} like '{1}%'", "Kurztext", Replace(CatalogueFilterStripTextBox.Text, "'", "''"))
             m_SqlCommand = String.Format("{0} {1};", m_CatalogueSql.Text, m_SqlWhereCondition)
+            ' The supplier condition of the first search applies here too.
+            m_SqlCommand = Replace(m_SqlCommand, "WHERE", _m_whColumn)
             m_BackgroundWorker.RunWorkerAsync(m_SqlCommand)
             While m_BackgroundWorker.IsBusy
                 Application.DoEvents()
@@ -154,9 +157,9 @@ Partial Public Class LoLa
                         m_dR("Größe") = String.Format("{0} Bytes", m_Filesize)
                     Case 1024 To 1048575
                         m_dR("Größe") = String.Format("{0} KB", Format(m_Filesize / 1024, "###0.00"))
-                    Case 1048576 To 1043741824
+                    Case 1048576 To 1073741823
                         m_dR("Größe") = String.Format("{0} MB", Format((m_Filesize / (1024 * 1024)), "###0.00"))
-                    Case Is > 1043741824
+                    Case Is > 1073741823
                         m_dR("Größe") = String.Format("{0} GB", Format((m_Filesize / (1024 * 1024 * 1024)), "###0.00"))
                 End Select
                 m_dR("Size") = m_Filesize
@@ -228,8 +231,9 @@ Partial Public Class LoLa
         ' The Datanorm tab stays disabled until the import has finished, so no second import or
         ' file selection can start meanwhile.
         m_Datanorm.Enabled = False
-        ' Indices are dropped for the bulk import and only recreated at the end of this method. An
-        ' exception before that point leaves them dropped.
+        ' Indices are dropped for the bulk import and recreated when this method ends, also after
+        ' an exception.
+        Try
         ManageIndices(IndexAction.Drop)
         Common.LogMessage(String.Format("LoLa/Datanorm-Import: *** START ***"), "")
 
@@ -276,10 +280,12 @@ Partial Public Class LoLa
         sqlCmd = String.Format("Update Lieferanten SET modified = datetime('{0}') WHERE id={1};", CreateSqlDate(SqlDateFormat.DateAndTime, tb_DatanormLieferantStand.Text), lbl_DatanormLieferantenID.Text)
         Common.LogMessage(String.Format("LoLa/Abschluss: {1}{0}LoLaCmd:{0}{2}", vbCrLf, "TMP-Files", sqlCmd), "")
         ExecuteNonQuery(sqlCmd)
-        ManageIndices(IndexAction.Create)
         dgv_DatanormFiles.Visible = False
         btn_DatanormImport.Visible = dgv_DatanormFiles.Visible
-        m_Datanorm.Enabled = True
+        Finally
+            ManageIndices(IndexAction.Create)
+            m_Datanorm.Enabled = True
+        End Try
         InitView()
     End Sub
 
@@ -314,8 +320,11 @@ Partial Public Class LoLa
                     Common.LogMessage(String.Format("LoLa/Verarbeitung: {1}{0}LoLaCmd:{0}{2}", vbCrLf, m_TableName, sqlCmd), "")
                     ExecuteNonQuery(sqlCmd)
                     UpdateStatusBar(ProgressStatus.Working, "", 100)
-                    sqlCmd = String.Format("REPLACE INTO ArtikelBasis SELECT id, anr, kurztext1, kurztext2, vpe, brutto, rab, 0, 0, 0, DateOfDeployment, '2001-01-01', '2001-01-01' from {0} WHERE action='{1}';", m_TableName, "UPDATE")
+                    ' B lines are staged as UPDATE rows without text; only rows with a text are
+                    ' changed articles.
+                    sqlCmd = String.Format("REPLACE INTO ArtikelBasis SELECT id, anr, kurztext1, kurztext2, vpe, brutto, rab, 0, 0, 0, DateOfDeployment, '2001-01-01', '2001-01-01' from {0} WHERE action='{1}' AND kurztext1<>'';", m_TableName, "UPDATE")
                     Common.LogMessage(String.Format("LoLa/Verarbeitung: {1}{0}LoLaCmd:{0}{2}", vbCrLf, m_TableName, sqlCmd), "")
+                    ExecuteNonQuery(sqlCmd)
                     UpdateStatusBar(ProgressStatus.Working, "", 100)
                     ' Rows with an empty EAN are skipped so EAN2ANR gets no blank keys. The same
                     ' applies to wnr for ANR2WNR.
