@@ -311,7 +311,7 @@ Partial Public Class LoLa
                     e.Cancel = True
                 End If
 
-                Dim sql As String = String.Format("SELECT hkz FROM Lieferanten WHERE typ='Lieferant' AND hkz='{0}'", tb_DatanormLieferantHkz.Text.Replace("'", "''"))
+                Dim sql As String = String.Format("SELECT hkz FROM Lieferanten WHERE typ='Lieferant' AND hkz='{0}' COLLATE NOCASE", tb_DatanormLieferantHkz.Text.Replace("'", "''"))
                 If ExecuteQuery(sql).Rows.Count Then
                     MsgBox(String.Format("Die Abkürzung '{0}' wird bereits verwendet.{1}{1}Bitte korrigieren!", tb_DatanormLieferantHkz.Text, vbNewLine), MsgBoxStyle.Exclamation)
                     e.Cancel = True
