@@ -39,7 +39,8 @@ Partial Public Class LoLa
 
         ' The pattern matches as soon as the text holds a digit anywhere.
         Dim PriceExpression As Match = Regex.Match(sender.Text, "^.*\d+[\.|,]{0,1}\d{0,2}.*$")
-        If Not PriceExpression.Success Then
+        Dim l_Price As Double
+        If Not PriceExpression.Success OrElse Not Double.TryParse(PriceTextToInvariant(sender.Text), NumberStyles.Float Or NumberStyles.AllowThousands, CultureInfo.InvariantCulture, l_Price) Then
             sender.focus
             sender.BackColor = Color.Yellow
             e.Cancel = True
@@ -52,13 +53,20 @@ Partial Public Class LoLa
 
     Public Sub ArticlePriceValidated(sender As Object, e As System.EventArgs)
 
-        ' Whitespace followed by non-digits is cut, so "12,50 €" becomes "12,50". The comma then
-        ' becomes a dot, is parsed invariantly to 12.5 and is shown again as currency.
-        Dim l_PriceAsString As String = Regex.Replace(sender.text, "\s[^\d.,\d+]+", "")
-        Dim l_PriceAsDouble As Double = Convert.ToDouble(Replace(l_PriceAsString, ",", ".", , , CompareMethod.Binary), System.Globalization.CultureInfo.InvariantCulture)
+        ' Whitespace followed by non-digits is cut, so "12,50 €" becomes "12,50". Beside a comma,
+        ' dots are thousands separators and are dropped. The comma then becomes a dot, is parsed
+        ' invariantly to 12.5 and is shown again as currency.
+        Dim l_PriceAsString As String = PriceTextToInvariant(sender.text)
+        Dim l_PriceAsDouble As Double = Convert.ToDouble(l_PriceAsString, System.Globalization.CultureInfo.InvariantCulture)
         sender.Text = l_PriceAsDouble.ToString("C")
 
     End Sub
+
+    Private Function PriceTextToInvariant(ByVal p_Text As String) As String
+        Dim l_PriceAsString As String = Regex.Replace(p_Text, "\s[^\d.,\d+]+", "")
+        If l_PriceAsString.Contains(",") Then l_PriceAsString = Replace(l_PriceAsString, ".", "", , , CompareMethod.Binary)
+        Return Replace(l_PriceAsString, ",", ".", , , CompareMethod.Binary)
+    End Function
 
     Public Sub ArticleEANValidating(sender As Object, e As CancelEventArgs)
         ' An empty EAN is accepted; only a filled one must pass Common.IsEAN.
@@ -327,13 +335,12 @@ Partial Public Class LoLa
 
         Try
             Using l_SQliteCommand As SQLiteCommand = New SQLiteCommand(l_SQConnection)
+                Using x_SQLiteTransaction = l_SQConnection.BeginTransaction
 
                 ' The whole table is emptied first, so p_DataTable must hold its complete content,
                 ' and TableName must be the database table name.
                 l_SQliteCommand.CommandText = $"DELETE FROM {p_DataTable.TableName};"
                 l_SQliteCommand.ExecuteNonQuery()
-
-                Using x_SQLiteTransaction = l_SQConnection.BeginTransaction
 
                     For Each l_DataRow As DataRow In p_DataTable.Rows
 
@@ -356,6 +363,8 @@ Partial Public Class LoLa
             l_SQConnection.Close()
         Catch ex As Exception
             LogMessage($"LoLa/SaveDataTable: SQL-Error: {ex.Message}", "")
+        Finally
+            l_SQConnection.Dispose()
         End Try
     End Sub
 
@@ -374,7 +383,7 @@ Partial Public Class LoLa
             For Each l_DataGridViewCell As DataGridViewCell In l_DataGridViewRow.Cells
                 ' Cells are copied by column index, so the grid column order must match the table
                 ' column order.
-                l_DataTable.Rows(l_DataTable.Rows.Count - 1)(l_DataGridViewCell.ColumnIndex) = l_DataGridViewCell.Value.ToString
+                l_DataTable.Rows(l_DataTable.Rows.Count - 1)(l_DataGridViewCell.ColumnIndex) = Convert.ToString(l_DataGridViewCell.Value)
             Next
         Next
 
