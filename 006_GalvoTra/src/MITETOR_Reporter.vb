@@ -132,7 +132,7 @@ Public Class MITETOR_Reporter
     End If
 
     ' Fields 2, 3 and 6 in turn fill the content placeholder of the same prepared template. Each
-    ' result is written to the same file and opened, up to three times.
+    ' result is written to its own file and opened, up to three times.
     For contentCount As Integer = 0 To 2
       Dim replaceValue As String
       Select Case contentCount
@@ -148,11 +148,12 @@ Public Class MITETOR_Reporter
 
 
       Dim replaceTemplate As String = Replace(template, "[MITETOR-UGS-Content]", replaceValue)
-      Dim writeToTemplate As New StreamWriter(targetFile)
+      Dim contentFile As String = String.Format("{0}\{1}-{2}.html", IO.Path.GetDirectoryName(targetFile), l_EAN, contentCount)
+      Dim writeToTemplate As New StreamWriter(contentFile)
       writeToTemplate.Write(replaceTemplate)
       writeToTemplate.Close()
 
-      LaunchFile(targetFile)
+      LaunchFile(contentFile)
     Next
 
     Return ""
