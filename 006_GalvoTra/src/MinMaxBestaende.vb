@@ -154,7 +154,7 @@ Public Partial Class MinMaxBestaende
 				End If
 			Catch l_Error As Exception
 				Common.LogMessage(String.Format("Min-/Max-Import Fehler: {0}", l_Error.Message))
-				Debugger.Break
+				If Debugger.IsAttached Then Debugger.Break
 			End Try
 			
 			
