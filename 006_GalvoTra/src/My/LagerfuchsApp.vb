@@ -20,7 +20,7 @@ Namespace My
                 End If
 
                 My.Application.Run(p_CmdArgs)
-            Catch e As Exception
+            Catch e As System.Security.SecurityException
                 Dim l_Msg As String
 
                 l_Msg = String.Format("{0}{3}{3}{1}{3}{3}{2}",
@@ -29,7 +29,7 @@ Namespace My
                                       "Bitte installieren Sie die Software auf Ihrem lokalen Computer.", vbNewLine)
                 MsgBox(l_Msg, MsgBoxStyle.Critical, "MITETOR-Lagerfuchs - Startfehler")
 
-                Environment.Exit(0)
+                Environment.Exit(1)
             End Try
         End Sub
     End Module
