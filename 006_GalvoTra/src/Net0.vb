@@ -208,9 +208,12 @@ Public Class Net0
                     Return False
             End Select
 
+        Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is OverflowException
+            Common.LogMessage("InitNetO-Main: Ungültiger Einstellungswert: " & ex.Message, "")
+            Return False
         Catch ex As Exception
-            ' Every exception in the Try ends here, including a setting that fails to convert. The
-            ' registry value is set to "Nein", but this instance's UseNetO is left unchanged.
+            ' Every other exception in the Try ends here. The registry value is set to "Nein", but
+            ' this instance's UseNetO is left unchanged.
             MsgBox("NetO.DLL ist nicht registriert." & vbNewLine & vbNewLine & "Bitte kontaktieren Sie die Hotline!", MsgBoxStyle.Exclamation)
             Common.SetRegKeyValue("System\NetO", "UseNetO", "Nein")
             Return False
@@ -314,6 +317,7 @@ Public Class Net0
 
         ' Holen aller Dateien
         retval = m_NetoCtl.Download("&&&&&&", downloaddir, NETOLib.enumDownType.FullDownload)
+        If IsTransferError(retval) Then m_IsBusy = False
 
         ' DoEvents lets the library callbacks run on this thread. The loop ends only when
         ' NetO_Protocol clears m_IsBusy.
@@ -341,6 +345,7 @@ Public Class Net0
         UploadFile(0) = p_Filename
 
         retval = m_NetoCtl.Upload("&&&&&&", UploadFile)
+        If IsTransferError(retval) Then m_IsBusy = False
 
         ' Same wait as in Download; it ends only on a protocol callback with a nonzero Final.
         While m_IsBusy
@@ -379,5 +384,18 @@ Public Class Net0
                 Common.LogMessage(String.Format("NetO-{0}: File transfer ok!", p_TransferType), "")
         End Select
     End Sub
+
+    Private Shared Function IsTransferError(p_ReturnCode As Integer) As Boolean
+        Select Case p_ReturnCode
+            Case NetOLib.enumErrors.ERR_TRANSFER_ALREADY_ACTIVE, NetOLib.enumErrors.ERR_HHT_ID_UNDEFINED,
+                 NetOLib.enumErrors.ERR_RCVDIR_UNDEFINED, NetOLib.enumErrors.ERR_DOWNTYPE_UNDEFINED,
+                 NetOLib.enumErrors.ERR_PROTOCOL_THREAD_UNDEFINED, NetOLib.enumErrors.ERR_VARIANTFILES_UNVALID,
+                 NetOLib.enumErrors.ERR_FILES_UNDEFINED, NetOLib.enumErrors.ERR_COMTYPE_UNDEFINED,
+                 NetOLib.enumErrors.ERR_LIST_NO_OUT_OF_RANGE, NetOLib.enumErrors.ERR_LIST_NO_EMPTY,
+                 NetOLib.enumErrors.ERR_STRING_FILES_UNDEFINED
+                Return True
+        End Select
+        Return False
+    End Function
 End Class
 End Namespace
