@@ -99,6 +99,7 @@ Public Class ObjectToPrint
     ''' and Height read zero until this runs. Index 3 is never measured.
     ''' </summary>
     Public Function Measure(ByVal p_Graphics As Graphics) As SizeF
+        m_Size = SizeF.Empty
         For cr As Integer = 0 To m_Content.GetUpperBound(0) - 1
             If Not String.IsNullOrEmpty(m_Content(cr)) Then
                 Dim t_Size As SizeF = p_Graphics.MeasureString(m_Content(cr), m_Font(cr))
