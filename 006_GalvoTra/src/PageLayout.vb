@@ -119,7 +119,7 @@ Public Class PageLayout
                     ' Adding this word would overflow, so the line built so far is stored and the
                     ' word starts the next line. A single word wider than the cell still gets a
                     ' line to itself.
-                    If t_CellItemWidth > m_CellWidth Then
+                    If t_CellItemWidth > m_CellWidth AndAlso t_LongerStr.Length > 0 Then
                         Dim t_CellItem As New Item(t_LongerStr, p_Font, p_Brush, p_Graphics)
                         Items.Add(t_CellItem)
                         t_LongerStr = t_Words(cr)
