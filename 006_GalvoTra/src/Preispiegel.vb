@@ -59,13 +59,13 @@ Namespace GalvoTra
                         Dim l_LAColHeader As New ColumnHeader(l_LALieferant)
                         Me.m_Positionen.Columns.Add(l_LALieferant)
                         l_LAColHeader = New ColumnHeader(l_EinzelpreisHeader)
+                        l_LAColHeader.Text = l_EinzelpreisHeader
                         l_LAColHeader.TextAlign = HorizontalAlignment.Right
-                        Me.m_Positionen.Columns.Add(l_EinzelpreisHeader)
-                        ' The code is only recorded when it creates a new column. A second code
-                        ' that resolves to an existing name stays unmapped, so it is looked up
-                        ' again and its rows are skipped in the price pass.
-                        l_LALieferantMapping.Add(l_LAPosition.SubItems(2).Text, l_LALieferant)
+                        Me.m_Positionen.Columns.Add(l_LAColHeader)
                     End If
+                    ' The code is recorded for every resolved name, also when a second code
+                    ' resolves to an existing column.
+                    l_LALieferantMapping.Add(l_LAPosition.SubItems(2).Text, l_LALieferant)
                 End If
             Next
             '3. Preise übertragen
@@ -109,7 +109,7 @@ Namespace GalvoTra
                         Dim l_LastItemNo As Integer = Me.m_Positionen.Items.Count - 1
                         Dim l_CurrentANr As String = l_BestellPosition.SubItems(2).Text
                         l_LANrColNo = GetColumnNo(l_LALieferant)
-                        If l_LANrColNo >= 0 Then
+                        If l_LANrColNo >= 0 AndAlso l_LastItemNo >= 0 Then
                             ' The "--> " marker is stripped. The price goes into the EK column
                             ' right after the supplier column.
                             Me.m_Positionen.Items(l_LastItemNo).SubItems(l_LANrColNo).Text = _
@@ -221,22 +221,21 @@ Namespace GalvoTra
                         ' database.
                         If l_LANr.Length > 0 And l_NewValue <> "-" And l_NewValue.Length > 0 Then
                             ' Quotes are doubled before being substituted into the SQL text. The
-                            ' INSERT adds the pair, and the UPDATE then rewrites any row that
-                            ' still holds the old number.
-                            Dim l_SQL As String = Replace(l_SQLNewEAN, "[EAN]", Replace(l_LANr, "'", "''"))
-                            l_SQL = Replace(l_SQL, "[NEWANR]", Replace(l_NewValue, "'", "''"))
-                            If l_NewValue <> "-" Then
-                                l_Lieferant.RunSQL(l_SQL)
-                            End If
-                            l_SQL = Replace(l_SQLReplaceEAN, "[EAN]", Replace(l_LANr, "'", "''"))
+                            ' UPDATE rewrites a stored pair that holds the old number; only when
+                            ' there is none does the INSERT add the new pair.
+                            Dim l_SQL As String = Replace(l_SQLReplaceEAN, "[EAN]", Replace(l_LANr, "'", "''"))
                             l_SQL = Replace(l_SQL, "[OLDANR]", Replace(l_Value, "'", "''"))
                             l_SQL = Replace(l_SQL, "[NEWANR]", Replace(l_NewValue, "'", "''"))
-                            If l_NewValue <> "-" Then
+                            If Not l_Lieferant.RunSQL(l_SQL) Then
+                                l_SQL = Replace(l_SQLNewEAN, "[EAN]", Replace(l_LANr, "'", "''"))
+                                l_SQL = Replace(l_SQL, "[NEWANR]", Replace(l_NewValue, "'", "''"))
                                 l_Lieferant.RunSQL(l_SQL)
                             End If
                         End If
-                        ' The cell is overwritten even after Cancel, so it shows empty.
-                        l_Item.SubItems(l_SubItemNo).Text = l_NewValue
+                        ' The cell keeps its text after Cancel.
+                        If l_NewValue.Length > 0 Then
+                            l_Item.SubItems(l_SubItemNo).Text = l_NewValue
+                        End If
                         ' A changed key is used as the EAN for the remaining columns of this row.
                         If l_SubItemNo = 0 And l_NewValue <> l_Value Then
                             l_LANr = l_NewValue
@@ -334,7 +333,7 @@ Namespace GalvoTra
                     Me.FindItem(m_SearchFilter, Nothing, l_StartIndex)
                     Return True
                 Case Else
-                    MyBase.ProcessDialogKey(keyData)
+                    Return MyBase.ProcessDialogKey(keyData)
             End Select
         End Function
 
