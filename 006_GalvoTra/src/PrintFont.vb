@@ -60,9 +60,9 @@ Public Class PrintFont
       ' Code 128 and EAN share the extended barcode face.
       Case FontType.Code128, FontType.CodeEAN
         m_Font = New Font("MITETOR Barcode ext", IIf(p_Size = 0, 24, p_Size), FontStyle.Regular)
-      ' Header and footer also use the barcode face, at 8 pt by default.
+      ' Header and footer use Arial, at 8 pt by default.
       Case FontType.Header, FontType.Footer
-        m_Font = New Font("MITETOR Barcode", IIf(p_Size = 0, 8, p_Size), FontStyle.Regular)
+        m_Font = New Font("Arial", IIf(p_Size = 0, 8, p_Size), FontStyle.Regular)
       ' Any other role falls back to Arial 10 pt regular.
       Case Else
         m_Font = New Font("Arial", IIf(p_Size = 0, 10, p_Size), FontStyle.Regular)
