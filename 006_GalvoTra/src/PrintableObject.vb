@@ -116,9 +116,9 @@ Partial Public Class PrintableObject
     Public Sub AddLabel(p_Barcode As String, p_Description As String, Optional p_BarcodeType As Common.BarcodeType = Common.BarcodeType.Code128, Optional p_BarcodeSize As Integer = 24, Optional p_DisplayLabelFrame As Boolean = False)
 
         If p_BarcodeType = Common.BarcodeType.Code39 Then
-            Add(p_Barcode, Nothing, PrintableObject.Format.Etikett, p_BarcodeType, New Font("MITETOR Barcode", p_BarcodeSize), p_Description, New SizeF(97.0, 42.3), False)
+            Add(p_Barcode, Nothing, PrintableObject.Format.Etikett, p_BarcodeType, New Font("MITETOR Barcode", p_BarcodeSize), p_Description, New SizeF(97.0, 42.3), p_DisplayLabelFrame)
         Else
-            Add(p_Barcode, Nothing, PrintableObject.Format.Etikett, p_BarcodeType, New Font("MITETOR Barcode ext", p_BarcodeSize), p_Description, New SizeF(97.0, 42.3), False)
+            Add(p_Barcode, Nothing, PrintableObject.Format.Etikett, p_BarcodeType, New Font("MITETOR Barcode ext", p_BarcodeSize), p_Description, New SizeF(97.0, 42.3), p_DisplayLabelFrame)
         End If
     End Sub
 End Class
