@@ -1,6 +1,7 @@
 Imports System.Drawing.Printing
 Imports System.ComponentModel
 Imports System.Text.RegularExpressions
+Imports System.Globalization
 
 Namespace GalvoTra
 Partial Public Class Printer
@@ -196,9 +197,9 @@ Partial Public Class Printer
             m_PageScrollBar.Maximum = m_PagesTotal - 1
         End If
 
-        ' After any run the navigation goes back to page 1 and the range box offers the full
-        ' range.
-        m_ActPage = 1
+        ' After any run the navigation shows the page the preview is on and the range box offers
+        ' the full range.
+        m_ActPage = m_PageScrollBar.Value + 1
         Me.lbl_PageNavigation.Text = String.Format("Seite {0}/{1}", m_ActPage, m_PagesTotal)
 
         m_PrintPageRange.Text = String.Format("{0}-{1}", 1, m_PagesTotal)
@@ -280,8 +281,8 @@ Partial Public Class Printer
     ''' Seitenränder (alles in mm). Seiten, die nicht gedruckt werden sollen, werden nur gezählt.
     ''' </summary>
     Private Sub PrintPage(ByVal p_Sender As Object, ByVal e As PrintPageEventArgs)
-        Dim l_LabelWidth As Integer = mm2Pixel(Convert.ToDouble(m_LabelWith.Text))
-        Dim l_LabelHeight As Integer = mm2Pixel(Convert.ToDouble(m_LabelHeight.Text))
+        Dim l_LabelWidth As Integer = mm2Pixel(Convert.ToDouble(Replace(m_LabelWith.Text, ",", "."), CultureInfo.InvariantCulture))
+        Dim l_LabelHeight As Integer = mm2Pixel(Convert.ToDouble(Replace(m_LabelHeight.Text, ",", "."), CultureInfo.InvariantCulture))
         Dim l_Padding As Printing.Margins = m_PageSettings.Padding
         Dim l_Margins As Printing.Margins = m_PageSettings.Margins
         Dim l_CellWidth As Integer = l_Padding.Left + l_LabelWidth + l_Padding.Right
@@ -351,10 +352,10 @@ Partial Public Class Printer
             m_PageSettings.PrintableArea = p_PageSettings.PrintableArea
         End If
         m_PageSettings.Landscape = m_Querformat.Checked
-        m_PageSettings.Margins = New Printing.Margins(mm2Pixel(Convert.ToDouble(m_MarginLeft.Text)), mm2Pixel(Convert.ToDouble(m_MarginRight.Text)),
-                                                      mm2Pixel(Convert.ToDouble(m_MarginTop.Text)), mm2Pixel(Convert.ToDouble(m_MarginBottom.Text)))
-        m_PageSettings.Padding = New Printing.Margins(mm2Pixel(Convert.ToDouble(m_PaddingLeft.Text)), mm2Pixel(Convert.ToDouble(m_PaddingRight.Text)),
-                                                      mm2Pixel(Convert.ToDouble(m_PaddingTop.Text)), mm2Pixel(Convert.ToDouble(m_PaddingBottom.Text)))
+        m_PageSettings.Margins = New Printing.Margins(mm2Pixel(Convert.ToDouble(Replace(m_MarginLeft.Text, ",", "."), CultureInfo.InvariantCulture)), mm2Pixel(Convert.ToDouble(Replace(m_MarginRight.Text, ",", "."), CultureInfo.InvariantCulture)),
+                                                      mm2Pixel(Convert.ToDouble(Replace(m_MarginTop.Text, ",", "."), CultureInfo.InvariantCulture)), mm2Pixel(Convert.ToDouble(Replace(m_MarginBottom.Text, ",", "."), CultureInfo.InvariantCulture)))
+        m_PageSettings.Padding = New Printing.Margins(mm2Pixel(Convert.ToDouble(Replace(m_PaddingLeft.Text, ",", "."), CultureInfo.InvariantCulture)), mm2Pixel(Convert.ToDouble(Replace(m_PaddingRight.Text, ",", "."), CultureInfo.InvariantCulture)),
+                                                      mm2Pixel(Convert.ToDouble(Replace(m_PaddingTop.Text, ",", "."), CultureInfo.InvariantCulture)), mm2Pixel(Convert.ToDouble(Replace(m_PaddingBottom.Text, ",", "."), CultureInfo.InvariantCulture)))
         m_PageSettings.DrawLabelFrame = m_DrawLabelFrame.Checked
     End Sub
 
@@ -517,10 +518,10 @@ Partial Public Class Printer
                                m_PaddingRight.Text, m_PaddingTop.Text, m_PaddingBottom.Text, IIf(Me.m_DrawLabelFrame.Checked, "1", "0"))
         SetRegKeyValue("System\Print", "Paddings", l_RegString)
         'Default-Rand auf mein Padding setzen
-        m_PageSettings.Margins = New Printing.Margins(mm2Pixel(Convert.ToDouble(m_MarginLeft.Text)), _
-                                                      mm2Pixel(Convert.ToDouble(m_MarginRight.Text)), _
-                                                      mm2Pixel(Convert.ToDouble(m_MarginTop.Text)), _
-                                                      mm2Pixel(Convert.ToDouble(m_MarginBottom.Text)))
+        m_PageSettings.Margins = New Printing.Margins(mm2Pixel(Convert.ToDouble(Replace(m_MarginLeft.Text, ",", "."), CultureInfo.InvariantCulture)), _
+                                                      mm2Pixel(Convert.ToDouble(Replace(m_MarginRight.Text, ",", "."), CultureInfo.InvariantCulture)), _
+                                                      mm2Pixel(Convert.ToDouble(Replace(m_MarginTop.Text, ",", "."), CultureInfo.InvariantCulture)), _
+                                                      mm2Pixel(Convert.ToDouble(Replace(m_MarginBottom.Text, ",", "."), CultureInfo.InvariantCulture)))
         ' Changed margins can change the number of pages, so the next preview run has to recount
         ' them.
         m_PagesTotal = 0
