@@ -99,8 +99,8 @@ Public Class ReferenzArtikel
             Select Case e.ColumnIndex
                 Case 0
                     Dim bindingNo As String = editedGridView.Cells(e.ColumnIndex).Value.ToString
-                    Dim itemNo As String = FindItem(bindingNo)
-                    If itemNo.Equals(bindingNo) Then
+                    Dim nRow As Integer = GetItemRow(bindingNo.ToUpper)
+                    If nRow >= 0 Then
                         Dim msgText = String.Format("Referenz-Nr '{1}' bereits vorhanden.{0}{0}Bitte ändern!", vbNewLine, bindingNo)
                         MsgBox(msgText, vbOKOnly Or vbExclamation)
                     End If
@@ -118,7 +118,7 @@ Public Class ReferenzArtikel
         Select Case e.ColumnIndex
             Case 0
                 Dim bindingNo As String = editedGridView.Cells(e.ColumnIndex).Value.ToString
-                Dim nRow As Integer = GetItemRow(bindingNo)
+                Dim nRow As Integer = GetItemRow(bindingNo.ToUpper)
                 If Math.Abs(nRow) <> e.RowIndex Then
                     Dim msgText = String.Format("Referenz-Nr '{1}' bereits vorhanden.{0}{0}Bitte ändern!", vbNewLine, bindingNo)
                     MsgBox(msgText, vbOKOnly Or vbExclamation)
@@ -181,7 +181,7 @@ Public Class ReferenzArtikel
         If File.Exists(scannerUploadDefinition) Then File.Delete(scannerUploadDefinition)
         Using scannerUploadFile As StreamWriter = New StreamWriter(scannerUploadDefinition)
             For i = 0 To dgv_ForeignBindings.Rows.Count - 1
-                Dim anr As String = CStr(dgv_ForeignBindings.Rows(i).Cells(1).Value)
+                Dim anr As String = Convert.ToString(dgv_ForeignBindings.Rows(i).Cells(1).Value)
                 Dim bnr As String = CStr(dgv_ForeignBindings.Rows(i).Cells(0).Value)
                 ' Rows without a reference number, such as the grid's empty new-entry row, are
                 ' skipped.
