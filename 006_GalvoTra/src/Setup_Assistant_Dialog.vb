@@ -115,8 +115,9 @@ Public Class Setup_Assistant_Dialog
                     m_LeiLaLocation = m_InputText.Text
                 End If
             Case 3
-                ' The typed location is taken over only when arriving from step 2.
-                If m_PreviousStep = 2 Then
+                ' The typed location is taken over only when arriving from step 2 and that page
+                ' showed the input.
+                If m_PreviousStep = 2 AndAlso m_UseLeiLa Then
                     m_LeiLaLocation = m_InputText.Text
                 End If
                 m_InputCheckBox.Text = "Diesen Schritt überspringen (Online-Shops und Verfahren sind schon eingerichtet)."
@@ -239,13 +240,15 @@ Public Class Setup_Assistant_Dialog
         Select Case m_SetupStep
             ' Step 1 picks a folder; step 2 picks an .MDE file, with BC-Leser.mde proposed.
             Case 1
-                m_InputDirectory.ShowDialog()
-                m_InputText.Text = m_InputDirectory.SelectedPath
+                If m_InputDirectory.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                    m_InputText.Text = m_InputDirectory.SelectedPath
+                End If
             Case 2
                 m_InputFile.Filter = "LeiLa-Datenbank |*.MDE"
                 m_InputFile.FileName = "BC-Leser.mde"
-                m_InputFile.ShowDialog()
-                m_InputText.Text = m_InputFile.FileName
+                If m_InputFile.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                    m_InputText.Text = m_InputFile.FileName
+                End If
         End Select
     End Sub
 
@@ -280,12 +283,14 @@ Public Class Setup_Assistant_Dialog
     End Sub
 
     ''' <summary>
-    ''' Any close, including Close() at step 7, sets the step to -1 and clears the flag, so
-    ''' RunSetupAssistant makes no further pass.
+    ''' Any close, including Close() at step 7, sets the step to -1, so RunSetupAssistant makes
+    ''' no further pass. Every close except Fertig on the final page also clears the flag.
     ''' </summary>
     Public Sub Setup_Assistant_DialogFormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs)
+        If Not (m_SetupStep = 7 AndAlso m_PreviousStep = 6) Then
+            m_UseSetupAssistent = False
+        End If
         m_SetupStep = -1
-        m_UseSetupAssistent = False
     End Sub
 
 #End Region
