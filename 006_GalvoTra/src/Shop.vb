@@ -326,7 +326,7 @@ Public Class Shop
         ' Call the common code to display a file-selection dialog
 
         l_strVorlage = DialogFileOpen(My.Computer.FileSystem.SpecialDirectories.ProgramFiles & "\MITETOR GmbH\MITETOR-Lagerfuchs\Templates\", _
-                                       "*.htm?", "EXE", "HTML Vorlagen(*.html)|*.htm?|Alle Dateien (*.*)|*.*")
+                                       "*.htm?", "HTML", "HTML Vorlagen(*.html)|*.htm?|Alle Dateien (*.*)|*.*")
 
         ' An empty result leaves the current template in place.
         If l_strVorlage.Length > 0 Then
@@ -541,6 +541,7 @@ Public Class Shop
         ' this picks the alphabetically first entry. For example, FAX yields "FAX mit Preisen" and
         ' NEXMART yields "CSV-Export".
         m_TransferType.Text = CStr(m_TransferType.Items(0))
+        VerifyIDS.Visible = (m_TransferType.Text = "IDS-Connect")
 
     End Sub
 
