@@ -26,7 +26,7 @@ Public Class ShopAssistent
             Dim strValue As String
 
             Dim dataStream As Stream = mitetorHttpWebRequest(strSearchSting)
-            Dim reader As New StreamReader(dataStream)
+            Using reader As New StreamReader(dataStream)
 
             strValue = reader.ReadLine
             ' One record is 15 lines: the item text, the group, then 13 subitems. The subitems
@@ -109,6 +109,7 @@ Public Class ShopAssistent
                 Me.m_Shops.Items.Add(objListViewItem)
                 strValue = reader.ReadLine()
             End While
+            End Using
 
         Catch ex As Exception
             ' Records read before the error stay in the list, and the form still opens.
@@ -165,11 +166,15 @@ Public Class ShopAssistent
                     Case 1
                         ' This takes the name from column 0, uppercased and cut to 3 characters.
                         ' For example, "Müller" becomes "MÜL".
-                        Dim strShort As String = Mid(strInput, 1, IIf(strInput.Length < 3, strInput.Length, 3)).ToUpper()
-                        strShort = Replace(objSubItem.text, objMatch.Value, "<" + strShort + ">")
-                        objNewItem.SubItems.Add(strShort)
+                        If Not IsNothing(objNewItem) Then
+                            Dim strShort As String = Mid(strInput, 1, IIf(strInput.Length < 3, strInput.Length, 3)).ToUpper()
+                            strShort = Replace(objSubItem.text, objMatch.Value, "<" + strShort + ">")
+                            objNewItem.SubItems.Add(strShort)
+                        End If
                     Case 13
-                        objNewItem.SubItems.Add("Neuer Lieferant '" + strShop + "' angelegt (ungeprueft).")
+                        If Not IsNothing(objNewItem) Then
+                            objNewItem.SubItems.Add("Neuer Lieferant '" + strShop + "' angelegt (ungeprueft).")
+                        End If
                     Case Else
                         strInput = InputBox(strShop + vbCrLf + vbCrLf + " - erforderlicher Parameter", "Bitte geben Sie ein...", objMatch.Value)
                         If strInput.Length = 0 Then
@@ -182,6 +187,8 @@ Public Class ShopAssistent
                             Else
                                 objNewItem.SubItems.Add(Replace(objSubItem.text, objMatch.Value, "<" + strInput + ">"))
                             End If
+                        ElseIf Not IsNothing(objNewItem) Then
+                            objNewItem.SubItems.Add(objSubItem.text)
                         End If
                 End Select
             Else
