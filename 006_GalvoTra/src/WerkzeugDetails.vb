@@ -162,6 +162,10 @@ Public Class WerkzeugDetails
             End If
         Next
 
+        If t_Warning.Length = 0 AndAlso m_ToolTypeListBox.SelectedItem Is Nothing Then
+            t_Warning = "Der Werkzeug-Typ fehlt. Bitte ändern!"
+        End If
+
         If t_Warning.Length > 0 Then
             MsgBox(t_Warning, MsgBoxStyle.Critical)
             ' The form stays open for correction; only the Else branch closes it.
