@@ -48,6 +48,7 @@ Class XMLFile
 
         l_Value = p_DefaultValue
         l_XMLReader = m_XMLReader
+        Try
         With l_XMLReader
             While .Read
                 Select Case .NodeType
@@ -70,7 +71,9 @@ Class XMLFile
                 End Select
             End While
         End With
-        l_XMLReader.Close()
+        Finally
+            l_XMLReader.Close()
+        End Try
         l_XMLReader = Nothing
         Return l_Value
     End Function
