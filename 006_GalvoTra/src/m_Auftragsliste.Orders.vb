@@ -15,7 +15,7 @@ Partial Public Class m_Auftragsliste
     Public Function ShowDialog() As DialogResult
         Dim optionDialog As Options = New Options
         If optionDialog.UseLeiLa Then
-            MyBase.ShowDialog()
+            Return MyBase.ShowDialog()
         Else
             Dim klarPrisDialog As KlarPris = New KlarPris("https://api.suprice.de")
             Return klarPrisDialog.ShowDialog() 'Der User will anscheinend keine Vorlage als Auftrag.
