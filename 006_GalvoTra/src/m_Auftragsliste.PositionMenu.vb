@@ -301,8 +301,8 @@ Partial Public Class m_Auftragsliste
                 p_Indices(p_Count) = PositionenToolStrip.Items.IndexOf(p_ToolStripItem)
             End If
         Next
-        While p_Count > 0
-            PositionenToolStrip.Items.RemoveAt(p_Count)
+        While p_Count >= 0
+            PositionenToolStrip.Items.RemoveAt(p_Indices(p_Count))
             p_Count -= 1
         End While
         p_Resources = New ComponentResourceManager(GetType(m_Auftragsliste))
@@ -441,8 +441,8 @@ Partial Public Class m_Auftragsliste
         If m_SearchString = p_SearchString Then
             m_SearchLastFoundIndex += 1
             ' The same text as before continues after the previous hit. Example: with 10 rows and
-            ' the last hit at 8, the index becomes 9 and the wrap prompt appears.
-            If m_SearchLastFoundIndex >= m_Preview.Items.Count - 1 Then
+            ' the last hit at 9, the index becomes 10 and the wrap prompt appears.
+            If m_SearchLastFoundIndex >= m_Preview.Items.Count Then
                 If MsgBox("Ende der Materialpositionen erreicht." & vbCrLf & vbCrLf & "Soll die Suche wieder von vorne beginnen?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Artikel finden...") <> MsgBoxResult.Yes Then
                     Exit Sub
                 End If
