@@ -19,11 +19,11 @@ Partial Public Class m_Auftragsliste
             Exit Sub
         End If
 
-        ' Searching the same text again continues after the last hit. Near the end of the list the
-        ' user is asked whether to wrap to the top.
+        ' Searching the same text again continues after the last hit. Past the last row the user is
+        ' asked whether to wrap to the top.
         If m_SearchString = p_SearchString Then
             m_SearchLastFoundIndex = m_SearchLastFoundIndex + 1
-            If m_SearchLastFoundIndex >= m_Preview.Items.Count - 1 Then
+            If m_SearchLastFoundIndex >= m_Preview.Items.Count Then
                 If MsgBox("Ende der Materialpositionen erreicht." & vbCrLf & vbCrLf &
                           "Soll die Suche wieder von vorne beginnen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Artikel finden...") = MsgBoxResult.Yes Then
                     m_SearchLastFoundIndex = 0
@@ -489,11 +489,13 @@ Partial Public Class m_Auftragsliste
                 If backgroundWorker.CancellationPending Then
                     oArticle = Nothing
                     e.Cancel = True
+                    Exit For
                 End If
             Next
 
         Catch ex As Exception
             MsgBox(ex.Message + ": " + ex.StackTrace, MsgBoxStyle.Critical, "Fehler bei der Datenübernahme...")
+            Throw
         End Try
     End Sub
 
