@@ -18,7 +18,7 @@ Namespace GalvoTra.shkgh20
 	Public Class allgemeineAuskuenfteService
 		Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
 		
-		Sub New(Optional p_Url As String="http://shkgh20.shk-connect.de/services/AnwenderIndividuelleAuskuenfte")
+		Sub New(Optional p_Url As String="http://shkgh20.shk-connect.de/services/AllgemeineAuskuenfte")
 			MyBase.New()
 			Me.Url = p_Url
 		End Sub
