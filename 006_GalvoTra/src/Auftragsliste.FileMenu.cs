@@ -607,8 +607,7 @@ namespace GalvoTra
 		}
 		protected override bool ProcessDialogKey(Keys keyData)
 		{
-			// Except for F3, the method always returns false, also for Delete, and the result of
-			// the base call is not used.
+			// F3 returns true, Delete false; other keys return the result of the base call.
 			if (keyData == Keys.F3)
 			{
 				SearchArtikel();
@@ -627,7 +626,7 @@ namespace GalvoTra
 			}
 			else
 			{
-				base.ProcessDialogKey(keyData);
+				return base.ProcessDialogKey(keyData);
 			}
 			return false;
 		}

@@ -358,9 +358,9 @@ namespace GalvoTra
                     iRem[iCount] = this.PositionenToolStrip.Items.IndexOf(tsi);
                 }
             }
-            while (iCount > 0)
+            while (iCount >= 0)
             {
-                this.PositionenToolStrip.Items.RemoveAt(iCount);
+                this.PositionenToolStrip.Items.RemoveAt(iRem[iCount]);
                 iCount--;
             }
 
@@ -567,9 +567,9 @@ namespace GalvoTra
             if (Operators.CompareString(m_SearchString, p_SearchString, false) == 0)  // weitersuchen
             {
                 m_SearchLastFoundIndex++;
-                // Reaching the last index asks whether to wrap around. A -1 start is then treated
-                // as 0.
-                if (m_SearchLastFoundIndex >= (m_Preview.Items.Count - 1))
+                // Passing the last row asks whether to wrap around. A -1 start is then treated as
+                // 0.
+                if (m_SearchLastFoundIndex >= m_Preview.Items.Count)
                 {
                     if (Interaction.MsgBox("Ende der Materialpositionen erreicht.\r\n\r\nSoll die Suche wieder von vorne beginnen?", MsgBoxStyle.YesNo | MsgBoxStyle.Question, "Artikel finden...") == MsgBoxResult.Yes)
                     {
@@ -677,7 +677,7 @@ namespace GalvoTra
             if (Operators.CompareString(m_SearchString, p_SearchString, false) == 0)  // weitersuchen
             {
                 m_SearchLastFoundIndex++;
-                if (m_SearchLastFoundIndex >= (m_Preview.Items.Count - 1))
+                if (m_SearchLastFoundIndex >= m_Preview.Items.Count)
                 {
                     if (Interaction.MsgBox("Ende der Materialpositionen erreicht.\r\n\r\nSoll die Suche wieder von vorne beginnen?", MsgBoxStyle.YesNo | MsgBoxStyle.Question, "Artikel finden...") == MsgBoxResult.Yes)
                     {

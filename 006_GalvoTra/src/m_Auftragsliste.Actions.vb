@@ -30,7 +30,7 @@ Partial Public Class m_Auftragsliste
 				If m_Auftraege.Focused Then FileDeleteToolStripMenuItemClick(Nothing, Nothing)
 				If m_Preview.Focused Then ItemDeleteToolStripMenuItemClick(Nothing, Nothing)
 			Case Else
-				MyBase.ProcessDialogKey(keyData)
+				Return MyBase.ProcessDialogKey(keyData)
 		End Select
 	End Function
 
