@@ -141,7 +141,9 @@ Public Class BookingTests
     Public Sub EachKindFromTheOrderListChangesStockAndWritesTheJournal()
         Dim l_Store As MitetorLeiLa.LeiLa = NewStockStore()
 
-        BookFromOrderList("Wareneingang", Nothing, "2", "4711;4", "0815;2,5")
+        ' 9999 is not in the catalogue: it is neither booked nor counted
+        Dim l_Receipt As GalvoTra.Booking = BookFromOrderList("Wareneingang", Nothing, "2", "4711;4", "0815;2,5", "9999;1")
+        Assert.Equal("2 Positionen wurden gebucht!", Field(Of Label)(l_Receipt, "m_StatusMsg").Text)
         Assert.Equal(4, Stock(l_Store, "4711", 2))
         Assert.Equal(2.5, Stock(l_Store, "0815", 2))
         BookFromOrderList("Entnahme", Nothing, "1", "4711;3")
@@ -208,6 +210,11 @@ Public Class BookingTests
 
         Assert.Single(l_Messages)
         Assert.StartsWith("ABBRUCH", l_Messages(0))
+        ' A main store that is not a location stops as well
+        SetProductRegKeyValue("MITETOR-LeiLa", "Lager", "Hauptlager", "9")
+        l_Booking = New GalvoTra.Booking("Wareneingang", WriteOrder("Lieferung-2.ugs", "GH", "4711;4"))
+        l_Messages = AnswerMessages(Sub() l_Booking.DirectBooking("Wareneingang", True), "OK")
+        Assert.Equal({"ABBRUCH: Das Hauptlager '9' ist nicht als Lagerort vorhanden."}, l_Messages)
         Assert.Equal(10, Stock(l_Store, "4711", 1))
     End Sub
 
@@ -251,6 +258,15 @@ Public Class BookingTests
 
         Assert.Equal(15, Stock(l_Store, "4711", 1))
         Assert.Equal(2, Stock(l_Store, "0815", 1))
+
+        ' Local copy as the dialog saves it, with its user and password fields empty
+        SetRegKeyValue("System\Download", "UserId", "")
+        SetRegKeyValue("System\Download", "Password", "")
+        File.Move(WriteOrder("LS-3.ugs", "GH", "0815;1"), Path.Combine(l_Server, "LS-3.ugs"))
+        Using l_MainForm As New GalvoTra.MainForm
+            Assert.Empty(AnswerMessages(Sub() l_MainForm.DownloadDeliveryNotes()))
+        End Using
+        Assert.Equal(3, Stock(l_Store, "0815", 1))
     End Sub
 
 End Class

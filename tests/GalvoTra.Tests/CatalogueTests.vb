@@ -99,12 +99,27 @@ Public Class CatalogueTests
             l_Comparison.Show()
             Application.DoEvents()
             l_Lines.FocusedItem = l_Lines.Items(0)
+            ' Confirming the stored numbers a second time links nothing twice
+            Using l_Answers As New DialogAnswers With {.MessageAnswer = "No"}
+                l_Comparison.PositionCloseAndSearch(Nothing, Nothing)
+            End Using
             Using l_Answers As New DialogAnswers With {.MessageAnswer = "Yes"}
                 l_Comparison.PositionCloseAndSearch(Nothing, Nothing)
             End Using
             Assert.True(l_Comparison.SearchSelected())
         End Using
         Assert.Equal({"4711", "9911"}, l_Store.Query("SELECT Nr FROM EAN2ANR WHERE EAN='4000000000017' AND Nr<>EAN ORDER BY Nr;"))
+
+        ' An alternative under an article of an unknown supplier; a second code of the same supplier
+        l_Store.RunSQL("INSERT INTO Lieferanten (Name, Kürzel) VALUES ('Süd', 'GHT');")
+        Using l_Other As New GalvoTra.Preispiegel(Positions({"4712", "1,000", "XX", "Rohr", "2,25 €", "2,25 €", "4000000000031"},
+                                                            {"--> 5511", "1,000", "GH", "Rohr G", "2,10 €", "2,10 €", "4000000000031"},
+                                                            {"--> 6611", "1,000", "GHS", "Rohr S", "2,05 €", "2,05 €", "4000000000031"},
+                                                            {"0815", "1,000", "GH", "Muffe", "1,00 €", "1,00 €", "4000000000024"},
+                                                            {"--> 7711", "1,000", "GHT", "Muffe T", "0,90 €", "0,90 €", "4000000000024"}))
+            Dim l_Rows As ListView = Field(Of ListView)(l_Other, "m_Positionen")
+            Assert.Equal({"0815", "7711"}, {l_Rows.Items.Cast(Of ListViewItem).Single().SubItems(2).Text, l_Rows.Items(0).SubItems(4).Text})
+        End Using
     End Sub
 
     <Fact>
@@ -137,6 +152,10 @@ Public Class CatalogueTests
                 l_Table.CommitChanges(Nothing, New DataGridViewCellEventArgs(1, 1))
                 Assert.Equal({"100|4712|Rohr", "200|0815|Muffe", "300|0815|Muffe"},
                              l_LoLa.ExecuteQuery("SELECT bnr, anr, descr FROM ForeignBindings ORDER BY bnr;").Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
+                ' A reference number with small letters is no duplicate of itself
+                l_Grid.Rows(0).Cells(0).Value = "ab-100"
+                l_Table.CommitChanges(Nothing, New DataGridViewCellEventArgs(0, 0))
+                Assert.Equal("ab-100", Convert.ToString(l_Grid.Rows(0).Cells(0).Value))
 
                 l_Grid.CurrentCell = l_Grid.Rows(0).Cells(0)
                 l_Answers.MessageAnswer = "Yes"
@@ -150,6 +169,13 @@ Public Class CatalogueTests
                 Assert.Equal("Ja", GetRegKeyValue("System\NetO", "UseNetO", ""))
             End Using
             Assert.Equal("liteLink", Field(Of Object)(New GalvoTra.Net0, "m_NetoCtl").IrDADevice.ToString())
+            ' A port name without its number is refused without switching NetO off
+            SetRegKeyValue("System\NetO", "Comport", "COM")
+            Using l_Answers As New DialogAnswers
+                Assert.False(New GalvoTra.Net0().InitNetO())
+                Assert.Empty(l_Answers.Seen)
+            End Using
+            Assert.Equal("Ja", GetRegKeyValue("System\NetO", "UseNetO", ""))
         Finally
             DeleteRegKey("System\NetO")
         End Try

@@ -93,7 +93,8 @@ Public Class LoLaTests
     <Fact>
     Public Sub DatanormViewAddsASupplierAndReadsItsDatanormFiles()
         Dim l_Articles As String = Path.Combine(m_UGSHome, "DATANORM.001")
-        File.WriteAllLines(l_Articles, {"V 011226Elektro Nord Datanorm", "A;N;4711;;Kabel NYM;3x1,5;;;m;1250;R1"}, Text.Encoding.GetEncoding(28591))
+        File.WriteAllLines(l_Articles, {"V 011226Elektro Nord Datanorm", "A;N;4711;;Kabel NYM;3x1,5;;;m;1250;R1", "B;N;4711;;;;;;;4012345678901;",
+                                        "A;A;4712;;Kabel NYM;3x2,5;;;m;1800;R1"}, Text.Encoding.GetEncoding(28591))
         Dim l_Discounts As String = Path.Combine(m_UGSHome, "DATANORM.RAB")
         File.WriteAllLines(l_Discounts, {"V 011226Elektro Nord Rabatte", "R;A;R1;1;2000;Kabel"}, Text.Encoding.GetEncoding(28591))
         Using l_LoLa As New GalvoTra.LoLa(GalvoTra.LoLa.LoLaView.Datanorm)
@@ -114,6 +115,8 @@ Public Class LoLaTests
             Assert.Equal("Kabel NYM 3x1,5", l_Price("Kurztext"))
             Assert.Equal(12.5, CDbl(l_Price("Brutto")), 3)
             Assert.Equal(10.0, CDbl(l_Price("Netto")), 3)
+            ' A changed article (A;A) is written too
+            Assert.Equal(18.0, CDbl(l_LoLa.ExecuteQuery("SELECT Brutto FROM Pricelist WHERE anr='4712';").Rows(0)(0)), 3)
         End Using
     End Sub
 
@@ -121,6 +124,8 @@ Public Class LoLaTests
     Public Sub CatalogueSavesANewArticleThatTheSearchFinds()
         Using l_LoLa As New GalvoTra.LoLa(GalvoTra.LoLa.LoLaView.Invisible)
             l_LoLa.ExecuteNonQuery("INSERT INTO Lieferanten VALUES(800001, 'ELN', 'Elektro Nord', 'Lieferant', datetime('now'), '2001-01-01 00:00:00', '2001-01-01 00:00:00');")
+            l_LoLa.ExecuteNonQuery("INSERT INTO Lieferanten VALUES(800002, 'SAN', 'Sanitär Süd', 'Lieferant', datetime('now'), '2001-01-01 00:00:00', '2001-01-01 00:00:00');")
+            l_LoLa.ExecuteNonQuery("INSERT INTO ArtikelBasis VALUES(800002, '9911', 'Schalter', '', 'STK', 2.5, '', 0, 0, 0, datetime('now'), '2001-01-01', '2001-01-01');")
         End Using
         Using l_LoLa As New GalvoTra.LoLa(GalvoTra.LoLa.LoLaView.Catalogue)
             l_LoLa.Show()
@@ -136,6 +141,23 @@ Public Class LoLaTests
             Dim l_Found As DataTable = CType(Field(Of DataGridView)(l_LoLa, "dgv_Catalogue").DataSource, DataTable)
             Assert.Equal("0815", l_Found.Rows(0)("Artikelnummer"))
             Assert.Equal(3.0, CDbl(l_Found.Rows(0)("Netto")), 3)
+
+            ' Found by its text, only in the chosen catalogue
+            Field(Of ToolStripComboBox)(l_LoLa, "_CatalogueWholesaleFilterToolStripComboBox").SelectedItem = "Elektro Nord"
+            Field(Of ToolStripTextBox)(l_LoLa, "CatalogueFilterStripTextBox").Text = "Schalter"
+            l_LoLa.CatalogueSearchExecute(Nothing, Nothing)
+            l_Found = CType(Field(Of DataGridView)(l_LoLa, "dgv_Catalogue").DataSource, DataTable)
+            Assert.Equal({"0815"}, l_Found.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Artikelnummer"))))
+
+            ' A price of 1000 or more is read again as it is shown; a text without a price is refused
+            Dim l_Brutto As TextBox = Field(Of TextBox)(l_LoLa, "tb_ArticleBrutto")
+            l_Brutto.Text = (1234.5).ToString("C")
+            l_LoLa.ArticlePriceValidated(l_Brutto, EventArgs.Empty)
+            Assert.Equal((1234.5).ToString("C"), l_Brutto.Text)
+            l_Brutto.Text = "ca. 5 Stück"
+            Dim l_Check As New System.ComponentModel.CancelEventArgs
+            l_LoLa.ArticlePriceValidating(l_Brutto, l_Check)
+            Assert.True(l_Check.Cancel)
         End Using
     End Sub
 

@@ -173,6 +173,12 @@ Public Class OrderListTests
         l_List.GotoPreviousArticleClick(Nothing, Nothing)
         Assert.Same(l_Preview.Items(1), l_Preview.FocusedItem)
 
+        ' Searching the same text again goes on after the hit, up to the last row
+        l_List.SearchArtikel("ng")
+        Assert.Same(l_Preview.Items(1), l_Preview.FocusedItem)
+        Assert.Empty(AnswerMessages(Sub() l_List.SearchArtikel("ng")))
+        Assert.Same(l_Preview.Items(2), l_Preview.FocusedItem)
+
         l_List.SearchArtikel("Pressfitting")
         Assert.Same(l_Preview.Items(2), l_Preview.FocusedItem)
 

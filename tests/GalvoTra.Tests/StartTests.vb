@@ -33,6 +33,22 @@ Public Class StartTests
         l_Aborted.M_NextButtonClick(Nothing, Nothing)
         Assert.Equal("C:\UGS", GalvoTra.Common.GetRegKeyValue("Allgemein", "UGSHome", "C:\UGS"))
 
+        ' Without a stored store, on to page 3, back to 2 and on to the end leaves the store unused
+        GalvoTra.Common.DeleteProductRegKeyValue("MITETOR-LeiLa", "System", "GalvoTra-DB")
+        Dim l_NoStore As New GalvoTra.Setup_Assistant_Dialog()
+        l_NoStore.M_NextButtonClick(Nothing, Nothing)
+        Field(Of TextBox)(l_NoStore, "m_InputText").Text = l_UGSHome
+        l_NoStore.M_NextButtonClick(Nothing, Nothing)
+        l_NoStore.M_NextButtonClick(Nothing, Nothing)
+        l_NoStore.M_PreviousButtonClick(Nothing, Nothing)
+        l_NoStore.M_NextButtonClick(Nothing, Nothing)
+        Field(Of CheckBox)(l_NoStore, "m_InputCheckBox").Checked = True
+        l_NoStore.M_InputCheckBoxClick(Nothing, Nothing)
+        l_NoStore.M_NextButtonClick(Nothing, Nothing)
+        l_NoStore.M_NextButtonClick(Nothing, Nothing)
+        Assert.Equal("Nein", GalvoTra.Common.GetRegKeyValue("Allgemein", "MITETOR-LeiLaVerwenden", ""))
+        GalvoTra.Common.SetProductRegKeyValue("MITETOR-LeiLa", "System", "GalvoTra-DB", l_Store)
+
         Dim l_Dialog As New GalvoTra.Setup_Assistant_Dialog()
         l_Dialog.M_NextButtonClick(Nothing, Nothing)
         Field(Of TextBox)(l_Dialog, "m_InputText").Text = l_UGSHome

@@ -23,6 +23,13 @@ Public Class StockTests
                 Assert.Equal(1, l_Grid.Rows.Count)
                 Assert.Equal({"4711", "10", "Rohr", "Großhandel", "Hauptlager"}, l_Grid.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value.ToString()))
             Next
+            ' A hit in the location column filters on that column; a bracket is searched as text
+            Field(Of TextBox)(l_Inquiry, "m_Filter").Text = "halle"
+            l_Inquiry.FilterResult(Nothing, New KeyPressEventArgs(ChrW(Keys.Enter)))
+            Assert.Equal("0815", l_Grid.Rows.Cast(Of DataGridViewRow).Single().Cells(0).Value.ToString())
+            Field(Of TextBox)(l_Inquiry, "m_Filter").Text = "rohr ("
+            l_Inquiry.FilterResult(Nothing, New KeyPressEventArgs(ChrW(Keys.Enter)))
+            Assert.Equal(2, l_Grid.Rows.Count)
         End Using
     End Sub
 
@@ -32,12 +39,19 @@ Public Class StockTests
         For Each l_SQL As String In {"ALTER TABLE ArtikelBasis ADD COLUMN MaximalBestand SHORT",
                                      "INSERT INTO ArtikelBasis (Nr, Lieferant, Bezeichnung, Mindestbestand, MaximalBestand) VALUES ('4712', 1, 'Bogen', 5, 12);",
                                      "INSERT INTO Bestaende (LONr, ArtikelNr, Menge, Lagerplatz, GHNr) VALUES (2, '4712', 3, '', 1);",
-                                     "INSERT INTO Bestaende (LONr, ArtikelNr, Menge, Lagerplatz, GHNr) VALUES (1, '0815', 1, '', 1);"}
+                                     "INSERT INTO Bestaende (LONr, ArtikelNr, Menge, Lagerplatz, GHNr) VALUES (1, '0815', 1, '', 1);",
+                                     "INSERT INTO ArtikelBasis (Nr, Lieferant, Bezeichnung, Mindestbestand, MaximalBestand) VALUES ('4713', 1, 'Winkel', 5, 20);",
+                                     "INSERT INTO Bestaende (LONr, ArtikelNr, Menge, Lagerplatz, GHNr) VALUES (1, '4713', 2, '', 1);",
+                                     "INSERT INTO ArtikelBasis (Nr, Lieferant, Bezeichnung, Mindestbestand, MaximalBestand) VALUES ('4714', 1, 'Nippel', 5, 12);",
+                                     "INSERT INTO Bestaende (LONr, ArtikelNr, Menge, Lagerplatz, GHNr) VALUES (1, '4714', 40000, '', 1);"}
             Assert.True(l_Store.RunSQL(l_SQL), l_SQL)
         Next
 
         Dim l_Check As New GalvoTra.Bestandskontrolle
         l_Check.Show()
+        ' Sorted by Bedarf the locations alternate: Hauptlager 1, Halle 3 9, Hauptlager 18
+        Dim l_Grid As DataGridView = Field(Of DataGridView)(l_Check, "_dgv_Bedarf")
+        l_Grid.Sort(l_Grid.Columns("Bedarf"), System.ComponentModel.ListSortDirection.Ascending)
         l_Check.BuildOrder(Nothing, Nothing)
 
         ' 4711 (10 in stock, minimum 5) is not listed; without a maximum the minimum is the target
@@ -46,8 +60,8 @@ Public Class StockTests
         Dim l_Orders As New GalvoTra.UGSFile(Path.Combine(l_Home, "HALLE 3.ugs"))
         Assert.Equal({"VHALLE 3" & Space(28) & "NACHBESTELLUNG", "A" & Space(10) & "4712" & Space(31) & "9.000".PadLeft(12)}, l_Orders.Read())
         l_Orders = New GalvoTra.UGSFile(Path.Combine(l_Home, "HAUPTLAGER.ugs"))
-        Assert.Equal("0815", l_Orders.GetArtikelNr(l_Orders.Read()(1)))
-        Assert.Equal(1, l_Orders.GetMenge(l_Orders.Read()(1)))
+        ' One order for the location; 4714 (40000 in stock) is not ordered
+        Assert.Equal({"0815 1", "4713 18"}, l_Orders.Read().Skip(1).Select(Function(l) l_Orders.GetArtikelNr(l) & " " & l_Orders.GetMenge(l)).OrderBy(Function(n) n))
     End Sub
 
     <Fact>
