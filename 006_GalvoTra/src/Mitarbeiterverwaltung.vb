@@ -70,8 +70,7 @@ Public Partial Class Mitarbeiterverwaltung
 		' The name is written before the count, so the count never points at an unwritten key.
 		Common.SetRegKeyValue("Mitarbeiterverwaltung", l_NewValue.ToString(), l_NewMember)
 		Common.SetRegKeyValue("Mitarbeiterverwaltung", "TotalStuffMembers", m_TotalStuffMembers.ToString)
-		Dim l_NewIndex As Integer = m_StuffMember.Items.Add(l_NewMember)
-		m_StuffMember.SelectedIndex = l_NewIndex
+		m_StuffMember.SelectedIndex = m_StuffMember.Items.Add(l_NewMember)
 		
 		'* Neue Ordner anlegen:
 		Dim l_MemberDirectory As String = m_UGSDirectory & "\" & l_NewMember

@@ -99,8 +99,7 @@ Public Class ReferenzArtikel
             Select Case e.ColumnIndex
                 Case 0
                     Dim bindingNo As String = editedGridView.Cells(e.ColumnIndex).Value.ToString
-                    Dim nRow As Integer = GetItemRow(bindingNo.ToUpper)
-                    If nRow >= 0 Then
+                    If GetItemRow(bindingNo.ToUpper) >= 0 Then
                         Dim msgText = String.Format("Referenz-Nr '{1}' bereits vorhanden.{0}{0}Bitte ändern!", vbNewLine, bindingNo)
                         MsgBox(msgText, vbOKOnly Or vbExclamation)
                     End If
