@@ -210,11 +210,11 @@ Class DatanormFile
             Else
                 l_SubLine = String.Format("{0};;;", l_SubLine)
             End If
-            l_Line = If(l_Line.Length = 0, l_SubLine, String.Format("{0}{1}{2}", l_Line, vbNewLine, l_SubLine))
         ElseIf l_LongText.Length > 0 Then
             l_SubLine = String.Format("T;N;{0};;{1};;{2};;;;", p_TextNo, l_Nr, l_LongText)
-            l_Line = If(l_Line.Length = 0, l_SubLine, String.Format("{0}{1}{2}", l_Line, vbNewLine, l_SubLine))
         End If
+        ' Either branch leaves the last record in l_SubLine; no line break goes before the first.
+        If l_SubLine.Length > 0 Then l_Line = If(l_Line.Length = 0, l_SubLine, String.Format("{0}{1}{2}", l_Line, vbNewLine, l_SubLine))
 
         Return l_Line & vbNewLine
     End Function
