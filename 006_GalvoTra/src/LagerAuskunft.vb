@@ -36,9 +36,8 @@ Partial Public Class LagerAuskunft
   Public Sub FilterResult(ByVal sender As Object, ByVal e As KeyPressEventArgs)
     Dim lMatch As Match
     Dim lRegExPattern As String
-    Dim lExpression As String
     Dim lExpressionParts() As String
-    Dim lSearchPart As String, lDisplayPart As String
+    Dim lDisplayPart As String
     Dim lColName As String
     Dim lRowFilterExpression As String
     Dim lFilterPart As String
@@ -49,12 +48,6 @@ Partial Public Class LagerAuskunft
 
       lRegExPattern = ""
       lExpressionParts = Split(m_Filter.Text, " ")
-      lExpression = ""
-      For Each lSearchPart In lExpressionParts
-        If (lSearchPart.Length > 0) Then
-          lExpression &= IIf((lExpression.Length = 0), lSearchPart, String.Format("|{0}", lSearchPart))
-        End If
-      Next
 
       ' OK Jetzt haben wir ein Array mit Constraints
       For Each lDisplayPart In lExpressionParts
@@ -73,17 +66,16 @@ Partial Public Class LagerAuskunft
             lColName = lCell.OwningColumn.Name
             lRowFilterExpression = ""
             If (lCell.ColumnIndex = 0) Then
-              ' Brackets, * and % are put in brackets, so LIKE reads them as text.
-              lRowFilterExpression = String.Format("{0} Like '*{1}*'", lColName, Regex.Replace(m_Filter.Text.Replace("'", "''"), "[\[\]*%]", "[$0]"))
+              lRowFilterExpression = String.Format("{0} Like '*{1}*'", lColName, LikeText(m_Filter.Text))
               m_DataView.RowFilter = lRowFilterExpression
               m_LagerBestaende.DataSource = m_DataView
             End If
             If (lCell.ColumnIndex <> 0) Then
               For Each lFilterPart In lExpressionParts
                 If (lRowFilterExpression.Length = 0) Then
-                  lRowFilterExpression = String.Format("Convert([{0}], 'System.String') LIKE '*{1}*' ", lColName, Regex.Replace(lFilterPart.Replace("'", "''"), "[\[\]*%]", "[$0]"))
+                  lRowFilterExpression = String.Format("Convert([{0}], 'System.String') LIKE '*{1}*' ", lColName, LikeText(lFilterPart))
                 Else
-                  lRowFilterExpression += String.Format(" AND Convert([{0}], 'System.String') LIKE '*{1}*' ", lColName, Regex.Replace(lFilterPart.Replace("'", "''"), "[\[\]*%]", "[$0]"))
+                  lRowFilterExpression += String.Format(" AND Convert([{0}], 'System.String') LIKE '*{1}*' ", lColName, LikeText(lFilterPart))
                 End If
               Next
               m_DataView.RowFilter = lRowFilterExpression
@@ -95,6 +87,14 @@ Partial Public Class LagerAuskunft
       Next
     End If
   End Sub
+
+  ''' <summary>
+  ''' Text for a LIKE pattern: quotes are doubled, and brackets, * and % are put in brackets, so
+  ''' LIKE reads them as text.
+  ''' </summary>
+  Private Shared Function LikeText(ByVal p_Text As String) As String
+    Return Regex.Replace(p_Text.Replace("'", "''"), "[\[\]*%]", "[$0]")
+  End Function
 
   Public Sub LagerAuskunftResize(ByVal sender As Object, ByVal e As EventArgs)
   End Sub
