@@ -18,6 +18,14 @@ Public Class StartTests
         Directory.CreateDirectory(TempFolder)
     End Function
 
+    ''' <summary>A new setup assistant, led past page 1 with p_UGSHome as the order folder.</summary>
+    Private Shared Function AssistantOnStorePage(p_UGSHome As String) As GalvoTra.Setup_Assistant_Dialog
+        AssistantOnStorePage = New GalvoTra.Setup_Assistant_Dialog()
+        AssistantOnStorePage.M_NextButtonClick(Nothing, Nothing)
+        Field(Of TextBox)(AssistantOnStorePage, "m_InputText").Text = p_UGSHome
+        AssistantOnStorePage.M_NextButtonClick(Nothing, Nothing)
+    End Function
+
     <Fact>
     Public Sub AssistantSavesTheOrderFolderAndStoreOnlyWhenRunToTheEnd()
         Dim l_UGSHome As String = TempFolder()
@@ -25,20 +33,14 @@ Public Class StartTests
         GalvoTra.Common.SetProductRegKeyValue("MITETOR-LeiLa", "System", "GalvoTra-DB", l_Store)
         GalvoTra.Common.DeleteRegKeyValue("Allgemein", "UGSHome")
 
-        Dim l_Aborted As New GalvoTra.Setup_Assistant_Dialog()
-        l_Aborted.M_NextButtonClick(Nothing, Nothing)
-        Field(Of TextBox)(l_Aborted, "m_InputText").Text = l_UGSHome
-        l_Aborted.M_NextButtonClick(Nothing, Nothing)
+        Dim l_Aborted As GalvoTra.Setup_Assistant_Dialog = AssistantOnStorePage(l_UGSHome)
         l_Aborted.M_AbortButtonClick(Nothing, Nothing)
         l_Aborted.M_NextButtonClick(Nothing, Nothing)
         Assert.Equal("C:\UGS", GalvoTra.Common.GetRegKeyValue("Allgemein", "UGSHome", "C:\UGS"))
 
         ' Without a stored store, on to page 3, back to 2 and on to the end leaves the store unused
         GalvoTra.Common.DeleteProductRegKeyValue("MITETOR-LeiLa", "System", "GalvoTra-DB")
-        Dim l_NoStore As New GalvoTra.Setup_Assistant_Dialog()
-        l_NoStore.M_NextButtonClick(Nothing, Nothing)
-        Field(Of TextBox)(l_NoStore, "m_InputText").Text = l_UGSHome
-        l_NoStore.M_NextButtonClick(Nothing, Nothing)
+        Dim l_NoStore As GalvoTra.Setup_Assistant_Dialog = AssistantOnStorePage(l_UGSHome)
         l_NoStore.M_NextButtonClick(Nothing, Nothing)
         l_NoStore.M_PreviousButtonClick(Nothing, Nothing)
         l_NoStore.M_NextButtonClick(Nothing, Nothing)
@@ -49,10 +51,7 @@ Public Class StartTests
         Assert.Equal("Nein", GalvoTra.Common.GetRegKeyValue("Allgemein", "MITETOR-LeiLaVerwenden", ""))
         GalvoTra.Common.SetProductRegKeyValue("MITETOR-LeiLa", "System", "GalvoTra-DB", l_Store)
 
-        Dim l_Dialog As New GalvoTra.Setup_Assistant_Dialog()
-        l_Dialog.M_NextButtonClick(Nothing, Nothing)
-        Field(Of TextBox)(l_Dialog, "m_InputText").Text = l_UGSHome
-        l_Dialog.M_NextButtonClick(Nothing, Nothing)
+        Dim l_Dialog As GalvoTra.Setup_Assistant_Dialog = AssistantOnStorePage(l_UGSHome)
         Assert.Equal(l_Store, Field(Of TextBox)(l_Dialog, "m_InputText").Text)
         l_Dialog.M_NextButtonClick(Nothing, Nothing)
         ' Online-Shops sind schon eingerichtet: Schritt überspringen
