@@ -308,6 +308,7 @@ Partial Class Jumbos
 		AddHandler Me.m_Jumbo.SelectionChanged, AddressOf Me.LoadComponents
 		AddHandler Me.m_Jumbo.UserAddedRow, AddressOf Me.JumboUserAddedRow
 		AddHandler Me.m_Jumbo.UserDeletingRow, AddressOf Me.JumboUserDeletingRow
+		AddHandler Me.m_Jumbo.RowsRemoved, AddressOf Me.JumboRowsRemoved
 		AddHandler Me.m_Jumbo.Leave, AddressOf Me.JumboLeave
 		'
 		'm_EK

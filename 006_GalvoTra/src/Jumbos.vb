@@ -372,6 +372,18 @@ Public Class Jumbos
 	End Sub
 	
 	''' <summary>
+	''' Removed rows above the loaded jumbo move it up; once it is removed itself, its components
+	''' are saved into no other jumbo.
+	''' </summary>
+	Public Sub JumboRowsRemoved(sender As Object, e As DataGridViewRowsRemovedEventArgs)
+		If e.RowIndex + e.RowCount <= m_LastRowEdited Then
+			m_LastRowEdited -= e.RowCount
+		ElseIf e.RowIndex <= m_LastRowEdited Then
+			m_LastRowEdited = -1
+		End If
+	End Sub
+	
+	''' <summary>
 	''' Sichern und die Componenten initial löschen
 	''' </summary>
 	''' <param name="sender"></param>
@@ -739,7 +751,7 @@ Public Class Jumbos
 		Dim strMessage As String
 		Select Case e.ColumnIndex
 			Case 0	'Nummer
-				m_LastRowEdited = CType(e.RowIndex, Integer)
+				m_LastRowEdited = m_Jumbo.CurrentRow.Index
 	
 			' Columns 1 and 3 become editable only once the cell has a value, which the article
 			' lookup from column 0 provides. Every column other than 0, 1 and 3 is blocked.

@@ -359,10 +359,14 @@ Public Class KlarPrisApi
         Me.ApiUsage = UsageState.KlarPris
         ' p_IgnoreItemsNotFound is True for both calls, so neither adds its own not-found row;
         ' only the outer call can add one. ApiUsage is switched because the recursive call
-        ' dispatches on it, and it is restored below.
+        ' dispatches on it, and it is restored also when a call throws.
+        Try
         l_FoundKlarPris = Me.SearchProducts(p_SearchString, p_Amount, True, p_ExactMatch)
         Me.ApiUsage = UsageState.LoLa
         l_FoundLoLa = Me.SearchProducts(p_SearchString, p_Amount, True, p_ExactMatch)
+        Finally
+          Me.ApiUsage = UsageState.LoLaAndKlarPris
+        End Try
 
         ' Each search that finds something adds one row, so the KlarPris row is second to last and
         ' the LoLa row is last. Zeros and empty strings in the KlarPris row are filled from the

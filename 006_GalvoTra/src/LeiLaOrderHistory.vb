@@ -15,15 +15,14 @@ Partial Public Class LeiLaOrderHistory
         Me.InitializeComponent()
 
         ' Per-date rows: the GROUP BY includes BestellJournal.Datum so that HAVING can filter on
-        ' it. [StartDate] and [EndDate] are replaced in Refresh. The start date is exclusive and
-        ' the end date is inclusive. Without a discount group, Netto is Preis. With Schutz set,
-        ' Netto stays Preis. Otherwise Netto = Round(Preis*(1-Rabatt),2), e.g. 10.00 at 0.25 gives
-        ' 7.50.
+        ' it. [StartDate] and [EndDate] are replaced in Refresh. Both dates are inclusive. Without
+        ' a discount group, Netto is Preis. With Schutz set, Netto stays Preis. Otherwise
+        ' Netto = Round(Preis*(1-Rabatt),2), e.g. 10.00 at 0.25 gives 7.50.
         Me.m_SQLTemplate = "SELECT ArtikelBasis.Nr as ArtikelNr, Sum(BestellJournal.Menge) AS Gesamt, " & _
             "  Rabattgruppen.Rabatt as MeinRabatt, Rabattgruppen.Beschreibung as Rabattgruppe,   ArtikelBasis.Bezeichnung, IIf(IsNull([rabatt]),[Preis],Round([Preis]*(IIf([Schutz],1,1-[Rabatt])),2)) AS Netto,   Sum([Menge]*[Netto]) AS Wert, Lieferanten.Name FROM Lieferanten INNER JOIN (BestellJournal   INNER JOIN (ArtikelBasis   LEFT JOIN Rabattgruppen ON (ArtikelBasis.Lieferant = Rabattgruppen.HKZ)   AND (ArtikelBasis.Rab = Rabattgruppen.RabNr)) ON BestellJournal.ArtNr = ArtikelBasis.Nr)   ON (BestellJournal.Lieferant = Lieferanten.Kürzel) AND (Lieferanten.ID = ArtikelBasis.Lieferant)  GROUP BY ArtikelBasis.Nr, ArtikelBasis.Bezeichnung, ArtikelBasis.Preis, " & _
             " Rabattgruppen.Rabatt, Rabattgruppen.Beschreibung, " & _
             " IIf(IsNull([rabatt]),[Preis],Round([Preis]*(IIf([Schutz],1,1-[Rabatt])),2)),   Rabattgruppen.Rabatt, Lieferanten.Name, BestellJournal.Datum " & _
-            " HAVING DateValue(BestellJournal.Datum)>#[StartDate]#   And DateValue(BestellJournal.Datum)<=#[EndDate]# "
+            " HAVING DateValue(BestellJournal.Datum)>=#[StartDate]#   And DateValue(BestellJournal.Datum)<=#[EndDate]# "
 
         ' Sums the per-date rows again per article. Refresh formats columns by index (2, 3, 4),
         ' and MaterialExport2Excel has one format per column, so keep this column order.

@@ -283,11 +283,11 @@ Partial Public Class LoLa
             Me.Refresh()
             InitDatabase
             Me.Refresh()
-            If DatabaseState = DbState.NotActive Then
+            If m_DBState = DbState.NotActive Then
                 Exit While
             End If
         End While
-        lbl_StatusTextForMigrationOfLeiLa.Text = "Migration der Datenbank abgeschlossen."
+        lbl_StatusTextForMigrationOfLeiLa.Text = IIf(m_DBState = DbState.NotActive, "Migration der Datenbank fehlgeschlagen.", "Migration der Datenbank abgeschlossen.")
         btn_StartMigrationOfLeiLa.Enabled = False
     End Sub
 

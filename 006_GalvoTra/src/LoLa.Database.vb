@@ -372,8 +372,8 @@ Partial Public Class LoLa
                 ' keep exactly "id >= 800000 AND " for this to match.
                 If m_Options.AdminMode Then _sql = _sql.Replace("id >= 800000 AND ", "")
                 dgv_DatanormLieferanten.DataSource = ExecuteQuery(_sql)
-                ' Requires the query to return a column named "id".
-                dgv_DatanormLieferanten.Columns("id").Visible = False
+                ' A failed query gives a table without columns (see ExecuteQuery).
+                If dgv_DatanormLieferanten.Columns.Contains("id") Then dgv_DatanormLieferanten.Columns("id").Visible = False
 
             Case LoLaView.Administration
 

@@ -73,6 +73,8 @@ Partial Public Class LoLa
             m_SqlCommand = String.Format("{0} WHERE id={1} {2};", m_CatalogueSql.Text, m_IdValue, "Limit 0,100")
         End If
         dgv_Catalogue.DataSource = ExecuteQuery(m_SqlCommand)
+        ' A failed query gives a table without columns (see ExecuteQuery).
+        If dgv_Catalogue.Columns.Count = 0 Then Exit Sub
 
         ' These column names must exist in the result of the catalogue query, spelled as SQLite
         ' names them ("id" from Pricelist), otherwise the indexer returns Nothing and the access throws.

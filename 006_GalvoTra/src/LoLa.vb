@@ -58,10 +58,11 @@ Partial Public Class LoLa
             Me.DatabaseState = DbState.Empty
         End If
         ' Each InitDatabase call moves the state on by one step. The loop ends only on Ready or on
-        ' NotActive, so every state must lead to one of these.
+        ' NotActive, so every state must lead to one of these. SysInfo reads NotActive back as
+        ' Undefined, so the state last set is tested.
         While Me.DatabaseState <> DbState.Ready
             InitDatabase()
-            If Me.DatabaseState = DbState.NotActive Then Exit While
+            If m_DBState = DbState.NotActive Then Exit While
         End While
         If Me.DatabaseState = DbState.Ready Then
 
@@ -85,8 +86,7 @@ Partial Public Class LoLa
                 Case DbState.Empty
                     DatabaseState = DbState.Migrating
                     lbl_StatusTextForMigrationOfLeiLa.Text = "Initialisierung..."
-                    ' Every step adds one to the progress bar. A failed Migrating pass runs again,
-                    ' so Maximum must cover those repeats too.
+                    ' Every step adds one to the progress bar, four steps up to Ready.
                     pb_ProgressOfMigrationOfLeiLa.Value += 1
                 Case DbState.Migrating
                     lbl_StatusTextForMigrationOfLeiLa.Text = "LeiLa-Daten werden übernommen..."
@@ -106,9 +106,9 @@ Partial Public Class LoLa
                             End If
                         End If
                     Next
-                    ' After any failure the state stays Migrating, so the next pass retries the
-                    ' missing tables.
-                    DatabaseState = IIf(flgMigrationOK, DbState.Migrated, DbState.Migrating)
+                    ' After any failure the state is NotActive, which ends the loop; the next start
+                    ' reads it as Undefined, begins at Empty and retries the missing tables.
+                    DatabaseState = IIf(flgMigrationOK, DbState.Migrated, DbState.NotActive)
                 Case DbState.Migrated
                     lbl_StatusTextForMigrationOfLeiLa.Text = "Zusatz-Informationen erzeugen..."
                     pb_ProgressOfMigrationOfLeiLa.Value += 1
@@ -263,6 +263,9 @@ Partial Public Class LoLa
                     ' called.
                     DatabaseState = DbState.NotActive
             End Select
+        Else
+            ' The LeiLa store could not be created (see the log): nothing to migrate from.
+            DatabaseState = DbState.NotActive
         End If
     End Sub
 

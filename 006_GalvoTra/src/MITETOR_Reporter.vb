@@ -55,7 +55,7 @@ Public Class MITETOR_Reporter
   Public Sub CollectData()
     Try
       Dim l_LocalAppData As String = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData
-      Dim l_PriceData As String = String.Format("{0}\Auftragsdaten.csv", GetRegKeyValue("System\Reporter", "Datenverzeichnis", "Y:"))
+      Dim l_PriceData As String = String.Format("{0}\Auftragsdaten.csv", GetRegKeyValue("System\Reporter", "Datenverzeichnis", l_LocalAppData))
       Using l_FileReader As New StreamReader(l_PriceData)
         While Not l_FileReader.EndOfStream
           ' Each line split on "|" becomes one row. Field 0 is matched against a shop's column 9,

@@ -356,7 +356,7 @@ Public Class MitetorPrinter
                 cFontBarcode = New Font("MITETOR Barcode ext", 24, FontStyle.Regular)
             Case Else
                 'Wandelt den Text in Barcode um barcodetype = wählt den Typ der Conversion (Code39, Code128, ...)
-                m_String = Common.CreateBarcode(p_BarcodeSource, Common.BarcodeType.Code39)
+                m_String = Common.CreateBarcode(p_BarcodeSource, Common.BarcodeType.Code128)
                 cFontBarcode = New Font("MITETOR Barcode ext", 24, FontStyle.Regular)
         End Select
 
@@ -438,7 +438,7 @@ Public Class MitetorPrinter
                 cFontBarcode = New Font("MITETOR Barcode ext", 24, FontStyle.Regular)
             Case Else
                 'Wandelt den Text in Barcode um barcodetype = wählt den Typ der Conversion (Code39, Code128, ...)
-                m_String = Common.CreateBarcode(p_BarcodeSource, Common.BarcodeType.Code39)
+                m_String = Common.CreateBarcode(p_BarcodeSource, Common.BarcodeType.Code128)
                 cFontBarcode = New Font("MITETOR Barcode ext", 24, FontStyle.Regular)
         End Select
 

@@ -63,6 +63,9 @@ Public Class Shop
 
             m_IsNew = Not Exists()
             m_ShopSaved = False
+            ' The name is the settings key and its slot entry, so a saved entry keeps it; a new
+            ' name goes through Kopieren, which checks for duplicates.
+            m_GH.ReadOnly = Not m_IsNew
 
             ' The stored ID is loaded so a later save writes it back unchanged.
             m_IDSConnectID = GetRegKeyValue(m_GH.Text, "IDS-Connect-ID", "")

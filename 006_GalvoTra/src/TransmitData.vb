@@ -156,14 +156,13 @@ Public Class TransmitData
 #End Region
 
   Private Function FilterPositions(ByVal p_HKZ As String) As ListView
-    Dim FilteredPositions As ListView
     Dim l_Positions As ListView = New ListView
     For Each Item As ListViewItem In m_ArticleList.Items
       If Item.SubItems.Item(2).Text = p_HKZ Then
-        l_Positions.Items.Add(Item)
+        l_Positions.Items.Add(CType(Item.Clone, ListViewItem))
       End If
     Next
-    Return FilteredPositions
+    Return l_Positions
   End Function
   ''' <summary>
   ''' Sends the given positions to the action found for p_HKZ. If none matches, only the log line is

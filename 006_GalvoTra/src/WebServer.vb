@@ -231,7 +231,7 @@ Public Class WebServer
                 End If
 
                 If l_LineCounter = 0 Then
-                    FirstLineRegex = New Regex(l_Line)
+                    FirstLineRegex = New Regex(Regex.Escape(l_Line))
                 End If
 
                 If IsFirstMultiPartHeader = False Then
@@ -349,10 +349,13 @@ Public Class WebServer
         l_Buffer = System.Text.Encoding.GetEncoding("ISO-8859-1").GetBytes(l_Target)
 
 
+        ' Progress reports write to the same response from another thread.
+        SyncLock Response
         Using l_Output As System.IO.Stream = Response.OutputStream
             l_Output.Write(l_Buffer, 0, l_Buffer.Length)
         End Using
         Response.Close()
+        End SyncLock
 
         System.Threading.Thread.Sleep(1000)
 
@@ -510,9 +513,9 @@ Public Class WebServer
             Dim l_TemplateQu As Object
             Dim l_TemplatePrice As Object
 
-            ' Finding lowest price
+            ' Finding lowest price, in the price columns only (from 8 on; 0 and 4 hold GH and EAN)
             For Each l_Cell As DataGridViewCell In l_Row.Cells
-                If l_Cell.ColumnIndex Mod 4 = 0 Then
+                If l_Cell.ColumnIndex > 6 And l_Cell.ColumnIndex Mod 4 = 0 Then
                     Try
                         l_Rate = Convert.ToDouble(l_Cell.Value)
                     Catch ex As Exception
@@ -838,13 +841,16 @@ Public Class WebServer
 
         l_Buffer = System.Text.Encoding.UTF8.GetBytes(l_Target)
 
-        Dim l_Output As System.IO.Stream = l_Response.OutputStream
+        ' A report arriving after the page was sent finds the response closed.
+        SyncLock l_Response
         Try
+            Dim l_Output As System.IO.Stream = l_Response.OutputStream
             l_Output.Write(l_Buffer, 0, l_Buffer.Length)
             l_Output.Flush()
         Catch ex As Exception
             Common.LogMessage(String.Format("WebAccessStart (Backgroundworker): {0}", ex.Message), "")
         End Try
+        End SyncLock
 
 
     End Sub

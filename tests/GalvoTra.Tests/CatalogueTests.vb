@@ -202,7 +202,14 @@ Public Class CatalogueTests
                 Assert.Contains("100001", l_Shops.Items.Cast(Of ListViewItem).Select(Function(s) s.SubItems(9).Text))
                 Assert.Equal({"999999", "4000000000017"}, {Field(Of ListView)(l_Reporter, "m_ResearchData").Items(0).Text, Field(Of ListView)(l_Reporter, "m_ResearchData").Items(0).SubItems(2).Text})
             End Using
+            ' Without the setting they are read from the user's application data
+            DeleteRegKeyValue("System\Reporter", "Datenverzeichnis")
+            File.Move(Path.Combine(l_Data, "Auftragsdaten.csv"), Path.Combine(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData, "Auftragsdaten.csv"))
+            Using l_Reporter As New GalvoTra.MITETOR_Reporter
+                Assert.Equal("999999", Field(Of ListView)(l_Reporter, "m_ResearchData").Items(0).Text)
+            End Using
         Finally
+            File.Delete(Path.Combine(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData, "Auftragsdaten.csv"))
             DeleteProductRegKey("LicenseManager", "GalvoTra")
             DeleteProductRegKey("LicenseManager", "System")
             DeleteRegKey("IDS-Shop")

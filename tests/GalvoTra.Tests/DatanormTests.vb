@@ -104,7 +104,8 @@ Public Class DatanormTests
     Public Sub LoadedJumbosComponentAmountIsEditedAndSaved()
         NewStockStore()
         Dim l_File As String = Path.Combine(GetRegKeyValue("Allgemein", "UGSHome", ""), "JUMBO.600")
-        File.WriteAllLines(l_File, {"V 151226Jumbo", "J;N;WT60;1;L;WT60;Waschtisch;1;4711;2000", "J;N;BD01;2;L;BD01;Bad;1;0815;3000"})
+        File.WriteAllLines(l_File, {"V 151226Jumbo", "J;N;WT60;1;L;WT60;Waschtisch;1;4711;2000", "J;N;BD01;2;L;BD01;Bad;1;0815;3000",
+                                    "J;N;KU01;3;L;KU01;Spuele;1;4711;1000", "J;N;GA01;4;L;GA01;Garten;1;0815;4000"})
         Using l_Jumbos As New GalvoTra.Jumbos, l_Answers As New DialogAnswers With {.FilePath = l_File}
             l_Jumbos.Show()
             Field(Of ToolStripMenuItem)(l_Jumbos, "FileOpenToolStripMenuItem").PerformClick()
@@ -113,13 +114,22 @@ Public Class DatanormTests
             l_Jumbo.CurrentCell = l_Jumbo.Rows(1).Cells(0)
             Dim l_Components As DataGridView = Field(Of DataGridView)(l_Jumbos, "m_Components")
             Assert.True(l_Components.Enabled)
+            ' The number cell only entered, then the amount changed
+            l_Components.CurrentCell = l_Components.Rows(0).Cells(0)
+            l_Components.BeginEdit(True)
+            l_Components.EndEdit()
             l_Components.CurrentCell = l_Components.Rows(0).Cells(1)
             l_Components.BeginEdit(True)
             l_Components.EditingControl.Text = "5"
             l_Components.EndEdit()
+            ' The third jumbo chosen, the first deleted (as the grid's Delete key does under Mono), the second chosen
+            l_Jumbo.CurrentCell = l_Jumbo.Rows(2).Cells(0)
+            Assert.Equal("1;4711;2000", l_Jumbo.Rows(0).Cells(2).Value)
+            l_Jumbo.Rows.RemoveAt(0)
+            l_Jumbo.CurrentCell = l_Jumbo.Rows(0).Cells(0)
             Field(Of ToolStripMenuItem)(l_Jumbos, "speichernToolStripMenuItem").PerformClick()
         End Using
-        Assert.Equal("J;N;BD01;2;L;BD01;Bad;1;0815;5000", File.ReadAllLines(l_File)(2))
+        Assert.Equal({"J;N;BD01;1;L;BD01;Bad;1;0815;5000", "J;N;KU01;2;L;KU01;Spuele;1;4711;1000", "J;N;GA01;3;L;GA01;Garten;1;0815;4000"}, File.ReadAllLines(l_File).Skip(1))
     End Sub
 
 End Class

@@ -59,6 +59,8 @@ Public Class DialogTests
             Dim l_Shop As ListViewItem = l_Options.GetShops().Items(0)
             Assert.Equal({"Aaa Einmal", "AAA"}, {l_Shop.Text, l_Shop.SubItems(1).Text})
             Using l_Delete As New GalvoTra.Shop(l_Shop)
+                ' Edited again, the saved shop keeps its name (the key of its settings)
+                Assert.True(Field(Of TextBox)(l_Delete, "m_GH").ReadOnly)
                 l_Delete.Delete()
             End Using
         End Using

@@ -112,6 +112,63 @@ Public Class KlarPrisTests
         Assert.Equal({10.0, 20.0, 30.0}, l_Values.Rows.Cast(Of DataRow).Select(Function(p_Row) CDbl(p_Row("Pos"))))
     End Sub
 
+    <Fact>
+    Public Sub CombinedSearchStaysCombinedWhenThePriceServiceFails()
+        Dim l_Api As New KlarPrisApi(KlarPrisApi.UsageState.LoLaAndKlarPris, "demo", "demo", , m_Server.BaseURL & "/api/")
+        m_Server.Stop()
+        AnswerMessages(Sub() Assert.ThrowsAny(Of Exception)(Function() l_Api.SearchProducts("100200", 1)), "OK")
+        Assert.Equal(KlarPrisApi.UsageState.LoLaAndKlarPris, l_Api.ApiUsage)
+    End Sub
+
+    ''' <summary>The web server's answer to p_Url (a POST of p_Body if given), asked again while its listener restarts (no or an empty answer).</summary>
+    Private Shared Function Ask(ByVal p_Url As String, Optional ByVal p_Body As String = Nothing) As String
+        For l_Try As Integer = 1 To 20
+            Try
+                Dim l_Request As HttpWebRequest = WebRequest.CreateHttp(p_Url)
+                l_Request.Timeout = 15000
+                If p_Body IsNot Nothing Then
+                    l_Request.Method = "POST"
+                    Using l_Body As New StreamWriter(l_Request.GetRequestStream())
+                        l_Body.Write(p_Body)
+                    End Using
+                End If
+                Using l_Answer As New StreamReader(l_Request.GetResponse().GetResponseStream())
+                    Dim l_Text As String = l_Answer.ReadToEnd()
+                    If l_Text.Length > 0 Then Return l_Text
+                End Using
+            Catch ex As WebException When ex.Status <> WebExceptionStatus.Timeout
+            End Try
+            Threading.Thread.Sleep(500)
+        Next
+        Return ""
+    End Function
+
+    <Fact>
+    Public Sub WebServerAnswersAnyPostAndOrdersEachPositionFromItsCheapestWholesaler()
+        Dim l_Free As New TcpListener(IPAddress.Loopback, 0)
+        l_Free.Start()
+        Dim l_Root As String = String.Format("http://127.0.0.1:{0}/", CType(l_Free.LocalEndpoint, IPEndPoint).Port)
+        l_Free.Stop()
+        Common.SetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UseLoLa", "Ja")
+        Common.SetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UsageMode", "KlarPris")
+        Common.SetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UseWebAccess", "Ja")
+        Common.SetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "WebAccessURL", l_Root)
+        Common.SetRegKeyValue("Allgemein", "MITETOR-LeiLaVerwenden", "Nein")
+        Dim l_Server As New WebServer
+        l_Server.Start()
+        Try
+            ' The first line of a posted body is looked for again as plain text
+            Assert.Contains("Auftragsliste: 1 Auftrag", Ask(l_Root, "--a(b" & vbCrLf & "x"))
+            ' 100200: Haustechnik Süd (7,10) is cheaper than Elektro-Großhandel Nord (7,95)
+            Assert.Contains("<OrderItem><ArtNo>100200</ArtNo><Qty>2.00</Qty>", Ask(l_Root & "?task=Show&FileId=0"))
+        Finally
+            l_Server.Stop()
+            Common.SetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UseWebAccess", "Nein")
+            Common.SetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UseLoLa", "Nein")
+            Common.SetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UsageMode", "None")
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Lagerfuchs → Aufträge with LeiLa off: m_Auftragsliste.ShowDialog opens the KlarPris window
     ''' on the order "Baustelle" (100200 × 6 from Haustechnik Süd, 200500 × 1 and 7512345 × 2 from

@@ -58,6 +58,23 @@ Public Class LoLaTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AStoreThatCannotBeMigratedOrCreatedLeavesLoLaUnusedInsteadOfLoopingOn()
+        ' A stock row without a supplier number cannot be migrated
+        FillLeiLaStore()
+        Assert.True(New MitetorLeiLa.LeiLa("", True).RunSQL("INSERT INTO Bestaende (LONr, ArtikelNr, Menge) VALUES (1, '4712', 1);"))
+        Using l_LoLa As New GalvoTra.LoLa(GalvoTra.LoLa.LoLaView.Invisible)
+            Assert.False(l_LoLa.CanUse)
+        End Using
+
+        ' The store's folder would lie below a file
+        File.WriteAllText(Path.Combine(m_UGSHome, "Laufwerk"), "")
+        GalvoTra.Common.SetProductRegKeyValue("MITETOR-LeiLa", "System", "GalvoTra-DB", Path.Combine(m_UGSHome, "Laufwerk", "BC-Leser.mde"))
+        Dim l_Start As Threading.Tasks.Task(Of Boolean) = Threading.Tasks.Task.Run(Function() New GalvoTra.LoLa(GalvoTra.LoLa.LoLaView.Invisible).CanUse)
+        Assert.True(l_Start.Wait(60000))
+        Assert.False(l_Start.Result)
+    End Sub
+
     Private Shared Function Field(Of T)(p_Form As Object, p_Name As String) As T
         Return CType(p_Form.GetType().GetField(p_Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(p_Form), T)
     End Function

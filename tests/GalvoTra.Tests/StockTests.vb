@@ -126,6 +126,14 @@ Public Class StockTests
             Assert.True(IsWorkbook(Path.Combine(GetRegKeyValue("Allgemein", "UGSHome", ""), l_History.Text & ".xlsx")))
         End Using
 
+        ' Orders on the start date are counted
+        Using l_History As New GalvoTra.LeiLaOrderHistory
+            l_History.Show()
+            Field(Of DateTimePicker)(l_History, "m_StartDate").Value = Date.Today
+            Assert.Empty(AnswerMessages(Sub() l_History.M_AktualisierenClick(Nothing, Nothing), "OK"))
+            Assert.Equal(2, Rows(Field(Of DataGridView)(l_History, "m_Bestellungen")).Count)
+        End Using
+
         ' Orders before the range are not counted
         Dim l_Empty As New List(Of String)
         Using l_History As New GalvoTra.LeiLaOrderHistory
