@@ -394,7 +394,6 @@ Public Class KlarPrisApi
           Next
           m_DataCache.Rows.RemoveAt(l_LastRow)
         End If
-        Me.ApiUsage = UsageState.LoLaAndKlarPris
 
         l_Found = l_FoundKlarPris Or l_FoundLoLa
 
