@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Net
-Imports System.Net.Sockets
 Imports System.Windows.Forms
 Imports ClosedXML.Excel
 Imports GalvoTra
@@ -17,11 +16,7 @@ Public Class KlarPrisTests
     Private m_Orders As String
 
     Public Sub New()
-        Dim l_Free As New TcpListener(IPAddress.Loopback, 0)
-        l_Free.Start()
-        Dim l_Port As Integer = CType(l_Free.LocalEndpoint, IPEndPoint).Port
-        l_Free.Stop()
-        m_Server = New PriceApi.PriceServer(l_Port)
+        m_Server = New PriceApi.PriceServer(FreePort())
         m_Server.Start()
 
         m_Orders = Path.Combine(Path.GetTempPath(), "KlarPrisTests-" & Guid.NewGuid().ToString("N"))
@@ -145,10 +140,7 @@ Public Class KlarPrisTests
 
     <Fact>
     Public Sub WebServerAnswersAnyPostAndOrdersEachPositionFromItsCheapestWholesaler()
-        Dim l_Free As New TcpListener(IPAddress.Loopback, 0)
-        l_Free.Start()
-        Dim l_Root As String = String.Format("http://127.0.0.1:{0}/", CType(l_Free.LocalEndpoint, IPEndPoint).Port)
-        l_Free.Stop()
+        Dim l_Root As String = String.Format("http://127.0.0.1:{0}/", FreePort())
         Common.SetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UseLoLa", "Ja")
         Common.SetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UsageMode", "KlarPris")
         Common.SetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UseWebAccess", "Ja")
