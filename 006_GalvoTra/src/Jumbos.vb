@@ -125,8 +125,11 @@ Public Class Jumbos
 			End If
 		Next
 
-		' Nur weitermachen, wenn Bedingungen vorliegen:
-		If condition.Length = 0 then Exit sub
+		' Nur weitermachen, wenn Bedingungen vorliegen (a jumbo without components costs 0):
+		If condition.Length = 0 then
+			CalculatePrices()
+			Exit sub
+		End If
 		
 		' Die Preise dieser Komponenten ermitteln:
 		ShowProgressBar(m_ComponentsProgressBar, strComponents.GetUpperBound(0)+1, 1, 1)
@@ -146,6 +149,8 @@ Public Class Jumbos
 		for each component As String in strComponents
 			' This sleeps 125 ms per component on the UI thread, so 20 components add 2.5 s.
 			VisualizeProgress(m_ComponentsProgressBar, 125)
+			' Each component starts without a row, so a failed lookup never repeats the one before.
+			Item = Nothing
 			
 			' Die Teildaten auseinandernehmen
 			Dim details() As String = Split(component, ";")
@@ -174,13 +179,13 @@ Public Class Jumbos
 				dim tempRow as DataGridViewRow
 								
 				' Several rows per number can come from the supplier join. The row with the
-				' highest net EK wins. If there are no rows, ek2 stays 0, and the position VK
-				' becomes 0.
+				' highest net EK wins, the first one also at EK 0. If there are no rows, ek2
+				' stays 0, and the position VK becomes 0.
 				For each HighEK As DataRow in row
 					faktor = 1.3
 					tempRow = GetArticleDetails(CType(HighEK.ItemArray(0), String))
 					current = Double.Parse(Ctype(tempRow.Cells(2).Value, String), System.Globalization.NumberStyles.Currency)
-					if ek2 < current then
+					if IsNothing(Item) OrElse ek2 < current then
 						Item = tempRow
 						ek2 = current
 					End If
@@ -303,8 +308,9 @@ Public Class Jumbos
 			Exit Sub
 		End if
 		
-		' Wenn es nur 'einen' Comment gibt, dann gibt es nix zu ersetzen...
-		If m_Components.Rows.Count = 1 Then Exit Sub
+		' Without even the entry row the list was cleared (Rows.Clear), and there is nothing to
+		' save; removing the last component leaves the entry row and saves the empty list.
+		If m_Components.Rows.Count = 0 Then Exit Sub
 		
 		' Gibt es eine Row?
 		If IsNothing(m_Jumbo.CurrentRow) Then Exit Sub
@@ -319,7 +325,9 @@ Public Class Jumbos
 	End Sub
 	
 	Public Sub ComponentsUserAddedRow(sender As Object, e As DataGridViewRowEventArgs)
-		m_IsAppendingComponent = True
+		' A row the user adds has a changed cell; Mono raises this event also when the current cell
+		' only moves onto the entry row, as it does while the last component is removed.
+		m_IsAppendingComponent = m_Components.IsCurrentCellDirty
 	End Sub
 	
 	Public Sub ComponentsRowValidated(sender As Object, e As DataGridViewCellEventArgs)
@@ -705,14 +713,17 @@ Public Class Jumbos
 		Dim ArtBez as String = "*** Artikel in LeiLa nicht gefunden! ***"
 		Dim Lieferant as String = "???"
 		QueryResult = m_LeiLa.RunQuery(sqlStatement)
-		' Exactly one hit is required. Otherwise the row keeps EK 1, factor 1 and the "not found"
-		' description, which gives VK 1.00.
-		If QueryResult.Rows.Count = 1 Then
-			EK = m_LeiLa.GetNettoEK(QueryResult.Rows(0).ItemArray(1).ToString(), p_ArtikelNo)
-			Faktor = GetMulti(EK.ToString())
-			ArtBez = QueryResult.Rows(0).ItemArray(0).ToString()
-			Lieferant = QueryResult.Rows(0).ItemArray(1).ToString()
-		End If
+		' One hit per supplier of the number: the highest net EK wins. Without a hit the row keeps
+		' EK 1, factor 1 and the "not found" description, which gives VK 1.00.
+		For Each l_Hit As DataRow In QueryResult.Rows
+			Dim l_EK As Double = m_LeiLa.GetNettoEK(l_Hit.ItemArray(1).ToString(), p_ArtikelNo)
+			If l_Hit Is QueryResult.Rows(0) OrElse l_EK > EK Then
+				EK = l_EK
+				Faktor = GetMulti(EK.ToString())
+				ArtBez = l_Hit.ItemArray(0).ToString()
+				Lieferant = l_Hit.ItemArray(1).ToString()
+			End If
+		Next
 		VK_Gesamt = Faktor * EK
 		
 		Lookup = New String() {p_ArtikelNo, EK_Gesamt, FormatCurrency(EK), Faktor.ToString(), _
@@ -776,7 +787,7 @@ Public Class Jumbos
 		Dim msg As String="Bitte einen Startwert vorgeben (z.B. 1000)..."
 		dim inputDialog As New MITETORInputBox(msg, "Jumbos nummerieren...", "Startwert", "10000", "Schrittweite", "10", False)
 		' Fragen
-		inputDialog.ShowDialog()
+		If inputDialog.ShowDialog() = DialogResult.Cancel Then Exit Sub
 		Dim startValue As Integer
 		Dim incrWert As Integer
 		Dim strStartwert As String

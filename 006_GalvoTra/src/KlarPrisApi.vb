@@ -561,7 +561,9 @@ Public Class KlarPrisApi
         l_LoLaDataTable = m_LoLa.ExecuteQuery(l_SqlString)
         For Each l_Row As DataRow In l_LoLaDataTable.Rows
           Try
-            If Me.GetWholesalerName(l_Row("id")).Length Then
+            ' A name that has a column already (a wholesaler of the service in combined mode)
+            ' keeps that column, as an id known to both does.
+            If Me.GetWholesalerName(l_Row("id")).Length OrElse m_DataCache.Columns.Contains(l_Row("Name")) Then
               Continue For
             End If
             l_FieldName = String.Format("{0}_NetPrice", l_Row("id"))
@@ -587,7 +589,6 @@ Public Class KlarPrisApi
             m_Wholesalers.Rows.Add(l_RowWholesaler)
           Catch ex As Exception
             Common.LogMessage(String.Format("KlarPrisApi/GetWholesalers: {0}", ex.Message))
-            Stop
           End Try
         Next
 
@@ -875,7 +876,6 @@ Public Class KlarPrisApi
     Dim l_CacheRow As DataRow
     Dim l_CacheRowIndex As Integer
 
-    Stop
     l_CacheRow = m_DataCache.Rows.Find(l_PosNoToDelete)
     If IsNothing(l_CacheRow) Then
       Return False

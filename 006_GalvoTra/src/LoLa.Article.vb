@@ -327,7 +327,11 @@ Partial Public Class LoLa
 
     End Sub
 
-    Public Sub SaveDataTable(p_DataTable As DataTable)
+    ''' <summary>
+    ''' Writes p_DataTable over its table in one transaction; False when a statement failed and
+    ''' nothing was written.
+    ''' </summary>
+    Public Function SaveDataTable(p_DataTable As DataTable) As Boolean
 
         ' A separate connection is built from m_LoLa.
         Dim l_SQConnection As SQLiteConnection = New SQLiteConnection(m_LoLa)
@@ -361,12 +365,14 @@ Partial Public Class LoLa
             End Using
 
             l_SQConnection.Close()
+            Return True
         Catch ex As Exception
             LogMessage($"LoLa/SaveDataTable: SQL-Error: {ex.Message}", "")
+            Return False
         Finally
             l_SQConnection.Dispose()
         End Try
-    End Sub
+    End Function
 
     Public Function ConvertDataGridViewtoDataTable(ByVal p_Tablename As String, ByVal p_DataGridView As DataGridView) As DataTable
 

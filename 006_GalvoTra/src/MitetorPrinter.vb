@@ -153,16 +153,17 @@ Public Class MitetorPrinter
         Dim tempWord As String = ""
         Dim i As Integer
         For i = 0 To (arrWords.GetUpperBound(0))
-            Dim curLine As String = ""
+            ' Each line starts with its first word and takes the next ones while they fit.
+            Dim curLine As String = arrWords(i)
             'Die Messung des Strings erfolgt mit Linke Grenze
             'Meines Erachtens bedeutet dies, dass die Textlänge zu lang sein könnte.
             'Mann sollte die Linke und rechte Position berücksichtigen...
-            Do While ((e.Graphics.MeasureString(curLine + " " + arrWords(i), p_Font).Width) < p_MaxWidth.Width) And (i < (arrWords.GetUpperBound(0)))
-                curLine += " " + arrWords(i)
+            Do While (i < (arrWords.GetUpperBound(0))) AndAlso ((e.Graphics.MeasureString(curLine + " " + arrWords(i + 1), p_Font).Width) < p_MaxWidth.Width)
                 i += 1
+                curLine += " " + arrWords(i)
             Loop
             ' Lines are joined with CR LF, which DrawString treats as line breaks.
-            tempWord += curLine + vbCr + vbLf + arrWords(i)
+            tempWord += IIf(tempWord.Length > 0, vbCr + vbLf, "") + curLine
         Next
         Return tempWord
     End Function
@@ -296,6 +297,7 @@ Public Class MitetorPrinter
         m_PrintDialog.ShowNetwork = True
 
         'Druck-Preview-dialog ist im ersten Schritt nicht notwendig
+        m_PrintPreviewDlg = Nothing
         RemoveHandler m_PrintDocument.PrintPage, m_PrintPageEventHandler
         m_PrintPageEventHandler = p_EventHandler
         AddHandler m_PrintDocument.PrintPage, p_EventHandler
@@ -370,10 +372,6 @@ Public Class MitetorPrinter
         ' height, and the text. Example: heights 37 and 16 give 18 + 37 + 8 + 16 = 79.
         iTotalBarcodeHeight = CInt(iFontBarcodeOffsetY + cFontBarcode.GetHeight() + iFontTextOffsetY + cFontText.GetHeight())
 
-        ' A result of 0 means nothing was drawn because the label does not fit above the printable
-        ' bottom.
-        If iTotalBarcodeHeight + m_TopPos > m_PrintDocument.DefaultPageSettings.PrintableArea.Bottom Then Return 0
-
         'Neue Zeile bei Barcodes
         If m_LeftPos + p_DefaultWidth - m_PrintDocument.PrinterSettings.DefaultPageSettings.Margins.Left > MaxWidth Then
 
@@ -381,6 +379,10 @@ Public Class MitetorPrinter
             m_TopPos = m_TopPos + iTotalBarcodeHeight
 
         End If
+
+        ' A result of 0 means nothing was drawn because the label, on the row it goes to, does
+        ' not fit above the printable bottom.
+        If iTotalBarcodeHeight + m_TopPos > m_PrintDocument.DefaultPageSettings.PrintableArea.Bottom Then Return 0
 
         'Text fuer Barcode und normalen Text berechanen
         sDimBarcode = e.Graphics.MeasureString(m_String, cFontBarcode)
@@ -450,8 +452,6 @@ Public Class MitetorPrinter
         Dim iTotalBarcodeHeight As Integer
         iTotalBarcodeHeight = CInt(iFontBarcodeOffsetY + cFontBarcode.GetHeight() + iFontTextOffsetY + cFontText.GetHeight())
 
-        If iTotalBarcodeHeight + m_TopPos > m_PrintDocument.DefaultPageSettings.PrintableArea.Bottom Then Return 0
-
         'Neue Zeile bei Barcodes
         If m_LeftPos + p_DefaultWidth - m_PrintDocument.PrinterSettings.DefaultPageSettings.Margins.Left > MaxWidth Then
 
@@ -459,6 +459,8 @@ Public Class MitetorPrinter
             m_TopPos = m_TopPos + iTotalBarcodeHeight
 
         End If
+
+        If iTotalBarcodeHeight + m_TopPos > m_PrintDocument.DefaultPageSettings.PrintableArea.Bottom Then Return 0
 
         'Text fuer Barcode und normalen Text berechanen
         sDimBarcode = e.Graphics.MeasureString(m_String, cFontBarcode)

@@ -207,16 +207,15 @@ Partial Public Class Options
 		Common.SetRegKeyValue("Allgemein", "BackwardSearch", CStr(IIf(m_UseReverseSearch.Checked, "Ja", "Nein")))
 		If Common.IsMitetorProductInstalled("DatanormDownloadManager") Then
 			Common.SetRegKeyValue("Allgemein", "DoLeiLaDatanormUpdate", CStr(IIf(m_DoLeiLaDatanormUpdate.Checked, "Ja", "Nein")))
-			' ToShortTimeString depends on the current culture. InitValues reads it back with
-			' TimeSpan.Parse.
-			Common.SetRegKeyValue("Allgemein", "LeiLaDatanormUpdateSchedule", m_LeiLaDatanormUpdateSchedule.Value.ToShortTimeString())
+			' Written as HH:mm in every culture, which InitValues reads back with TimeSpan.Parse.
+			Common.SetRegKeyValue("Allgemein", "LeiLaDatanormUpdateSchedule", m_LeiLaDatanormUpdateSchedule.Value.ToString("HH:mm"))
 		End If
 		Common.SetRegKeyValue("Allgemein", "FindBestPrices", CStr(IIf(m_FindBestPrices.Checked, "Ja", "Nein")))
 		Common.SetProductRegKeyValue("MITETOR-LeiLa", "Lager", "AutoBookingTakeOut", CStr(IIf(m_AutoBookingTakeOut.Checked, "Ja", "Nein")))
 		Common.SetProductRegKeyValue("MITETOR-LeiLa", "Lager", "AutoBookingTakeOutFilenameInfix", m_AutoBookingTakeOutFilenameInfix.Text)
 		Common.SetProductRegKeyValue("MITETOR-LeiLa", "Lager", "AutoBookingDeposit", CStr(IIf(m_AutoBookingDeposit.Checked, "Ja", "Nein")))
 		Common.SetProductRegKeyValue("MITETOR-LeiLa", "Lager", "CheckForUpcomingOrders", CStr(IIf(m_CheckForUpcomingOrders.Checked, "Ja", "Nein")))
-		Common.SetProductRegKeyValue("MITETOR-LeiLa", "Lager", "UpcomingOrdersSchedule", m_UpcomingOrdersSchedule.Value.ToShortTimeString())
+		Common.SetProductRegKeyValue("MITETOR-LeiLa", "Lager", "UpcomingOrdersSchedule", m_UpcomingOrdersSchedule.Value.ToString("HH:mm"))
 		Common.SetProductRegKeyValue("MITETOR-LeiLa", "Lager", "GetDeliveryNotesFromServer", CStr(IIf(rbtn_DownloadDeliveryNote.Checked, "Ja", "Nein")))
 		Common.SetProductRegKeyValue("MITETOR-LeiLa", "Lager", "LeiLaIsMandatory", CStr(IIf(m_LeiLaIsMandatory.Checked, "Ja", "Nein")))
 		Common.SetProductRegKeyValue("MITETOR-LeiLa", "Allgemein", "LogOrdersInLeiLa", CStr(IIf(m_LogOrdersInLeiLa.Checked, "Ja", "Nein")))
@@ -330,11 +329,11 @@ Partial Public Class Options
 				m_PathToToolsData.Enabled = m_UseToolsManagement.Checked
 				m_ChangeToolsDataLocation.Enabled = m_UseToolsManagement.Checked
 			Case "m_UseLeiLaStorage"
-				' Storage can only stay checked while LeiLa or LoLa is on. The nested
-				' CheckedChanged stops once the value no longer changes.
-				m_UseLeiLaStorage.Checked = m_UseLeiLa.Checked Or m_UseLoLa.Checked
+				' Storage can only stay checked while LeiLa or LoLa is on, and can always be
+				' cleared. The nested CheckedChanged stops once the value no longer changes.
+				m_UseLeiLaStorage.Checked = m_UseLeiLaStorage.Checked AndAlso (m_UseLeiLa.Checked Or m_UseLoLa.Checked)
 				grp_MITETORLagerverwaltungsOptionen.Enabled = m_UseLeiLa.Checked AndAlso m_UseLeiLaStorage.Checked
-				m_UseLeiLaStorage.Checked = m_UseLeiLa.Checked Or m_UseLoLa.Checked
+				m_UseLeiLaStorage.Checked = m_UseLeiLaStorage.Checked AndAlso (m_UseLeiLa.Checked Or m_UseLoLa.Checked)
 			Case "m_UseLagerLight"
 				m_LagerLight.Enabled = m_UseLagerLight.Checked
 				grp_Interface.Enabled = m_UseLagerLight.Checked

@@ -169,9 +169,13 @@ Public Class ReferenzArtikel
 
     Private Sub SaveDataToDatabase(p_Tablename As String)
         ' The grid is written back first and then reloaded sorted by reference number, so the
-        ' scanner file below is built from the reloaded rows.
+        ' scanner file below is built from the reloaded rows. A failed save keeps the grid as
+        ' entered.
         Dim tempDataTable As DataTable = m_LoLa.ConvertDataGridViewtoDataTable("ForeignBindings", dgv_ForeignBindings)
-        m_LoLa.SaveDataTable(tempDataTable)
+        If Not m_LoLa.SaveDataTable(tempDataTable) Then
+            MsgBox("Die Daten konnten nicht gespeichert werden.", vbOKOnly Or vbExclamation)
+            Exit Sub
+        End If
         InitLoLa()
 
         Dim scannerDir As String = Path.Combine(m_Options.UgsDirectory, "ScannerUpload")

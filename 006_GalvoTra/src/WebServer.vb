@@ -797,6 +797,8 @@ Public Class WebServer
     Public Sub [Stop]()
 
         Me.m_WebAccess.CancelAsync()
+        ' A listener waiting for a request ends that wait, so the worker sees the cancellation.
+        Me.m_HttpListener.Stop()
     End Sub
 
     Public Sub StartWebAccess(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
@@ -816,10 +818,16 @@ Public Class WebServer
             Catch ex As Exception
                 Common.LogMessage(String.Format("WebAccessStart (Backgroundworker): {0}", ex.Message), "")
                 Common.LogMessage(String.Format("WebAccessStart (Backgroundworker): {0}", ex.StackTrace), "")
-                Me.m_IsActive = False
+                ' A failed request ends its connection with the listener, which the next pass
+                ' starts again; a listener that did not start ends the worker.
+                If Me.m_HttpListener.IsListening Then
+                    Me.m_HttpListener.Stop()
+                Else
+                    Me.m_IsActive = False
+                End If
             End Try
 
-            ' Ends when web access is off, the listener failed or Stop was called.
+            ' Ends when web access is off, the listener failed to start or Stop was called.
         Loop While m_Options.UseWebAccess And Me.m_IsActive And Not Me.m_WebAccess.CancellationPending
     End Sub
 

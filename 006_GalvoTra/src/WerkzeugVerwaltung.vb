@@ -74,7 +74,7 @@ Namespace GalvoTra
                     Case Else
                         Common.LogMessage(String.Format("Werkzeugverwaltung: KEINE Datenbank konfiguriert!"), "")
                         m_CurrentConfig = CurrentConfig.undefined
-                        ' Returning here leaves m_Filename unset and the timer stopped, so no
+                        ' Returning here leaves m_Filename empty and the timer stopped, so no
                         ' scanner file is polled and no grid is loaded.
                         Exit Sub
                 End Select
@@ -406,7 +406,7 @@ Namespace GalvoTra
         End Sub
 
 
-        Private m_Filename As String
+        Private m_Filename As String = ""
         Private m_LastDataCheck As DateTime
 
 
@@ -547,16 +547,16 @@ Namespace GalvoTra
                     Else
                         ' location und updatedate in die Datenbank uebertragen
                         newDescription = .Cells(1).Value.ToString
-                        ' Column 4 is Typ in m_ToolsSqlSource. The Select below handles only the
-                        ' exact texts Standard and Verbrauch, which the type cell edit stores in
-                        ' title case.
-                        newToolType = m_Werkzeuge.Rows(RowIndex).Cells(4).Value.ToString
+                        ' Column 4 is Typ in m_ToolsSqlSource. The Select below handles the texts
+                        ' Standard and Verbrauch, in title case as the type cell edit stores them;
+                        ' an imported type is read the same way.
+                        newToolType = System.Globalization.CultureInfo.CurrentCulture.TextInfo.ToTitleCase(m_Werkzeuge.Rows(RowIndex).Cells(4).Value.ToString.ToLower)
                         ' A consumable is taken from the default store, so its log entry records
-                        ' m_DefaultLager as source.
+                        ' m_DefaultLager as source; a standard tool leaves its current location.
                         If newToolType = "Verbrauch" Then
                             newSource = m_DefaultLager
                         Else
-                            newSource = .Cells(3).Value.ToString
+                            newSource = .Cells(2).Value.ToString
                         End If
                         newDestination = .Cells(3).Value.ToString
                         newCurAmount = 1
@@ -572,8 +572,7 @@ Namespace GalvoTra
                                 ' newCurAmount, which is 1 here. The tool's location stays as it
                                 ' is.
                                 newSql = String.Format(VerbrauchSql, newCurAmount, SqlText(newLastUpdate), SqlText(MatchCode))
-                            Case Else   ' nothing ('normal') or 'verbrauch', but above...
-                                Debugger.Break()
+                            Case Else   ' another type: the row stays in the grid unbooked
                         End Select
                     End If
 
@@ -763,12 +762,12 @@ UpdateSearch:
             ' jede Änderung an der Datei wird zu einem 'reload' des Grids führen - s.u.
             ' jetzt noch automatisch aktualisieren
             If System.IO.File.Exists(m_Filename) Then
-                Dim LastAccessTime As DateTime = System.IO.File.GetLastAccessTime(m_Filename)
-                ' Compared with the access time stored at the last import, so only a later access
-                ' triggers a reload.
-                If LastAccessTime > m_LastDataCheck Then
+                Dim LastWriteTime As DateTime = System.IO.File.GetLastWriteTime(m_Filename)
+                ' Compared with the write time stored at the last import, so only a later write
+                ' triggers a reload; reading the file (the import too) does not.
+                If LastWriteTime > m_LastDataCheck Then
                     InitBooking(m_Filename)
-                    m_LastDataCheck = LastAccessTime
+                    m_LastDataCheck = LastWriteTime
                 End If
             End If
             ToggleDisplayStatus()
@@ -1474,6 +1473,8 @@ UpdateSearch:
         ''' tools view, whose column order they depend on.
         ''' </summary>
         Public Sub ManageViewControls(p_ViewName As String, p_CheckState As Boolean)
+            ' The view already shown keeps its marks and actions.
+            If p_CheckState Then Exit Sub
 
             ViewToolsToolStripMenuItem.Checked = False
             ViewConsumeToolStripMenuItem.Checked = False

@@ -484,6 +484,8 @@ Partial Public Class m_Auftragsliste
 
 	Public Sub GotoNextArticleClick(ByVal sender As Object, ByVal e As EventArgs)
 		m_Preview.Focus()
+		' An empty list has no article to go to.
+		If m_Preview.Items.Count = 0 Then Exit Sub
 		' With no selection, the search starts from the first row. If no later row is checked,
 		' nothing ends up selected.
 		If m_Preview.SelectedItems.Count = 0 Then
@@ -504,6 +506,7 @@ Partial Public Class m_Auftragsliste
 
 	Public Sub GotoPreviousArticleClick(ByVal sender As Object, ByVal e As EventArgs)
 		m_Preview.Focus()
+		If m_Preview.Items.Count = 0 Then Exit Sub
 		' With no selection, the search starts from the last row and moves upwards.
 		If m_Preview.SelectedItems.Count = 0 Then
 			m_Preview.Items(m_Preview.Items.Count - 1).Selected = True

@@ -47,29 +47,36 @@ Public Class DatanormTests
         Dim l_Store As MitetorLeiLa.LeiLa = NewStockStore()
         l_Store.RunSQL("INSERT INTO Preiskalkulation (Faktor, [Preis von], [Preis bis]) VALUES (2, 0, 2);")
         l_Store.RunSQL("INSERT INTO Preiskalkulation (Faktor, [Preis von], [Preis bis]) VALUES (1.5, 2, 10);")
+        ' 0815 at a second supplier too, dearer there; 9000 without a price
+        l_Store.RunSQL("INSERT INTO Lieferanten (Name, Kürzel) VALUES ('Zweiter', 'ZW');")
+        l_Store.RunSQL("INSERT INTO ArtikelBasis (Nr, Lieferant, Bezeichnung, Preis) VALUES ('0815', 2, 'Muffe', 1.2);")
+        l_Store.RunSQL("INSERT INTO ArtikelBasis (Nr, Lieferant, Bezeichnung) VALUES ('9000', 1, 'Stopfen');")
         ' A "001" in the folder's name must stay when DATANORM.001 becomes DATANORM.002
         Dim l_Folder As String = Path.Combine(GetRegKeyValue("Allgemein", "UGSHome", ""), "Sets001")
         Directory.CreateDirectory(l_Folder)
         Using l_Jumbos As New GalvoTra.Jumbos
             l_Jumbos.Show()
             Dim l_Jumbo As DataGridView = Field(Of DataGridView)(l_Jumbos, "m_Jumbo")
-            l_Jumbo.Rows.Add("WT60", "Waschtisch 60 cm", "1;4711;2000|1;0815;3000")
+            ' A jumbo whose components are still to come
+            l_Jumbo.Rows.Add("WT80", "Waschtisch 80 cm", "")
+            l_Jumbo.Rows.Add("WT60", "Waschtisch 60 cm", "1;4711;2000|1;0815;3000|1;9000;1000")
             ' Under Mono the shown grid's current new-entry row counts as added by the user; the
             ' row is left as the user leaves it.
             l_Jumbos.JumboRowValidated(Nothing, Nothing)
             l_Jumbos.PreiseBerechnenToolStripMenuItemClick(Nothing, Nothing)
-            Assert.Equal(3, Field(Of DataGridView)(l_Jumbos, "m_Components").Rows.Count)
-            ' 2 x 2,50 at factor 1,5 and 3 x 1,00 at factor 2
-            Assert.Equal({FormatCurrency(8), FormatCurrency(13.5)}, {l_Jumbo.Rows(0).Cells(3).Value, l_Jumbo.Rows(0).Cells(4).Value})
+            Dim l_Components As DataGridView = Field(Of DataGridView)(l_Jumbos, "m_Components")
+            Assert.Equal({"4711", "0815", "9000"}, l_Components.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells(0).Value.ToString))
+            ' 2 x 2,50 at factor 1,5 and 3 x 1,20 at factor 2
+            Assert.Equal({FormatCurrency(8.6), FormatCurrency(14.7)}, {l_Jumbo.Rows(1).Cells(3).Value, l_Jumbo.Rows(1).Cells(4).Value})
 
             l_Jumbos.CreateDatanormFiles(Path.Combine(l_Folder, "DATANORM.001"), Path.Combine(l_Folder, "DATPREIS.001"))
         End Using
-        Assert.StartsWith("A;A;WT60;", File.ReadAllLines(Path.Combine(l_Folder, "DATANORM.002"))(1))
+        Assert.StartsWith("A;A;WT80;", File.ReadAllLines(Path.Combine(l_Folder, "DATANORM.002"))(1))
         l_Store.RunSQL("INSERT INTO Lieferanten (Name, Kürzel) VALUES ('Sets', 'SET');")
         l_Store.ImportDatanorm(Path.Combine(l_Folder, "DATANORM.001"), "2")
-        Assert.Equal({"Waschtisch 60 cm", "13,5"}, l_Store.Query("SELECT Bezeichnung, Preis FROM ArtikelBasis WHERE Nr='WT60';"))
+        Assert.Equal({"Waschtisch 60 cm", "14,7"}, l_Store.Query("SELECT Bezeichnung, Preis FROM ArtikelBasis WHERE Nr='WT60';"))
         l_Store.ImportDatanormPreise(Path.Combine(l_Folder, "DATPREIS.001"), "2")
-        Assert.Equal({"8"}, l_Store.Query("SELECT Preis FROM ArtikelBasis WHERE Nr='WT60';"))
+        Assert.Equal({"8,6", "0"}, l_Store.Query("SELECT Preis FROM ArtikelBasis WHERE Nr IN ('WT60', 'WT80') ORDER BY Nr;"))
     End Sub
 
     <Fact>
@@ -126,10 +133,15 @@ Public Class DatanormTests
             l_Jumbo.CurrentCell = l_Jumbo.Rows(2).Cells(0)
             Assert.Equal("1;4711;2000", l_Jumbo.Rows(0).Cells(2).Value)
             l_Jumbo.Rows.RemoveAt(0)
+            ' The last jumbo's only component deleted
+            l_Jumbo.CurrentCell = l_Jumbo.Rows(2).Cells(0)
+            l_Components.Rows.RemoveAt(0)
             l_Jumbo.CurrentCell = l_Jumbo.Rows(0).Cells(0)
+            ' Renumbering cancelled
+            Field(Of ToolStripMenuItem)(l_Jumbos, "neuNummerierenToolStripMenuItem").PerformClick()
             Field(Of ToolStripMenuItem)(l_Jumbos, "speichernToolStripMenuItem").PerformClick()
         End Using
-        Assert.Equal({"J;N;BD01;1;L;BD01;Bad;1;0815;5000", "J;N;KU01;2;L;KU01;Spuele;1;4711;1000", "J;N;GA01;3;L;GA01;Garten;1;0815;4000"}, File.ReadAllLines(l_File).Skip(1))
+        Assert.Equal({"J;N;BD01;1;L;BD01;Bad;1;0815;5000", "J;N;KU01;2;L;KU01;Spuele;1;4711;1000", "J;N;GA01;3;L;GA01;Garten;"}, File.ReadAllLines(l_File).Skip(1))
     End Sub
 
 End Class

@@ -109,7 +109,15 @@ Public Class KlarPrisTests
 
     <Fact>
     Public Sub CombinedSearchStaysCombinedWhenThePriceServiceFails()
+        ' A local wholesaler under a name of the service keeps the service's columns; the next one gets four of its own
+        Common.SetProductRegKeyValue("MITETOR-LeiLa", "System", "GalvoTra-DB", Path.Combine(m_Orders, "LeiLa", "BC-Leser.mde"))
+        Using l_LoLa As New LoLa(LoLa.LoLaView.Invisible)
+            l_LoLa.ExecuteNonQuery("INSERT INTO Lieferanten VALUES(800001, 'HTS', 'Haustechnik Süd', 'Lieferant', datetime('now'), '2001-01-01 00:00:00', '2001-01-01 00:00:00');")
+            l_LoLa.ExecuteNonQuery("INSERT INTO Lieferanten VALUES(800002, 'LOK', 'Lokal', 'Lieferant', datetime('now'), '2001-01-01 00:00:00', '2001-01-01 00:00:00');")
+        End Using
         Dim l_Api As New KlarPrisApi(KlarPrisApi.UsageState.LoLaAndKlarPris, "demo", "demo", , m_Server.BaseURL & "/api/")
+        Dim l_Columns As DataColumnCollection = l_Api.KlarPrisValues.Columns
+        Assert.Equal(l_Columns("Haustechnik Süd").Ordinal Mod 4, l_Columns("Lokal").Ordinal Mod 4)
         m_Server.Stop()
         AnswerMessages(Sub() Assert.ThrowsAny(Of Exception)(Function() l_Api.SearchProducts("100200", 1)), "OK")
         Assert.Equal(KlarPrisApi.UsageState.LoLaAndKlarPris, l_Api.ApiUsage)
@@ -153,6 +161,27 @@ Public Class KlarPrisTests
             Assert.Contains("Auftragsliste: 1 Auftrag", Ask(l_Root, "--a(b" & vbCrLf & "x"))
             ' 100200: Haustechnik Süd (7,10) is cheaper than Elektro-Großhandel Nord (7,95)
             Assert.Contains("<OrderItem><ArtNo>100200</ArtNo><Qty>2.00</Qty>", Ask(l_Root & "?task=Show&FileId=0"))
+            ' Deleting an order that is gone (a second click on its link) fails alone: its connection ends, the next request is answered
+            Threading.Thread.Sleep(1500)
+            Dim l_Gone As HttpWebRequest = WebRequest.CreateHttp(l_Root & "?task=Delete&FileId=5")
+            l_Gone.Timeout = 15000
+            Dim l_Status As WebExceptionStatus = WebExceptionStatus.Success
+            Try
+                l_Gone.GetResponse().Close()
+            Catch ex As WebException
+                l_Status = ex.Status
+            End Try
+            Assert.NotEqual(WebExceptionStatus.Timeout, l_Status)
+            Assert.Contains("Auftragsliste: 1 Auftrag", Ask(l_Root))
+            ' Stopped while it waits for a request
+            Threading.Thread.Sleep(1500)
+            l_Server.Stop()
+            For l_Wait As Integer = 1 To 50
+                If Not l_Server.IsRunning Then Exit For
+                Application.DoEvents()
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.False(l_Server.IsRunning)
         Finally
             l_Server.Stop()
             Common.SetProductRegKeyValue("MITETOR-LeiLa", "LoLa", "UseWebAccess", "Nein")

@@ -456,10 +456,14 @@ Public Class OrderListTests
     Public Sub F8AndF7GoToTheNextAndPreviousCheckedPosition()
         Order("Baustelle", {"GHN", "4711", 3})
         Dim l_Preview As ListView = Field(Of ListView)(OpenList(), "m_Preview")
+        Dim l_Press As Action(Of Keys) = Sub(k) l_Preview.PreProcessMessage(Message.Create(l_Preview.Handle, &H100, New IntPtr(k), IntPtr.Zero))
+        ' No position yet: nowhere to go
+        l_Preview.Items.Clear()
+        l_Press(Keys.F8)
+        l_Press(Keys.F7)
         For Each l_Nr As String In {"4711", "0815", "1234"}
             l_Preview.Items.Add(Row(l_Nr, "1,000", "GHN", "", "", "")).Checked = True
         Next
-        Dim l_Press As Action(Of Keys) = Sub(k) l_Preview.PreProcessMessage(Message.Create(l_Preview.Handle, &H100, New IntPtr(k), IntPtr.Zero))
         l_Press(Keys.F8)
         l_Press(Keys.F8)
         Assert.Equal("1234", l_Preview.SelectedItems(0).Text)

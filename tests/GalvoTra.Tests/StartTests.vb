@@ -153,8 +153,20 @@ Public Class StartTests
             Field(Of CheckBox)(l_Options, "m_MinimizeOnStartup").Checked = False
             Field(Of RadioButton)(l_Options, "m_BarcodeLabelWin").Checked = True
             l_Options.SaveClicked(Nothing, Nothing)
-            l_Options.SaveClicked(Nothing, Nothing)
+            ' Saved where times read "3:00 PM", and read back
+            Dim l_Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+            Try
+                l_Options.SaveClicked(Nothing, Nothing)
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = l_Culture
+            End Try
             Assert.Equal(l_Tabs, Field(Of TabControl)(l_Options, "TabControl").TabPages.Count)
+            ' The stock option switched off while LeiLa is on
+            Field(Of CheckBox)(l_Options, "m_UseLeiLa").Checked = True
+            Field(Of CheckBox)(l_Options, "m_UseLeiLaStorage").Checked = True
+            Field(Of CheckBox)(l_Options, "m_UseLeiLaStorage").Checked = False
+            Assert.False(Field(Of CheckBox)(l_Options, "m_UseLeiLaStorage").Checked)
         End Using
 
         ' A shop as the shop dialog saves it, then deleted again

@@ -182,8 +182,13 @@ Public Class WerkzeugTests
         Dim l_Bookings As DataGridView = Field(Of DataGridView)(m_Tools, "m_Buchungen")
         m_Tools.OnTimer(Nothing, Nothing)
         Assert.Equal(3, l_Bookings.Rows.Count)
-        ' Read again after the scanner touched the file: the same three bookings
+        ' A booking taken out of the grid stays out when the file is only read again
+        l_Bookings.Rows.RemoveAt(2)
         File.SetLastAccessTime(m_ScannerFile, DateTime.Now.AddMinutes(1))
+        m_Tools.OnTimer(Nothing, Nothing)
+        Assert.Equal(2, l_Bookings.Rows.Count)
+        ' Read again after the scanner wrote the file: the same three bookings
+        File.SetLastWriteTime(m_ScannerFile, DateTime.Now.AddMinutes(1))
         m_Tools.OnTimer(Nothing, Nothing)
         Assert.Equal(3, l_Bookings.Rows.Count)
 
@@ -191,6 +196,8 @@ Public Class WerkzeugTests
         Assert.Equal({"Bohrmaschine", "Baustelle 1", "Standard", "1", "1"}, Tool("BM01"))
         Assert.Equal({"Schrauben", "LAGER", "Verbrauch", "10", "1"}, Tool("SCHR"))
         Assert.Equal(3, m_Tools.MetaExecuteSqlQuery("SELECT * FROM WerkzeugLog;").Rows.Count)
+        ' The tool's move is logged from where it was
+        Assert.Equal({"LAGER", "Baustelle 1"}, m_Tools.MetaExecuteSqlQuery("SELECT Source, Destination FROM WerkzeugLog WHERE MatchCode='BM01';").Rows(0).ItemArray.Select(Function(v) v.ToString))
         Assert.Equal(0, l_Bookings.Rows.Count)
         Assert.False(File.Exists(m_ScannerFile))
     End Sub
@@ -204,6 +211,10 @@ Public Class WerkzeugTests
         m_Tools.OnTimer(Nothing, Nothing)
         WithDialog(Of Form)(Sub() m_Tools.CommitBookingClick(Field(Of Button)(m_Tools, "m_CommitBooking"), Nothing))
         Field(Of TextBox)(m_Tools, "m_SearchFilter").Text = ""
+
+        ' The tools view chosen again while shown keeps its actions
+        Field(Of ToolStripMenuItem)(m_Tools, "ViewToolsToolStripMenuItem").PerformClick()
+        Assert.True(Field(Of Button)(m_Tools, "m_CommitBooking").Enabled)
 
         m_Tools.ManageViewControls("Verbrauchsmaterial", False)
         Assert.Equal({"SCHR"}, Shown(0))
@@ -238,12 +249,17 @@ Public Class WerkzeugTests
         Assert.StartsWith("BM01;Bohrmaschine;LAGER;Standard;2;1;", l_Lines(1))
 
         ' A new line with number and location in small letters, and one with no number as amount
-        File.AppendAllLines(l_File, {"neu1;Winkelschleifer;halle 2;Standard;1;1;15.12.2026 08:00",
+        File.AppendAllLines(l_File, {"neu1;Winkelschleifer;halle 2;standard;1;1;15.12.2026 08:00",
                                      "neu2;Kaputt;halle 2;Standard;viele;1;15.12.2026 08:00"})
         WithDialog(Of Form)(Sub() m_Tools.ImportierenToolStripMenuItemClick(Nothing, Nothing), Sub(f) ChooseFile(f, l_File))
-        Assert.Equal({"Winkelschleifer", "HALLE 2", "Standard", "1", "1"}, Tool("NEU1"))
+        Assert.Equal({"Winkelschleifer", "HALLE 2", "standard", "1", "1"}, Tool("NEU1"))
         Assert.Empty(Tool("NEU2"))
         Assert.Equal({"Bohrmaschine", "LAGER", "Standard", "2", "1"}, Tool("BM01"))
+        ' The imported tool, its type in small letters, is moved by the scanner file
+        File.WriteAllLines(m_ScannerFile, {"M|1|A|NEU1|Baustelle 1|15.12.2026 09:00:00"})
+        m_Tools.OnTimer(Nothing, Nothing)
+        WithDialog(Of Form)(Sub() m_Tools.CommitBookingClick(Field(Of Button)(m_Tools, "m_CommitBooking"), Nothing))
+        Assert.Equal("Baustelle 1", Tool("NEU1")(1))
     End Sub
 
     ''' <summary>Types the file name into an open or save dialog and confirms it.</summary>
