@@ -1473,8 +1473,8 @@ UpdateSearch:
         ''' tools view, whose column order they depend on.
         ''' </summary>
         Public Sub ManageViewControls(p_ViewName As String, p_CheckState As Boolean)
-            ' The view already shown keeps its marks and actions.
-            If p_CheckState Then Exit Sub
+            ' The view already shown keeps its marks and actions, and its grid is not reloaded.
+            If p_CheckState Then Exit Sub ' do nicht erneut klicken
 
             ViewToolsToolStripMenuItem.Checked = False
             ViewConsumeToolStripMenuItem.Checked = False
@@ -1494,11 +1494,6 @@ UpdateSearch:
 
             Select Case p_ViewName
                 Case "Werkzeuge"
-                    ' Already the current view: the grid is not reloaded.
-                    If p_CheckState Then
-                        ViewToolsToolStripMenuItem.Checked = True
-                        Exit Sub ' do nicht erneut klicken
-                    End If
                     ViewToolsToolStripMenuItem.Checked = True
                     m_Werkzeuge.DataSource = MetaExecuteSqlQuery(m_ToolsSqlSource)
                     Me.SearchTool(Me.m_SearchFilter.Text)
@@ -1517,10 +1512,6 @@ UpdateSearch:
                 ' The consumption print item is shown only in this view, because
                 ' PrintConsumption_PrintPage reads these columns by index.
                 Case "Verbrauchsmaterial"
-                    If p_CheckState Then
-                        ViewConsumeToolStripMenuItem.Checked = True
-                        Exit Sub ' do nicht erneut klicken
-                    End If
                     ViewConsumeToolStripMenuItem.Checked = True
                     m_Werkzeuge.DataSource = MetaExecuteSqlQuery(m_ConsumeSqlSource)
                     Me.SearchTool(Me.m_SearchFilter.Text)
@@ -1529,10 +1520,6 @@ UpdateSearch:
                     verbrauchToolStripMenuItem.Visible = True
 
                 Case "Bedarf"
-                    If p_CheckState Then
-                        ViewOrdersToolStripMenuItem.Checked = True
-                        Exit Sub ' do nicht erneut klicken
-                    End If
                     ViewOrdersToolStripMenuItem.Checked = True
                     m_Werkzeuge.DataSource = MetaExecuteSqlQuery(m_OrderSQLSource)
                     Me.SearchTool(Me.m_SearchFilter.Text)
