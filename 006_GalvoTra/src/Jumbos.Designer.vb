@@ -305,6 +305,8 @@ Partial Class Jumbos
 		Me.m_Jumbo.TabIndex = 6
 		AddHandler Me.m_Jumbo.CellBeginEdit, AddressOf Me.JumboCellBeginEdit
 		AddHandler Me.m_Jumbo.RowValidated, AddressOf Me.JumboRowValidated
+		' Mono raises RowLeave but no RowValidated when a row is left.
+		AddHandler Me.m_Jumbo.RowLeave, AddressOf Me.JumboRowValidated
 		AddHandler Me.m_Jumbo.SelectionChanged, AddressOf Me.LoadComponents
 		AddHandler Me.m_Jumbo.UserAddedRow, AddressOf Me.JumboUserAddedRow
 		AddHandler Me.m_Jumbo.UserDeletingRow, AddressOf Me.JumboUserDeletingRow

@@ -116,8 +116,9 @@ Public Class DatanormTests
         Using l_Jumbos As New GalvoTra.Jumbos, l_Answers As New DialogAnswers With {.FilePath = l_File}
             l_Jumbos.Show()
             Field(Of ToolStripMenuItem)(l_Jumbos, "FileOpenToolStripMenuItem").PerformClick()
-            ' The second jumbo chosen as a click on its row does
+            ' The entry row visited (Mono reports it as added), then the second jumbo chosen as a click on its row does
             Dim l_Jumbo As DataGridView = Field(Of DataGridView)(l_Jumbos, "m_Jumbo")
+            l_Jumbo.CurrentCell = l_Jumbo.Rows(4).Cells(0)
             l_Jumbo.CurrentCell = l_Jumbo.Rows(1).Cells(0)
             Dim l_Components As DataGridView = Field(Of DataGridView)(l_Jumbos, "m_Components")
             Assert.True(l_Components.Enabled)

@@ -123,7 +123,7 @@ Public Class KlarPrisTests
         Assert.Equal(KlarPrisApi.UsageState.LoLaAndKlarPris, l_Api.ApiUsage)
     End Sub
 
-    ''' <summary>The web server's answer to p_Url (a POST of p_Body if given), asked again while its listener restarts (no or an empty answer).</summary>
+    ''' <summary>The web server's answer to p_Url (a POST of p_Body if given) in the charset its pages declare, asked again while its listener restarts (no or an empty answer).</summary>
     Private Shared Function Ask(ByVal p_Url As String, Optional ByVal p_Body As String = Nothing) As String
         For l_Try As Integer = 1 To 20
             Try
@@ -135,7 +135,7 @@ Public Class KlarPrisTests
                         l_Body.Write(p_Body)
                     End Using
                 End If
-                Using l_Answer As New StreamReader(l_Request.GetResponse().GetResponseStream())
+                Using l_Answer As New StreamReader(l_Request.GetResponse().GetResponseStream(), Text.Encoding.GetEncoding("ISO-8859-1"))
                     Dim l_Text As String = l_Answer.ReadToEnd()
                     If l_Text.Length > 0 Then Return l_Text
                 End Using
@@ -159,8 +159,10 @@ Public Class KlarPrisTests
         Try
             ' The first line of a posted body is looked for again as plain text
             Assert.Contains("Auftragsliste: 1 Auftrag", Ask(l_Root, "--a(b" & vbCrLf & "x"))
-            ' 100200: Haustechnik Süd (7,10) is cheaper than Elektro-Großhandel Nord (7,95)
-            Assert.Contains("<OrderItem><ArtNo>100200</ArtNo><Qty>2.00</Qty>", Ask(l_Root & "?task=Show&FileId=0"))
+            ' 100200: Haustechnik Süd (7,10) is cheaper than Elektro-Großhandel Nord (7,95); umlauts as declared
+            Dim l_Show As String = Ask(l_Root & "?task=Show&FileId=0")
+            Assert.Contains("<OrderItem><ArtNo>100200</ArtNo><Qty>2.00</Qty>", l_Show)
+            Assert.Contains("Warenkorbrückgabe", l_Show)
             ' Deleting an order that is gone (a second click on its link) fails alone: its connection ends, the next request is answered
             Threading.Thread.Sleep(1500)
             Dim l_Gone As HttpWebRequest = WebRequest.CreateHttp(l_Root & "?task=Delete&FileId=5")
